@@ -103,7 +103,7 @@ Public Class Main
                 nbLine += 1
             End If
         Loop
-        If isTournage = True Then fcl_Lathe = New FAST_CNC_Lathe.CEngineLathe(textLine, 800, 600, 10, False)
+        If isTournage = True Then fcl_Lathe = New FAST_CNC_Lathe.CEngineLathe(textLine, 800, 600, 10, False) : LangArmoire = fcl_Lathe.LangArmoire
         rd.Close()
         rd = Nothing
         ' Times are computed now; TimerLaunch shows them about 500 ms later and then disables
@@ -283,10 +283,6 @@ Public Class Main
             rechercheChaine = rechercheChaine.Replace("M06", "M6")
         End If
 
-        ' findM6 stays True for the rest of the file once any line holds both M6 and T, which
-        ' turns off the G43 and M3 fallback below. LoadFile resets it.
-        If rechercheChaine.IndexOf("M6") <> -1 And rechercheChaine.IndexOf("T") <> -1 Then findM6 = True
-
         ' A "MAX TOOL DIA" line without M6 is treated as a change to tool 1.
         If rechercheChaine.IndexOf("MAX TOOL DIA") <> -1 And rechercheChaine.IndexOf("M6") = -1 Then
             rechercheChaine += " M6 T1 "
@@ -326,6 +322,9 @@ Public Class Main
             rechercheChaine = Replace(rechercheChaine, "T1414", " M6 T14 ")
             rechercheChaine = Replace(rechercheChaine, "T1515", " M6 T15 ")
 
+            ' findM6 stays True for the rest of the file once any line holds both M6 and T, which
+            ' turns off the G43 and M3 fallback below. LoadFile resets it.
+            If rechercheChaine.IndexOf("M6") <> -1 And rechercheChaine.IndexOf("T") <> -1 Then findM6 = True
             If rechercheChaine.IndexOf("M6") = -1 Then 'si aucun m6 alors
                 ' Without M6, only a T word beginning with 1 to 4 counts as a tool change; T5 and
                 ' above alone do not.
@@ -366,7 +365,7 @@ Public Class Main
     Function TrouveTournage(ByVal strLigne As String) As Boolean
         Dim f As Single
         Dim TrouvF As Boolean = False
-        If strLigne.IndexOf("F") <> 0 Then f = TrouveValRefs(strLigne, "F")
+        If strLigne.IndexOf("F") <> -1 Then f = TrouveValRefs(strLigne, "F")
         If f <> 0 And f < 1 Then TrouvF = True
         Return TrouvF
     End Function
@@ -376,7 +375,7 @@ Public Class Main
         Dim TrouvF As Boolean = False
         If strLigne.IndexOf("Y") <> 0 Then y = TrouveValRefs(strLigne, "Y")
         If y <> 0 And y > 1 Then TrouvF = True
-        If strLigne.IndexOf("F") <> 0 Then f = TrouveValRefs(strLigne, "F")
+        If strLigne.IndexOf("F") <> -1 Then f = TrouveValRefs(strLigne, "F")
 
         If f > 20 Then TrouvF = True
         Return TrouvF

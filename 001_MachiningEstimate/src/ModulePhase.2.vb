@@ -3,7 +3,7 @@ Imports System.Drawing
 ''' Position, modal G codes, feed, spindle and arc data live at module level, so one phase must be
 ''' processed at a time, and each Calcul entry point resets only part of this state.
 ''' </summary>
-Module ModulePhase
+Partial Module ModulePhase
     Public ReadVariables As LectureVariables
     Public ActualPoint As Point3D = New Point3D(0, 0, 0)
     Public OldPoint As Point3D = New Point3D(0, 0, 0)
@@ -591,20 +591,20 @@ Module ModulePhase
         End If
     End Sub
     ''' <summary>
-    ''' Matching is by substring in the order G1, G2, G3, G0, and the first found wins; a line with
-    ''' none keeps the previous mode.
+    ''' Matching is by whole G word on a line from NettoyeLigne, which ends each word with a space,
+    ''' in the order G1, G2, G3, G0, and the first found wins; a line with none keeps the previous mode.
     ''' </summary>
     Public Sub FindGactual(ByVal ligne As String)
-        If ligne.IndexOf("G1") <> -1 Or ligne.IndexOf("G01") <> -1 Then
+        If ligne.IndexOf("G1 ") <> -1 Or ligne.IndexOf("G01 ") <> -1 Then
             G_Actual = 1
         Else
-            If ligne.IndexOf("G2") <> -1 Or ligne.IndexOf("G02") <> -1 Then
+            If ligne.IndexOf("G2 ") <> -1 Or ligne.IndexOf("G02 ") <> -1 Then
                 G_Actual = 2
             Else
-                If ligne.IndexOf("G3") <> -1 Or ligne.IndexOf("G03") <> -1 Then
+                If ligne.IndexOf("G3 ") <> -1 Or ligne.IndexOf("G03 ") <> -1 Then
                     G_Actual = 3
                 Else
-                    If ligne.IndexOf("G0") <> -1 Or ligne.IndexOf("G00") <> -1 Then
+                    If ligne.IndexOf("G0 ") <> -1 Or ligne.IndexOf("G00 ") <> -1 Then
                         G_Actual = 0
                     End If
                 End If

@@ -1,4 +1,4 @@
-Module ModulePhase
+Partial Module ModulePhase
 
     'secondes to string
     Function timeSecondtoString(ByVal timesecondin As Single) As String
@@ -15,7 +15,7 @@ Module ModulePhase
             timesecond = 30
         Else
             If (timesecond) > 30 And (timesecond) <= 60 Then
-                timesecond = 60
+                timeminute += 1
             End If
             timesecond = 0
 

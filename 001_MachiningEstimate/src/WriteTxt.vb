@@ -61,7 +61,7 @@ Module WriteTxt
         End Try
         If Val = True Then Return True
         Try
-            FileOpen(1, sFile, OpenMode.Input)
+            FileOpen(1, sFile, OpenMode.Output)
             PrintLine(1, texte)
             FileClose(1)
             Val = True

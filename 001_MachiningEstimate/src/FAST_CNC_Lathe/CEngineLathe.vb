@@ -1192,12 +1192,12 @@ Partial Public Class CEngineLathe
         '''''''''''''''''''''''''''''''''''''''''''recup Q(F) Z(F + S)x(2S)'''''''''''''''''''''''''''''''''''''''''''''''''''''
         If Not StrLigne.IndexOf("G97") = -1 And Not StrLigne.IndexOf("S") = -1 Then
             FL_G_ActualGF = 97
-            FL_G_ActualS = FunctionTools.TrouvevalLigne(StrLigne, "S")
+            FL_G_ActualS = FunctionTools.TrouvevalLigne("S", StrLigne)
         End If
 
         If Not StrLigne.IndexOf("G96") = -1 And Not StrLigne.IndexOf("S") = -1 Then
             FL_G_ActualGF = 96
-            FL_G_ActualS = FunctionTools.TrouvevalLigne(StrLigne, "S")
+            FL_G_ActualS = FunctionTools.TrouvevalLigne("S", StrLigne)
         End If
 
         ''''''''''''''''''''''''''

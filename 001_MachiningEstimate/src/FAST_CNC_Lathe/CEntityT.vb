@@ -136,7 +136,7 @@ Partial Public Class CEntityT
             Dim a As Single
             a = _AngelDep
 
-            _AngelDep = 360 - FunctionGeo.distancerayon(value.X, value.Y, _X, _Y) * degrées
+            _AngelDep = 360 - FunctionGeo.distancerayon(value.X, value.Y, _X, _Y, 0) * degrées
             ' Whatever the start moves by is added to the sweep, so start plus sweep, and with it
             ' Extrem2, stay put. A start of 30 moved to 20 turns a sweep of 90 into 100.
             _AngelEcart = _AngelEcart + (a - _AngelDep)
@@ -157,7 +157,7 @@ Partial Public Class CEntityT
         End Get
         Set(ByVal value As PointF) ' on connais le point d'un extrem , il permet de mettre a jour l'angleEcart
             Dim angl As Single
-            angl = 360 - FunctionGeo.distancerayon(value.X, value.Y, _X, _Y) * degrées
+            angl = 360 - FunctionGeo.distancerayon(value.X, value.Y, _X, _Y, 0) * degrées
             ' Only the angle is wrapped, so the sweep may still come out negative. An angle of 10
             ' with start 30 gives -20.
             If angl < 0 Then angl = angl + 360
@@ -244,7 +244,7 @@ Partial Public Class CEntityT
 
     Public Function MouseOnAngle(ByVal M As PointF) As Boolean
         Dim anglToMouse As Single
-        anglToMouse = FunctionGeo.distancerayon(M.X, M.Y, X, Y) * degrées
+        anglToMouse = FunctionGeo.distancerayon(M.X, M.Y, X, Y, 0) * degrées
 
         ' Only quarter arcs (sweep 90) starting at 0, 180 or 270 can return True. Each range is
         ' the mirrored sweep, so start 0 covers 270 to 360, ends excluded.
@@ -290,12 +290,12 @@ Partial Public Class CEntityT
 
     ReadOnly Property Angle1 As Single
         Get
-            Return FunctionGeo.distancerayon(X, Y, X1, Y1)
+            Return FunctionGeo.distancerayon(X, Y, X1, Y1, 0)
         End Get
     End Property
     ReadOnly Property Angle2 As Single
         Get
-            Return FunctionGeo.distancerayon(X1, Y1, X, Y)
+            Return FunctionGeo.distancerayon(X1, Y1, X, Y, 0)
         End Get
     End Property
 

@@ -2137,7 +2137,7 @@ Public Class CEngineMilling
                     ' Item(30) to Item(1).
                     For pmark = 30 To 1 Step -1
 
-                        ptt = Fg.Item(pmark)
+                        ptt = Fg(pmark)
 
                         txx = ptt.X
                         tyy = ptt.Y

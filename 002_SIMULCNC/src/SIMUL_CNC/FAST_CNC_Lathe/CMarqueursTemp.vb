@@ -53,7 +53,7 @@ Namespace SIMUL_CNC.FAST_CNC_Lathe
             Next i
         End Sub
         Public Function GetByID(ByVal ID_obj As String) As CMarqueursTemp
-            Dim GetByID As CMarqueursTemp = Nothing
+            GetByID = Nothing
             Dim Vobj As CMarqueursTemp
             Dim i As Integer
             For i = 0 To _Entitys.Count - 1

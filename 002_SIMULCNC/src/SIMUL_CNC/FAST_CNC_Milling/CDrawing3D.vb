@@ -117,7 +117,7 @@ Public Class CDrawing3D
                         ' j = 30 only seeds the walk. Each later point joins the previous one,
                         ' giving 29 segments from Item(30) down to Item(1).
                         For j = 30 To 1 Step -1
-                            Dim Pos As PointF = E.Item(j)
+                            Dim Pos As PointF = E(j)
                             X1 = Pos.X
                             Y1 = Pos.Y
                             If Not (j = 30) Then
@@ -193,7 +193,7 @@ Public Class CDrawing3D
         ' Draws the lower circle. In 3D mode it also draws an upper circle 20 units away and, at
         ' every other point, a vertical edge joining them, which forms a cylinder.
         While (j > 0)
-            Dim Pos As PointF = E.Item(j)
+            Dim Pos As PointF = E(j)
             X1 = Pos.X
             Y1 = Pos.Y
             Dim ScreenPos As PointF = Return2DPoint(New Point3D(X, Y * -1, ZTraject))

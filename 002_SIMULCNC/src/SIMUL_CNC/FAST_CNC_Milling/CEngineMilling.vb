@@ -2086,7 +2086,7 @@ Namespace SIMUL_CNC.FAST_CNC_Milling
                         Index = 30
 
                         While Index > 0
-                            Dim p1 As PointF = CEntityFX.Item(Index)
+                            Dim p1 As PointF = CEntityFX(Index)
                             PointLX = p1.X
                             PointLY = p1.Y
                             If Index <> 30 Then

@@ -612,7 +612,7 @@ Namespace SIMUL_CNC.FAST_CNC_Milling
         ''' Returns the last match, or Nothing.
         ''' </summary>
         Public Function GetByID(ByVal ID_obj As String) As CEntityF
-            Dim GetByID As CEntityF = Nothing
+            GetByID = Nothing
             Dim Vobj As CEntityF
             Dim i As Integer
             For i = 0 To _Entitys.Count - 1

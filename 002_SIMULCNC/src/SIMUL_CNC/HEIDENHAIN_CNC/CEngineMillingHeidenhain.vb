@@ -1167,7 +1167,7 @@ Public Class CEngineMillingHeidenhain
             Return TrouveArcEntity(Var_R, Var_G, Target, IndexPts)
         End If
     End Function
-    Public Function TrouveArcEntityCC(ByVal Var_G As String, ByVal Target As Boolean, ByVal IndexPts As Integer) As CEntityF
+    Public Overloads Function TrouveArcEntityCC(ByVal Var_G As String, ByVal Target As Boolean, ByVal IndexPts As Integer) As CEntityF
         Dim ArcDistTarget As Single = FunctionGeo.distancepyta(ThisPoint.X, ThisPoint.Y, ActualCC.X, ActualCC.Y)
         Dim ArcDistCurr As Single = FunctionGeo.distancepyta(OldPoint.X, OldPoint.Y, ActualCC.X, ActualCC.Y)
         Dim p1 As New PointF(ActualCC.X, ActualCC.Y)
@@ -1573,7 +1573,7 @@ Public Class CEngineMillingHeidenhain
                     ' Arcs are measured along the 30 points of Enti.Item, as segments between
                     ' neighbouring points.
                     For JJJ = 30 To 1 Step -1
-                        Dim p_Arc As PointF = Enti.Item(JJJ)
+                        Dim p_Arc As PointF = Enti(JJJ)
                         Xa = p_Arc.X
                         Ya = p_Arc.Y
                         If Not JJJ = 30 Then
