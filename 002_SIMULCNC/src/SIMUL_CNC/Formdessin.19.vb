@@ -443,6 +443,12 @@ jump:
 
 
     End Sub
+    Private Sub MenuItem8_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MenuItem8.Click
+        ' Column 6 holds the text drawn for the dimension.
+        Dim texte As String = InputBox(MenuItem8.Text, , textcotation(cote_select, 6))
+        If texte <> "" Then textcotation(cote_select, 6) = texte
+        Dessin_image.Refresh()
+    End Sub
     Private Sub MenuItem9_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MenuItem9.Click
 
         ' This acts only with tool 11 after at least two clicks. Resetting clickoutil starts a new
@@ -453,7 +459,7 @@ jump:
         End If
     End Sub
 
-    Private Sub MenuItem10_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub MenuItem10_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MenuItem10.Click
         If outil = 4 Then
             outil = 5
         End If

@@ -24,6 +24,7 @@ Partial Public Class Formdessin
         Me.TextBox1 = New System.Windows.Forms.TextBox
         Me.curseurs = New System.Windows.Forms.ImageList(Me.components)
         Me.fonctionscontextuelle = New System.Windows.Forms.ContextMenu
+        Me.MenuItem10 = New System.Windows.Forms.MenuItem
         Me.MenuItem9 = New System.Windows.Forms.MenuItem
         Me.MenuItem11 = New System.Windows.Forms.MenuItem
         Me.MenuItem2 = New System.Windows.Forms.MenuItem
@@ -84,50 +85,54 @@ Partial Public Class Formdessin
         '
         Me.curseurs.ImageStream = CType(resources.GetObject("curseurs.ImageStream"), System.Windows.Forms.ImageListStreamer)
         Me.curseurs.TransparentColor = System.Drawing.Color.Transparent
-        Me.curseurs.Images.SetKeyName(0, "")
         '
         'fonctionscontextuelle
         '
-        Me.fonctionscontextuelle.MenuItems.AddRange(New System.Windows.Forms.MenuItem() {Me.MenuItem9, Me.MenuItem11, Me.MenuItem2, Me.MenuItem1, Me.MenuItem5, Me.MenuItem12, Me.MenuItem13, Me.MenuItem14})
+        Me.fonctionscontextuelle.MenuItems.AddRange(New System.Windows.Forms.MenuItem() {Me.MenuItem10, Me.MenuItem9, Me.MenuItem11, Me.MenuItem2, Me.MenuItem1, Me.MenuItem5, Me.MenuItem12, Me.MenuItem13, Me.MenuItem14})
+        '
+        'MenuItem10
+        '
+        Me.MenuItem10.Index = 0
+        resources.ApplyResources(Me.MenuItem10, "MenuItem10")
         '
         'MenuItem9
         '
-        Me.MenuItem9.Index = 0
+        Me.MenuItem9.Index = 1
         resources.ApplyResources(Me.MenuItem9, "MenuItem9")
         '
         'MenuItem11
         '
-        Me.MenuItem11.Index = 1
+        Me.MenuItem11.Index = 2
         resources.ApplyResources(Me.MenuItem11, "MenuItem11")
         '
         'MenuItem2
         '
-        Me.MenuItem2.Index = 2
+        Me.MenuItem2.Index = 3
         resources.ApplyResources(Me.MenuItem2, "MenuItem2")
         '
         'MenuItem1
         '
-        Me.MenuItem1.Index = 3
+        Me.MenuItem1.Index = 4
         resources.ApplyResources(Me.MenuItem1, "MenuItem1")
         '
         'MenuItem5
         '
-        Me.MenuItem5.Index = 4
+        Me.MenuItem5.Index = 5
         resources.ApplyResources(Me.MenuItem5, "MenuItem5")
         '
         'MenuItem12
         '
-        Me.MenuItem12.Index = 5
+        Me.MenuItem12.Index = 6
         resources.ApplyResources(Me.MenuItem12, "MenuItem12")
         '
         'MenuItem13
         '
-        Me.MenuItem13.Index = 6
+        Me.MenuItem13.Index = 7
         resources.ApplyResources(Me.MenuItem13, "MenuItem13")
         '
         'MenuItem14
         '
-        Me.MenuItem14.Index = 7
+        Me.MenuItem14.Index = 8
         resources.ApplyResources(Me.MenuItem14, "MenuItem14")
         '
         'Label4
@@ -417,6 +422,7 @@ Partial Public Class Formdessin
                 Else
                     MenuItem9.Visible = False
                 End If
+                If outil = 4 Then MenuItem10.Visible = True Else MenuItem10.Visible = False
 
                 fonctionscontextuelle.Show(Dessin_image, emplacement)
             End If

@@ -116,6 +116,7 @@ Partial Public Class Formdessin
     Friend WithEvents VScrollBar1 As System.Windows.Forms.VScrollBar
     Friend WithEvents HScrollBar1 As System.Windows.Forms.HScrollBar
     Friend WithEvents MenuItem9 As System.Windows.Forms.MenuItem
+    Friend WithEvents MenuItem10 As System.Windows.Forms.MenuItem
     Friend WithEvents accrotempo As System.Windows.Forms.PictureBox
     Friend WithEvents MenuItem11 As System.Windows.Forms.MenuItem
     Friend WithEvents Timertraject As System.Windows.Forms.Timer
