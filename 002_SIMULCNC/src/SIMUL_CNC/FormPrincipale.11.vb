@@ -89,39 +89,39 @@ Partial Public Class FormPrincipale
         If (s >= 0) And (s <= 30) Then fd.appliqueavance(s)
         Select Case s
             Case Is < 0
-                Potent.Image = Image.FromFile(Application.StartupPath + "\poten\P1.jpg")
+                Potent.Image = Image.FromFile(Application.StartupPath + "/poten/P1.jpg")
             Case 0, 1
-                Potent.Image = Image.FromFile(Application.StartupPath + "\poten\P1.jpg")
+                Potent.Image = Image.FromFile(Application.StartupPath + "/poten/P1.jpg")
             Case 2, 3
-                Potent.Image = Image.FromFile(Application.StartupPath + "\poten\P2.jpg")
+                Potent.Image = Image.FromFile(Application.StartupPath + "/poten/P2.jpg")
             Case 4, 5
-                Potent.Image = Image.FromFile(Application.StartupPath + "\poten\P3.jpg")
+                Potent.Image = Image.FromFile(Application.StartupPath + "/poten/P3.jpg")
             Case 6, 7
-                Potent.Image = Image.FromFile(Application.StartupPath + "\poten\P4.jpg")
+                Potent.Image = Image.FromFile(Application.StartupPath + "/poten/P4.jpg")
             Case 8, 9
-                Potent.Image = Image.FromFile(Application.StartupPath + "\poten\P5.jpg")
+                Potent.Image = Image.FromFile(Application.StartupPath + "/poten/P5.jpg")
             Case 10, 11
-                Potent.Image = Image.FromFile(Application.StartupPath + "\poten\P6.jpg")
+                Potent.Image = Image.FromFile(Application.StartupPath + "/poten/P6.jpg")
             Case 12, 13
-                Potent.Image = Image.FromFile(Application.StartupPath + "\poten\P7.jpg")
+                Potent.Image = Image.FromFile(Application.StartupPath + "/poten/P7.jpg")
             Case 14, 15
-                Potent.Image = Image.FromFile(Application.StartupPath + "\poten\P8.jpg")
+                Potent.Image = Image.FromFile(Application.StartupPath + "/poten/P8.jpg")
             Case 16, 17
-                Potent.Image = Image.FromFile(Application.StartupPath + "\poten\P9.jpg")
+                Potent.Image = Image.FromFile(Application.StartupPath + "/poten/P9.jpg")
             Case 18, 19
-                Potent.Image = Image.FromFile(Application.StartupPath + "\poten\P10.jpg")
+                Potent.Image = Image.FromFile(Application.StartupPath + "/poten/P10.jpg")
             Case 20, 21
-                Potent.Image = Image.FromFile(Application.StartupPath + "\poten\P11.jpg")
+                Potent.Image = Image.FromFile(Application.StartupPath + "/poten/P11.jpg")
             Case 22, 23
-                Potent.Image = Image.FromFile(Application.StartupPath + "\poten\P12.jpg")
+                Potent.Image = Image.FromFile(Application.StartupPath + "/poten/P12.jpg")
             Case 24, 25
-                Potent.Image = Image.FromFile(Application.StartupPath + "\poten\P13.jpg")
+                Potent.Image = Image.FromFile(Application.StartupPath + "/poten/P13.jpg")
             Case 26, 27
-                Potent.Image = Image.FromFile(Application.StartupPath + "\poten\P14.jpg")
+                Potent.Image = Image.FromFile(Application.StartupPath + "/poten/P14.jpg")
             Case 28, 29
-                Potent.Image = Image.FromFile(Application.StartupPath + "\poten\P15.jpg")
+                Potent.Image = Image.FromFile(Application.StartupPath + "/poten/P15.jpg")
             Case Is >= 30
-                Potent.Image = Image.FromFile(Application.StartupPath + "\poten\P15.jpg")
+                Potent.Image = Image.FromFile(Application.StartupPath + "/poten/P15.jpg")
         End Select
         Potent.Refresh()
         ' Callers ignore the result.
@@ -308,18 +308,18 @@ Partial Public Class FormPrincipale
         ' The arrow points left while a wider step follows and right at the widest.
         If (maxedit = 1) Then
             PanelContains.Width = 400
-            RezisePanel.Image = Image.FromFile(Application.StartupPath + "\dataimg\flechegauche.jpg")
+            RezisePanel.Image = Image.FromFile(Application.StartupPath + "/dataimg/flechegauche.jpg")
             initialedit()
             maxedit = 2
         ElseIf (maxedit = 2) Then
             PanelContains.Width = 550
-            RezisePanel.Image = Image.FromFile(Application.StartupPath + "\dataimg\flechedroite.jpg")
+            RezisePanel.Image = Image.FromFile(Application.StartupPath + "/dataimg/flechedroite.jpg")
             initialedit()
             maxedit = 0
         ElseIf (maxedit = 0) Then
             PanelContains.Width = 320
             maxedit = 1
-            RezisePanel.Image = Image.FromFile(Application.StartupPath + "\dataimg\flechegauche.jpg")
+            RezisePanel.Image = Image.FromFile(Application.StartupPath + "/dataimg/flechegauche.jpg")
             initialedit()
         End If
         PanelRecentFile.Left = PanelContains.Width + 30
@@ -601,7 +601,7 @@ Partial Public Class FormPrincipale
     Friend Sub resizeContains()
         PanelContains.Height = Me.Height - ToolBase.Height - 60
         Me.Text = "SIMUL CNC 2019"
-        P_logo.Image = Image.FromFile(Application.StartupPath + "\dataimg\logo.jpg")
+        P_logo.Image = Image.FromFile(Application.StartupPath + "/dataimg/logo.jpg")
         P_logo.SizeMode = PictureBoxSizeMode.AutoSize
         P_logo.BackColor = Color.FromArgb(155, 160, 163)
         PanelContains.BackColor = Color.FromArgb(155, 160, 163)

@@ -309,7 +309,7 @@ Partial Public Class FormPrincipale
             Me.Potent.Visible = 0
             maxedit = 0
 
-            Me.RezisePanel.Image = Image.FromFile(Application.StartupPath & "\dataimg\flechegauche.jpg")
+            Me.RezisePanel.Image = Image.FromFile(Application.StartupPath & "/dataimg/flechegauche.jpg")
 
 
             ' In a window wider than 1200 px the classic panel widens to 400.
@@ -317,7 +317,7 @@ Partial Public Class FormPrincipale
                 Me.PanelContains.Width = 400
                 Me.PanelRecentFile.Left = 425
                 maxedit = 2
-                Me.RezisePanel.Image = Image.FromFile(Application.StartupPath & "\dataimg\flechegauche.jpg")
+                Me.RezisePanel.Image = Image.FromFile(Application.StartupPath & "/dataimg/flechegauche.jpg")
             End If
         End If
 

@@ -98,7 +98,7 @@ Public Class FormationEcran
         LabelComment.Text = cTexte
         PictureEcran.Image = Nothing
         Try
-            PictureEcran.Image = Image.FromFile(Application.StartupPath & "\formationdata\" & imagetuto(IDTuto))
+            PictureEcran.Image = Image.FromFile(Application.StartupPath & "/formationdata/" & imagetuto(IDTuto))
         Catch ex As Exception
             ' A missing or empty image name leaves the screen blank instead of stopping the
             ' lesson.

@@ -253,7 +253,7 @@ Partial Public Class Formdessin
             ' The hint sits higher outside demo mode.
             If MODE_DEMO = False Then Recta = New Point(0, Me.Height - 284)
             ' The image is read from disk on every paint. FromFile throws if the file is missing.
-            Dim ImageHelp As Image = System.Drawing.Image.FromFile(Application.StartupPath() & "\dataimg\HelpOne.png")
+            Dim ImageHelp As Image = System.Drawing.Image.FromFile(Application.StartupPath() & "/dataimg/HelpOne.png")
 
             Dim RectIma As New Rectangle
             RectIma.X = Recta.X

@@ -162,7 +162,7 @@ Partial Public Class Formdessin
             Timertraject.Interval = 40
         End If
 
-        ImgEdit = Image.FromFile(Application.StartupPath & "\dataimg\pencil.gif")
+        ImgEdit = Image.FromFile(Application.StartupPath & "/dataimg/pencil.gif")
 
         pause = 0
         appliqueavance(fr.potentio)

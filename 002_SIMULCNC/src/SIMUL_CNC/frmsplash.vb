@@ -16,7 +16,7 @@ Public Class Frmsplash
 		'initialise le documents user
 		WriteTxt.InitialisePathUser()
 
-		PictureLogo.Image = Image.FromFile(Application.StartupPath & "\dataimg\simulcncsplash.png")
+		PictureLogo.Image = Image.FromFile(Application.StartupPath & "/dataimg/simulcncsplash.png")
 		' The form takes the logo's size, so every label placed below is measured from the image
 		' edges.
 		Me.Width = PictureLogo.Width

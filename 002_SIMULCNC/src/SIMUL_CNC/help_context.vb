@@ -58,7 +58,7 @@ Module help_context
                         Try
                             ' A missing or unreadable image leaves that slot Nothing and loading
                             ' goes on.
-                            help_context_img(i) = Image.FromFile(Application.StartupPath & "\dataimg\" & tmp.InnerText)
+                            help_context_img(i) = Image.FromFile(Application.StartupPath & "/dataimg/" & tmp.InnerText)
                         Catch ex As Exception
                         End Try
                     End If
