@@ -1,0 +1,46 @@
+Imports SIMUL_CNC
+
+''' <summary>
+''' The three engines that FormPrincipale.traductionProgramme creates, on small programs, without a window.
+''' </summary>
+Public Class EngineTests
+    Shared Function Prog(ParamArray lines As String()) As String
+        Return String.Join(vbCrLf, lines) & vbCrLf
+    End Function
+
+    <Fact>
+    Public Sub MillingEngineDrawsEachMoveAndWalksThePath()
+        Dim e As New FAST_CNC_Milling.CEngineMilling(Prog("G90 G0 X0 Y0 Z5", "G1 Z-1 F100", "G1 X50", "G1 Y30", "G2 X80 Y0 R30", "M30"), 800, 600, 10)
+        Assert.Equal(5, e.Entitys.Count)
+        Dim cut As FAST_CNC_Milling.CEntityF = e.Entitys(2)
+        Assert.Equal(New Single() {0, 0, -1, 50, 0, -1}, New Single() {cut.X, cut.Y, cut.Z, cut.X1, cut.Y1, cut.Z1})
+        Dim arc As FAST_CNC_Milling.CEntityF = e.Entitys(4)
+        Assert.Equal(New Single() {3, 50, 0, 30}, New Single() {arc.TypeGeo, arc.X, arc.Y, arc.RAYON})
+        Assert.Equal("G2", arc.G2G3)
+        Dim last As PointF = e.Traject(e.TrajectInt - 1)
+        Assert.Equal(30.0, Math.Sqrt((last.X - 50) ^ 2 + last.Y ^ 2), 1)
+        Assert.InRange(last.X, 79.0!, 80.0!)
+    End Sub
+
+    <Fact>
+    Public Sub LatheEngineDrawsRadiusAgainstZ()
+        Dim e As New FAST_CNC_Lathe.CEngineLathe(Prog("G21 G40", "T0101", "G97 S1000 M3", "G0 X40 Z2", "G1 Z-20 F0.2", "X60", "G0 X100 Z50", "M30"), 800, 600, 10, False)
+        Dim s As String = ""
+        For i As Integer = 3 To e.Entitys.Count - 1
+            Dim x As FAST_CNC_Lathe.CEntityT = e.Entitys(i)
+            s &= x.X & "," & x.Y & ">" & x.X1 & "," & x.Y1 & " "
+        Next
+        Assert.Equal("10,50>2,20 2,20>-20,20 -20,20>-20,30 -20,30>50,50 ", s)
+    End Sub
+
+    <Fact>
+    Public Sub HeidenhainEngineReadsLinesAndCircleCentres()
+        Dim e As New HEIDENHAIN_CNC.CEngineMillingHeidenhain(Prog("0 BEGIN PGM T1 MM", "1 TOOL CALL 1 Z S2000", "2 L X+0 Y+0 Z+5 R0 FMAX", "3 L Z-1 F100", "4 L X+50", "5 L Y+30", "6 CC X+50 Y+0", "7 C X+80 Y+0 DR-", "8 END PGM T1 MM"), 800, 600, 10)
+        Assert.Equal(5, e.Entitys.Count)
+        Dim cut As HEIDENHAIN_CNC.CEntityF = e.Entitys(3)
+        Assert.Equal(New Single() {50, 0, -1, 50, 30, -1}, New Single() {cut.X, cut.Y, cut.Z, cut.X1, cut.Y1, cut.Z1})
+        Dim arc As HEIDENHAIN_CNC.CEntityF = e.Entitys(4)
+        Assert.Equal(New Single() {3, 50, 0, 30}, New Single() {arc.TypeGeo, arc.X, arc.Y, arc.RAYON})
+        Assert.Equal("G2", arc.G2G3)
+    End Sub
+End Class
