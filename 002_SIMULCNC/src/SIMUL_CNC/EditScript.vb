@@ -147,7 +147,7 @@ Public Class EditScript
 
     Public Sub Lister_script()
 
-        Dim monrepertoire As String = Application.StartupPath & "\Scripts\"
+        Dim monrepertoire As String = WriteTxt.UserFolder & "\Scripts\"
         ComboScript.Items.Clear()
 
         Try
@@ -159,7 +159,7 @@ Public Class EditScript
                 ' Mid is 1-based, so Len + 1 starts just after the folder path;
                 ' "C:\App\Scripts\a.xml" gives "a.xml", then "a".
                 Dim nomdecefichier As String = Mid(fichier, Len(monrepertoire) + 1)
-                nomdecefichier = Replace(nomdecefichier, "\", "")
+                nomdecefichier = Replace(Replace(nomdecefichier, "\", ""), "/", "")
 
                 ' The ".xml" test matches anywhere in the name, so "a.xml.bak" is listed as
                 ' "a.bak".
