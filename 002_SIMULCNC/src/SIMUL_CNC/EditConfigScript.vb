@@ -109,7 +109,7 @@ Public Class EditConfigScript
                 ' Mid is 1-based, so this keeps what follows the folder prefix. For example,
                 ' path_dst & "a.xml" gives "a.xml".
                 Dim name As String = Mid(file, Len(path_dst) + 1)
-                name = Replace(name, "\", "")
+                name = Replace(Replace(name, "\", ""), "/", "")
 
                 ' GetFileSystemEntries also returns folders, hence the File.Exists test. The
                 ' ".xml" test is case-sensitive and matches anywhere in the name.
@@ -324,7 +324,7 @@ Public Class EditConfigScript
             Dim files As String() = System.IO.Directory.GetFileSystemEntries(path_dst)
             For Each file As String In files
                 Dim name As String = Mid(file, Len(path_dst) + 1)
-                name = Replace(name, "\", "")
+                name = Replace(Replace(name, "\", ""), "/", "")
 
                 If System.IO.File.Exists(file) And (name.IndexOf(".xml") <> -1) Then
                     Dim namescript As String
@@ -547,7 +547,7 @@ Public Class EditConfigScript
             ' The new configuration starts from whatever the fields currently hold.
             SaveScript(input)
             Lister_script()
-            Me.ComboScript.SelectedText = input
+            Me.ComboScript.SelectedItem = input
         End If
     End Sub
 
