@@ -110,8 +110,7 @@ Module charge_parametre
         Try
             Dim xmldoc = New XmlDocument()
             xmldoc.XmlResolver = Nothing
-            ' Scripts come from the application folder, not the user folder.
-            xmldoc.Load(Application.StartupPath & "\Scripts\" & fileS & ".xml")
+            xmldoc.Load(WriteTxt.UserFolder & "\Scripts\" & fileS & ".xml")
             Dim xmlnodelst = xmldoc.DocumentElement.GetElementsByTagName("script_cnc")
             For Each xn As XmlNode In xmlnodelst
                 For Each nn As XmlNode In xn.ChildNodes
