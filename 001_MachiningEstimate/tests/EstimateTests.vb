@@ -8,7 +8,7 @@ Imports MachiningEstimate
 ''' Each job through the Main form, as the program joins it: Main_Load, LoadFile, the timers.
 ''' </summary>
 Public Class EstimateTests
-    Shared ReadOnly Work As String = Path.Combine(Path.GetTempPath(), "estimate-tests")
+    Shared ReadOnly Work As String = Path.Combine(Path.GetTempPath(), "estimate-tests-" & Process.GetCurrentProcess().Id)
     Shared ReadOnly UserDir As String = Path.Combine(Work, "VeltaVo", "SIMUL CNC")
 
     Const Milling As String = "%" & vbLf & "T1 M6" & vbLf & "G0 X0 Y0 Z5" & vbLf & "G1 Z-5 F100" & vbLf & "#1=100" & vbLf & "G1 X#1 F600" & vbLf &

@@ -9,7 +9,7 @@ Imports SIMUL_CNC
 ''' temporary folder; and the small means the tests use to act on forms as a user would.
 ''' </summary>
 Public Module AppHarness
-    Public ReadOnly Work As String = Path.Combine(Path.GetTempPath(), "simulcnc-tests")
+    Public ReadOnly Work As String = Path.Combine(Path.GetTempPath(), "simulcnc-tests-" & Process.GetCurrentProcess().Id)
     Private _main As FormPrincipale
 
     Public ReadOnly Property Main As FormPrincipale
