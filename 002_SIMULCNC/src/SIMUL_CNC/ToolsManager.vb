@@ -66,8 +66,9 @@ Public Class ToolsManager
             For Each filename As String In dirs
                 Dim nom As String = filename
                 nom = Mid(nom, Len(rep) + 1)
-                ' Removes the backslash left after the folder prefix, leaving the bare file name.
-                nom = Replace(nom, "\", "", 1)
+                ' Removes the separator left after the folder prefix ("\", or "/" under Mono), leaving
+                ' the bare file name.
+                nom = Mid(nom, 2)
                 If File.Exists(filename) = True And nom.IndexOf(".lto") <> -1 Then
                     Dim nomC As String = nom
                     nomC = nomC.Replace(".lto", "")
@@ -168,7 +169,7 @@ Public Class ToolsManager
 
 
                             Dim mini As New ToolMini
-                            mini.ImageMini.Image = Image.FromFile(UserFolderTool & "\images\" & rcl.IMAGE_TOOL)
+                            mini.ImageMini.Image = Image.FromFile((UserFolderTool & "\images\" & rcl.IMAGE_TOOL).Replace("\", "/"))
                             mini.LabelT.Text = "T" & cpt
                             Dim descri As String = ""
                             If rcl.NOM_TOOL <> "" Then descri &= rcl.NOM_TOOL & " " & retourach
