@@ -268,8 +268,10 @@ Public Class tourdata
 
         p.X = e.X
         p.Y = e.Y
-        choixoutil.Show(im1, p)
+        ' The row is set before the menu opens: under Mono the chosen item's Click runs before Show
+        ' returns.
         outilchange = 1
+        choixoutil.Show(im1, p)
     End Sub
 
     Private Sub im2_MouseDown(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles im2.MouseDown
@@ -277,24 +279,24 @@ Public Class tourdata
 
         p.X = e.X
         p.Y = e.Y
-        choixoutil.Show(im2, p)
         outilchange = 2
+        choixoutil.Show(im2, p)
     End Sub
 
     Private Sub im3_MouseDown(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles im3.MouseDown
         Dim p As Point
         p.X = e.X
         p.Y = e.Y
-        choixoutil.Show(im3, p)
         outilchange = 3
+        choixoutil.Show(im3, p)
     End Sub
 
     Private Sub im4_MouseDown(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles im4.MouseDown
         Dim p As Point
         p.X = e.X
         p.Y = e.Y
-        choixoutil.Show(im4, p)
         outilchange = 4
+        choixoutil.Show(im4, p)
     End Sub
 
     Private Sub im5_MouseDown(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles im5.MouseDown
@@ -302,8 +304,8 @@ Public Class tourdata
 
         p.X = e.X
         p.Y = e.Y
-        choixoutil.Show(im5, p)
         outilchange = 5
+        choixoutil.Show(im5, p)
 
     End Sub
 
@@ -312,8 +314,8 @@ Public Class tourdata
 
         p.X = e.X
         p.Y = e.Y
-        choixoutil.Show(im6, p)
         outilchange = 6
+        choixoutil.Show(im6, p)
     End Sub
 
     Private Sub im7_MouseDown(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles im7.MouseDown
@@ -321,8 +323,8 @@ Public Class tourdata
 
         p.X = e.X
         p.Y = e.Y
-        choixoutil.Show(im7, p)
         outilchange = 7
+        choixoutil.Show(im7, p)
 
 
     End Sub
@@ -428,8 +430,8 @@ Public Class tourdata
         Dim p As Point
         p.X = e.X
         p.Y = e.Y
-        choixoutil.Show(im12, p)
         outilchange = 12
+        choixoutil.Show(im12, p)
 
     End Sub
 
@@ -437,24 +439,24 @@ Public Class tourdata
         Dim p As Point
         p.X = e.X
         p.Y = e.Y
-        choixoutil.Show(im11, p)
         outilchange = 11
+        choixoutil.Show(im11, p)
     End Sub
 
     Private Sub im10_MouseDown1(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles im10.MouseDown
         Dim p As Point
         p.X = e.X
         p.Y = e.Y
-        choixoutil.Show(im10, p)
         outilchange = 10
+        choixoutil.Show(im10, p)
     End Sub
 
     Private Sub im9_MouseDown1(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles im9.MouseDown
         Dim p As Point
         p.X = e.X
         p.Y = e.Y
-        choixoutil.Show(im9, p)
         outilchange = 9
+        choixoutil.Show(im9, p)
 
     End Sub
 
@@ -462,8 +464,8 @@ Public Class tourdata
         Dim p As Point
         p.X = e.X
         p.Y = e.Y
-        choixoutil.Show(im8, p)
         outilchange = 8
+        choixoutil.Show(im8, p)
 
     End Sub
 
@@ -472,8 +474,8 @@ Public Class tourdata
 
         p.X = e.X
         p.Y = e.Y
-        choixoutil.Show(im13, p)
         outilchange = 13
+        choixoutil.Show(im13, p)
     End Sub
 
     Private Sub im14_MouseDown(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles im14.MouseDown
@@ -481,8 +483,8 @@ Public Class tourdata
         Dim p As Point
         p.X = e.X
         p.Y = e.Y
-        choixoutil.Show(im14, p)
         outilchange = 14
+        choixoutil.Show(im14, p)
     End Sub
 
     Private Sub im15_MouseDown(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles im15.MouseDown
@@ -491,8 +493,8 @@ Public Class tourdata
 
         p.X = e.X
         p.Y = e.Y
-        choixoutil.Show(im15, p)
         outilchange = 15
+        choixoutil.Show(im15, p)
 
     End Sub
 
@@ -501,8 +503,8 @@ Public Class tourdata
 
         p.X = e.X
         p.Y = e.Y
-        choixoutil.Show(im16, p)
         outilchange = 16
+        choixoutil.Show(im16, p)
 
     End Sub
 
@@ -511,8 +513,8 @@ Public Class tourdata
         Dim p As Point
         p.X = e.X
         p.Y = e.Y
-        choixoutil.Show(im17, p)
         outilchange = 17
+        choixoutil.Show(im17, p)
     End Sub
 
     Private Sub im18_MouseDown(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles im18.MouseDown
@@ -520,8 +522,8 @@ Public Class tourdata
 
         p.X = e.X
         p.Y = e.Y
-        choixoutil.Show(im18, p)
         outilchange = 18
+        choixoutil.Show(im18, p)
     End Sub
 
 
