@@ -8,7 +8,7 @@ Module TransfertEngineToOld
     ''' </summary>
     Sub TransfertLatheToSimul(ByVal fcl As FAST_CNC_Lathe.CEngineLathe, _
                               ByVal EntityTs As FAST_CNC_Lathe.CEntityTs, ByVal fd As Formdessin)
-        Dim c As Integer = 0, rayon As Single, Tourdon() As Short
+        Dim c As Integer = 0, rayon As Single, Tourdon(1) As Short
         Dim I As Integer
         For I = 0 To EntityTs.Count - 1
             Dim EntityT As FAST_CNC_Lathe.CEntityT
@@ -102,7 +102,7 @@ Module TransfertEngineToOld
     Sub TransfertMillingToSimul(ByVal fcl As FAST_CNC_Milling.CEngineMilling, _
                                 ByVal EntityFs As FAST_CNC_Milling.CEntityFs, ByVal fd As Formdessin)
 
-        Dim c As Integer = 0, diam As Single, Tourdon(-1) As Integer
+        Dim c As Integer = 0, diam As Single, Tourdon(1) As Integer
         Dim I As Integer
         For I = 0 To EntityFs.Count - 1
             Dim EntityF As FAST_CNC_Milling.CEntityF
@@ -209,7 +209,7 @@ Module TransfertEngineToOld
     Sub TransfertHEIDENHAINMillingToSimul(ByVal fcl As HEIDENHAIN_CNC.CEngineMillingHeidenhain, _
                                 ByVal EntityFs As HEIDENHAIN_CNC.CEntityFs, ByVal fd As Formdessin)
 
-        Dim c As Integer = 0, diam As Single, Tourdon(-1) As Integer
+        Dim c As Integer = 0, diam As Single, Tourdon(1) As Integer
         Dim I As Integer
         For I = 0 To EntityFs.Count - 1
             Dim EntityF As HEIDENHAIN_CNC.CEntityF
