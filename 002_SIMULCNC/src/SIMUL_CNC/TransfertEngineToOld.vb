@@ -4,7 +4,7 @@ Namespace SIMUL_CNC
 Module TransfertEngineToOld
     ''' <summary>
     ''' The first loop records entities (1 line, 3 arc, 10 saw). The second copies trajectory points
-    ''' 0 to TrajectInt inclusive, with tool sizes.
+    ''' 0 to TrajectInt - 1, with tool sizes.
     ''' </summary>
     Sub TransfertLatheToSimul(ByVal fcl As FAST_CNC_Lathe.CEngineLathe, _
                               ByVal EntityTs As FAST_CNC_Lathe.CEntityTs, ByVal fd As Formdessin)
@@ -60,7 +60,7 @@ Module TransfertEngineToOld
         Next
 
         Dim ToursonOutil(1) As Short
-        For I = 0 To fcl.TrajectInt
+        For I = 0 To fcl.TrajectInt - 1
             Dim n As Integer
             n = fcl.NumTool(I)
 
@@ -90,7 +90,7 @@ Module TransfertEngineToOld
             fd.diatour(I, 1) = Tourdon(1)
         Next
         ' Here this is the last index, not a count.
-        fd.evolutrajectstop = fcl.TrajectInt
+        fd.evolutrajectstop = fcl.TrajectInt - 1
 
     End Sub
 
@@ -150,7 +150,7 @@ Module TransfertEngineToOld
 
         Dim Old_nOutil As Integer = 0
         Dim cp As Integer = 0
-        For I = 0 To fcl.TrajectInt
+        For I = 0 To fcl.TrajectInt - 1
 
             If cp > 100 Then
                 FormG.runAnim()
@@ -252,7 +252,7 @@ Module TransfertEngineToOld
 
         Dim Old_nOutil As Integer = 0
         Dim cp As Integer = 0
-        For I = 0 To fcl.TrajectInt
+        For I = 0 To fcl.TrajectInt - 1
 
             If cp > 50 Then
                 fd.Dessin_image.Refresh()
@@ -292,7 +292,7 @@ Module TransfertEngineToOld
 
         Next
         ' The last index, as in the lathe transfer.
-        fd.evolutrajectstop = fcl.TrajectInt
+        fd.evolutrajectstop = fcl.TrajectInt - 1
     End Sub
 
 End Module
