@@ -15,6 +15,7 @@ Module TransfertEngineToOld
             EntityT = EntityTs.Item(I)
 
             Dim Tc2 As Integer = EntityT.T
+            Noteprogramme = EntityT.Ligne
             If EntityT.TypeGeo = 1 Then
                 ' Row 0 holds X,Y and row 1 holds X1,Y1 (column 1 X, column 2 Y).
                 XYCORDO(0, 1) = EntityT.X
@@ -109,6 +110,7 @@ Module TransfertEngineToOld
 
             EntityF = EntityFs.Item(I)
             Dim Tc2 As Integer = EntityF.T
+            Noteprogramme = EntityF.Ligne
             If EntityF.TypeGeo = 1 Then
                 XYCORDO(0, 1) = EntityF.X
                 XYCORDO(0, 2) = EntityF.Y
@@ -216,6 +218,7 @@ Module TransfertEngineToOld
 
             EntityF = EntityFs.Item(I)
             Dim Tc2 As Integer = EntityF.T
+            Noteprogramme = EntityF.Ligne
             If EntityF.TypeGeo = 1 Then
                 XYCORDO(0, 1) = EntityF.X
                 XYCORDO(0, 2) = EntityF.Y
