@@ -471,26 +471,26 @@ Partial Public Class FormPrincipale
             End If
             ' sens du parcours si absolu inversion nécessaire
             If progr.ABSOLUE = 91 Then
-                If lignep1.X = -0.001 Then
+                If lignep1.X = -0.001F Then
                     lignep1.X = 0
                 End If
-                If lignep1.Y = -0.001 Then
+                If lignep1.Y = -0.001F Then
                     lignep1.Y = 0
                 End If
-                If lignep1.Z = -0.001 Then
+                If lignep1.Z = -0.001F Then
                     lignep1.Z = 0
                 End If
                 lignep1.X = lignep2.X + lignep1.X
                 lignep1.Y = lignep2.Y + lignep1.Y
                 lignep1.Z = lignep2.Z + lignep1.Z
             Else
-                If lignep1.X = -0.001 Then
+                If lignep1.X = -0.001F Then
                     lignep1.X = lignep2.X
                 End If
-                If lignep1.Y = -0.001 Then
+                If lignep1.Y = -0.001F Then
                     lignep1.Y = lignep2.Y
                 End If
-                If lignep1.Z = -0.001 Then
+                If lignep1.Z = -0.001F Then
                     lignep1.Z = lignep2.Z
                 End If
             End If
