@@ -45,14 +45,15 @@ Public Class Fraisage_3D
     End Sub
 
     ''' <summary>
-    ''' One point per tick; TrajectEvol is -1 once the path is done. In step mode each tick waits
-    ''' for the next step.
+    ''' One point per tick; TrajectEvol is -1 once the path is done, and the demo program list
+    ''' opens as after a 2D run. In step mode each tick waits for the next step.
     ''' </summary>
     Private Sub TimerTraject_Tick(ByVal sender As Object, ByVal e As EventArgs) Handles TimerTraject.Tick
         EngineMilling.TrajectEvol += EngineMilling.Vitesse
         If EngineMilling.TrajectEvol >= EngineMilling.TrajectInt Then
             EngineMilling.TrajectEvol = -1
             TimerTraject.Enabled = False
+            FormG.obtienlicencepub()
         Else
             FormG.lignencours.Text = EngineMilling.SessionProg.LigneCNC(EngineMilling.TrajectNumLigne(EngineMilling.TrajectEvol))
             If FormG.STEPbySTEP Then TimerTraject.Enabled = False
