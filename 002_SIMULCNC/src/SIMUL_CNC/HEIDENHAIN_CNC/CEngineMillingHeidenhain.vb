@@ -1235,7 +1235,6 @@ Public Class CEngineMillingHeidenhain
 
         NewEnt.RAYON = Var_R
 
-        NewEnt.AngelDep = FunctionGeo.distancerayon(OldPoint.X, OldPoint.Y, NewEnt.X, NewEnt.Y, 0) * FunctionGeo.degrées
         Dim A1, A2 As Single
         ' Same sweep rule as in the radius overload below: a start of 30° and an end of 90° give
         ' A1 330 and A2 300.
@@ -1251,6 +1250,7 @@ Public Class CEngineMillingHeidenhain
             A2 = (360 - A1) + A2
             If A2 > 360 Then A2 = A2 - 360
         End If
+        NewEnt.AngelDep = A1
         NewEnt.AngelEcart = A2
 
         If Target Then
