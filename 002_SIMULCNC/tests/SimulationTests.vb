@@ -77,14 +77,17 @@ Public Class SimulationTests
         Return -1
     End Function
 
-    Shared Function HasArc(ByVal cx As Double, ByVal cy As Double, ByVal r As Double) As Boolean
+    ''' <summary>
+    ''' The index of the arc of centre (cx, cy) and radius r in the drawing's table, or -1.
+    ''' </summary>
+    Shared Function FindArc(ByVal cx As Double, ByVal cy As Double, ByVal r As Double) As Integer
         Dim t(,) As Double = Main.fd.tableaudessin
         Dim p As Integer = 0
         While t(1, p) <> 0
-            If t(1, p) = 3 AndAlso Near({t(3, p), t(4, p), t(5, p)}, {cx, cy, r}) Then Return True
+            If t(1, p) = 3 AndAlso Near({t(3, p), t(4, p), t(5, p)}, {cx, cy, r}) Then Return p
             p += 1
         End While
-        Return False
+        Return -1
     End Function
 
     Shared Function Near(ByVal a As Double(), ByVal b As Double()) As Boolean
@@ -142,7 +145,7 @@ Public Class SimulationTests
         Dim shown As List(Of String) = RunDemo("BtnGCodeClassic_A")
         Assert.Equal("AUTO - GCODE", Main.configbox.Text)
         Assert.True(FindLine(0, 0, 40, 0) >= 0 AndAlso FindLine(60, 20, 60, 40) >= 0 AndAlso FindLine(60, 40, 30, 60) >= 0 AndAlso FindLine(0, 40, 0, 0) >= 0)
-        Assert.True(HasArc(60, 0, 20))
+        Assert.True(FindArc(60, 0, 20) >= 0)
         Assert.Contains("G2 X60 Y20 R20", shown)
         Assert.True(Main.fd.evolutraject > Main.fd.evolutrajectstop AndAlso Main.fd.evolutrajectstop > 100)
         Assert.NotNull(OpenForm(Of ProgramList)())
@@ -153,7 +156,7 @@ Public Class SimulationTests
     Public Sub LatheEngineRouteDrawsRadiusAgainstZAndEndsOnTheLastLine()
         Dim shown As List(Of String) = RunDemo("fanuc10T_A")
         Assert.True(FindLine(0, 8, -2, 10) >= 0 AndAlso FindLine(-2, 10, -15, 10) >= 0 AndAlso FindLine(-15, 10, -30, 15) >= 0 AndAlso FindLine(-35, 20, -50, 20) >= 0)
-        Assert.True(HasArc(-35, 15, 5))
+        Assert.True(FindArc(-35, 15, 5) >= 0)
         Assert.Contains("G1 X30. Z-30.", shown)
         ' The engine's point count is no point of the path: the run ends on the program's last move.
         Assert.Equal("G0 X100. Z100.", Main.lignencours.Text.Trim)
@@ -166,7 +169,11 @@ Public Class SimulationTests
         Assert.Equal("HEIDENHAIN CODE", Main.configbox.Text)
         Dim cut As Integer = FindLine(-10, 10, 70, 10)
         Assert.True(cut >= 0 AndAlso FindLine(90, 30, 90, 90) >= 0 AndAlso FindLine(10, 90, 10, 10) >= 0)
-        Assert.True(HasArc(70, 30, 20) AndAlso HasArc(50, 90, 40))
+        Assert.True(FindArc(50, 90, 40) >= 0)
+        ' "9 C X+90 Y+30 DR+" turns counterclockwise from (70,10) to (90,30) round CC (70,30):
+        ' the quarter from 0 to 90 degrees as the drawing counts them (clockwise, Y up).
+        Dim c As Integer = FindArc(70, 30, 20)
+        Assert.Equal(New Double() {0, 90}, New Double() {Main.fd.tableaudessin(6, c) Mod 360, Main.fd.tableaudessin(7, c)})
         ' The line editor finds an entity's block through its note.
         Assert.Equal("7 L X+70 Y+10 RL F300", Main.fd.tableaunoteprogramme(cut).Trim)
         Assert.Contains("10 L X+90 Y+90", shown)
