@@ -9,9 +9,12 @@ Public Class SimulationTests
     Const Nl As String = vbCrLf
 
     ''' <summary>
-    ''' Clicks a round button drawn in PictureInterface (btnStart, btnStop, btnStep).
+    ''' Clicks a round button of PictureInterface (btnStart, btnStop, btnStep) where its paint
+    ''' placed it.
     ''' </summary>
-    Shared Sub Press(ByVal r As Rectangle)
+    Shared Sub Press(ByVal button As Func(Of Rectangle))
+        Main.PictureInterface.Refresh()
+        Dim r As Rectangle = button()
         Dim e As New MouseEventArgs(MouseButtons.Left, 1, r.X + r.Width \ 2, r.Y + r.Height \ 2, 0)
         Raise(Main.PictureInterface, "OnMouseDown", e)
         Raise(Main.PictureInterface, "OnMouseUp", e)
@@ -50,7 +53,7 @@ Public Class SimulationTests
     Shared Function RunDemo(ByVal button As String) As List(Of String)
         PickDemo(button)
         CloseLists()
-        Answering(Sub() Press(Main.btnStart))
+        Answering(Sub() Press(Function() Main.btnStart))
         Dim fd As Formdessin = Main.fd
         Dim shown As New List(Of String)
         fd.MenuItem13.PerformClick()
@@ -197,7 +200,7 @@ Public Class SimulationTests
         Dim f As FormPrincipale = Main
         PickDemo("BtnMilling3D")
         CloseLists()
-        Answering(Sub() Press(f.btnStart))
+        Answering(Sub() Press(Function() f.btnStart))
         Dim f3d As Fraisage_3D = f.fd_3d
         Assert.Same(f3d, OpenForm(Of Fraisage_3D)())
         Dim ramp As FAST_CNC_Milling.CEntityF = Enumerable.Range(0, f3d.EngineMilling.Entitys.Count).Select(Function(i) CType(f3d.EngineMilling.Entitys.Item(i), FAST_CNC_Milling.CEntityF)).First(Function(e) e.TypeGeo = 1 AndAlso e.X = 40 AndAlso e.Y = 0)
@@ -243,9 +246,9 @@ Public Class SimulationTests
     Public Sub StopHoldsTheAnimationAndStepPlaysOneLine()
         Dim f As FormPrincipale = Main
         PickDemo("BtnGCodeClassic_A")
-        Answering(Sub() Press(f.btnStart))
+        Answering(Sub() Press(Function() f.btnStart))
         Pump(300)
-        Press(f.btnStop)
+        Press(Function() f.btnStop)
         Dim fd As Formdessin = f.fd
         Dim held As Integer = fd.evolutraject
         Pump(300)
@@ -254,7 +257,7 @@ Public Class SimulationTests
         ' In demo mode the step button is not drawn, but its place still takes the click.
         Dim lines As New List(Of String) From {f.lignencours.Text}
         For i As Integer = 1 To 2
-            Press(f.btnStep)
+            Press(Function() f.btnStep)
             WaitWhile(Function() fd.Timertraject.Enabled)
             lines.Add(f.lignencours.Text)
         Next
@@ -269,7 +272,7 @@ Public Class SimulationTests
     Public Sub FeedDialSetsTheAnimationSpeed()
         Dim f As FormPrincipale = Main
         PickDemo("fanuc21M_B")
-        Answering(Sub() Press(f.btnStart))
+        Answering(Sub() Press(Function() f.btnStart))
         Dim fd As Formdessin = f.fd
         Dim run As Func(Of Integer) = Function()
                                           Dim from As Integer = fd.evolutraject
@@ -315,7 +318,7 @@ Public Class SimulationTests
     Public Sub DrawingMenuReplaysSpeedsUpStopsAndFollowsThePath()
         Dim f As FormPrincipale = Main
         PickDemo("BtnGCodeClassic_A")
-        Answering(Sub() Press(f.btnStart))
+        Answering(Sub() Press(Function() f.btnStart))
         Dim fd As Formdessin = f.fd
         Pump(200)
         fd.MenuItem14.PerformClick()
