@@ -4,17 +4,18 @@ Namespace SIMUL_CNC
 Module TransfertEngineToOld
     ''' <summary>
     ''' The first loop records entities (1 line, 3 arc, 10 saw). The second copies trajectory points
-    ''' 0 to TrajectInt inclusive, with tool sizes.
+    ''' 0 to TrajectInt - 1, with tool sizes.
     ''' </summary>
     Sub TransfertLatheToSimul(ByVal fcl As FAST_CNC_Lathe.CEngineLathe, _
                               ByVal EntityTs As FAST_CNC_Lathe.CEntityTs, ByVal fd As Formdessin)
-        Dim c As Integer = 0, rayon As Single, Tourdon() As Short
+        Dim c As Integer = 0, rayon As Single, Tourdon(1) As Short
         Dim I As Integer
         For I = 0 To EntityTs.Count - 1
             Dim EntityT As FAST_CNC_Lathe.CEntityT
             EntityT = EntityTs.Item(I)
 
             Dim Tc2 As Integer = EntityT.T
+            Noteprogramme = EntityT.Ligne
             If EntityT.TypeGeo = 1 Then
                 ' Row 0 holds X,Y and row 1 holds X1,Y1 (column 1 X, column 2 Y).
                 XYCORDO(0, 1) = EntityT.X
@@ -60,7 +61,7 @@ Module TransfertEngineToOld
         Next
 
         Dim ToursonOutil(1) As Short
-        For I = 0 To fcl.TrajectInt
+        For I = 0 To fcl.TrajectInt - 1
             Dim n As Integer
             n = fcl.NumTool(I)
 
@@ -90,7 +91,7 @@ Module TransfertEngineToOld
             fd.diatour(I, 1) = Tourdon(1)
         Next
         ' Here this is the last index, not a count.
-        fd.evolutrajectstop = fcl.TrajectInt
+        fd.evolutrajectstop = fcl.TrajectInt - 1
 
     End Sub
 
@@ -102,13 +103,14 @@ Module TransfertEngineToOld
     Sub TransfertMillingToSimul(ByVal fcl As FAST_CNC_Milling.CEngineMilling, _
                                 ByVal EntityFs As FAST_CNC_Milling.CEntityFs, ByVal fd As Formdessin)
 
-        Dim c As Integer = 0, diam As Single, Tourdon(-1) As Integer
+        Dim c As Integer = 0, diam As Single, Tourdon(1) As Integer
         Dim I As Integer
         For I = 0 To EntityFs.Count - 1
             Dim EntityF As FAST_CNC_Milling.CEntityF
 
             EntityF = EntityFs.Item(I)
             Dim Tc2 As Integer = EntityF.T
+            Noteprogramme = EntityF.Ligne
             If EntityF.TypeGeo = 1 Then
                 XYCORDO(0, 1) = EntityF.X
                 XYCORDO(0, 2) = EntityF.Y
@@ -150,7 +152,7 @@ Module TransfertEngineToOld
 
         Dim Old_nOutil As Integer = 0
         Dim cp As Integer = 0
-        For I = 0 To fcl.TrajectInt
+        For I = 0 To fcl.TrajectInt - 1
 
             If cp > 100 Then
                 FormG.runAnim()
@@ -209,13 +211,14 @@ Module TransfertEngineToOld
     Sub TransfertHEIDENHAINMillingToSimul(ByVal fcl As HEIDENHAIN_CNC.CEngineMillingHeidenhain, _
                                 ByVal EntityFs As HEIDENHAIN_CNC.CEntityFs, ByVal fd As Formdessin)
 
-        Dim c As Integer = 0, diam As Single, Tourdon(-1) As Integer
+        Dim c As Integer = 0, diam As Single, Tourdon(1) As Integer
         Dim I As Integer
         For I = 0 To EntityFs.Count - 1
             Dim EntityF As HEIDENHAIN_CNC.CEntityF
 
             EntityF = EntityFs.Item(I)
             Dim Tc2 As Integer = EntityF.T
+            Noteprogramme = EntityF.Ligne
             If EntityF.TypeGeo = 1 Then
                 XYCORDO(0, 1) = EntityF.X
                 XYCORDO(0, 2) = EntityF.Y
@@ -252,7 +255,7 @@ Module TransfertEngineToOld
 
         Dim Old_nOutil As Integer = 0
         Dim cp As Integer = 0
-        For I = 0 To fcl.TrajectInt
+        For I = 0 To fcl.TrajectInt - 1
 
             If cp > 50 Then
                 fd.Dessin_image.Refresh()
@@ -292,7 +295,7 @@ Module TransfertEngineToOld
 
         Next
         ' The last index, as in the lathe transfer.
-        fd.evolutrajectstop = fcl.TrajectInt
+        fd.evolutrajectstop = fcl.TrajectInt - 1
     End Sub
 
 End Module
