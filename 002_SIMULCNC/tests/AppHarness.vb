@@ -11,6 +11,10 @@ Imports SIMUL_CNC
 Public Module AppHarness
     Public ReadOnly Work As String = Path.Combine(Path.GetTempPath(), "simulcnc-tests-" & Process.GetCurrentProcess().Id)
     Private _main As FormPrincipale
+    ''' <summary>
+    ''' What the splash and the main window showed once the start was over.
+    ''' </summary>
+    Public SplashTitle, StartProgram As String, StartConfigurations As String()
 
     Public ReadOnly Property Main As FormPrincipale
         Get
@@ -21,6 +25,9 @@ Public Module AppHarness
                 _main = New FormPrincipale
                 _main.Show()
                 Pump(300)
+                SplashTitle = OpenForm(Of Frmsplash)().LabelTitle.Text
+                StartProgram = _main.progaffich.Text
+                StartConfigurations = _main.configbox.Items.Cast(Of Object)().Select(Function(o) o.ToString()).ToArray()
             End If
             Return _main
         End Get

@@ -175,7 +175,9 @@ Public Class ToolDialogTests
     <Fact>
     Public Sub StockPointsGiveTheLinesToPasteAndTheStockIsDrawnAtTheNextRun()
         Dim f As FormPrincipale = Main
-        f.typecnc2.SelectedIndex = 0
+        Dim list As New ProgramList(f)
+        list.Show()
+        list.fanuc21M_B.PerformClick()
         Raise(f.BtnBrut, "OnClick")
         Dim db As DefineBrut = OpenForm(Of DefineBrut)()
         db.BrutPoint1.Text = " x-10 y-10 z-10"

@@ -30,12 +30,10 @@ Module TransfertEngineToOld
                 Else
                     fd.enregistre_type(1, EntityT.VColor, 0, Tc2)
                 End If
-                Noteprogramme = EntityT.Ligne
             End If
             If EntityT.TypeGeo = 10 Then
 
                 fd.DrawSaw(EntityT.X, EntityT.Y, EntityT.X1, EntityT.Y1, EntityT.RAYON)
-                Noteprogramme = EntityT.Ligne
 
             End If
             If EntityT.TypeGeo = 3 Then
@@ -52,7 +50,6 @@ Module TransfertEngineToOld
                 fd.enregistre_type(3, EntityT.VColor, 0, Tc2)
 
 
-                Noteprogramme = EntityT.Ligne
             End If
 
             ' c is reset once it passes 10, so runAnim runs about every ten entities.
@@ -123,7 +120,6 @@ Module TransfertEngineToOld
                 Else
                     fd.enregistre_type(1, Color.Black, 0, Tc2)
                 End If
-                Noteprogramme = EntityF.Ligne
             End If
             If EntityF.TypeGeo = 3 Then
                 XYCORDO(0, 1) = EntityF.X
@@ -134,7 +130,6 @@ Module TransfertEngineToOld
                 XYCORDO(2, 1) = EntityF.AngelEcart
 
                 fd.enregistre_type(3, Color.Black, 0, Tc2)
-                Noteprogramme = EntityF.Ligne
             End If
 
 
@@ -231,7 +226,6 @@ Module TransfertEngineToOld
                 Else
                     fd.enregistre_type(1, Color.Black, 0, Tc2)
                 End If
-                Noteprogramme = EntityF.Ligne
             End If
             If EntityF.TypeGeo = 3 Then
                 XYCORDO(0, 1) = EntityF.X
@@ -242,7 +236,6 @@ Module TransfertEngineToOld
                 XYCORDO(2, 1) = EntityF.AngelEcart
 
                 fd.enregistre_type(3, Color.Black, 0, Tc2)
-                Noteprogramme = EntityF.Ligne
             End If
 
 
