@@ -398,7 +398,7 @@ Partial Public Class FormPrincipale
         End If
         Dim iprocess As New System.Diagnostics.Process
         iprocess.StartInfo.FileName = xpath
-        iprocess.StartInfo.Arguments = UserFolder & "\prog_temp_simul.txt"
+        iprocess.StartInfo.Arguments = Chr(34) & UserFolder & "\prog_temp_simul.txt" & Chr(34)
         iprocess.Start()
     End Sub
 
