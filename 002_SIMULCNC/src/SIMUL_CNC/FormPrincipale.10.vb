@@ -573,9 +573,9 @@ Partial Class FormPrincipale
         Dim rt As String
         rt = vbCrLf
         If configbox.Text.ToLower.IndexOf("fanuc") <> -1 Then
-            interf = "G81 Z" & proffinit & " R" & remontet & " F100" & rt
+            interf = "G83 Z" & proffinit & " R" & remontet & " Q" & valpasse & " F100" & rt
         Else
-            interf = "G81 Z" & proffinit & " ER" & remontet & " F100" & rt
+            interf = "G83 Z" & proffinit & " ER" & remontet & " P" & valpasse & " F100" & rt
 
         End If
         TextResult.Text = interf
