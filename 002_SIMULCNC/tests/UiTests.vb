@@ -176,6 +176,22 @@ Public Class UiTests
     End Sub
 
     <Fact>
+    Public Sub DrawingMenuReplaysSpeedsUpAndStopsThePath()
+        Dim fd As Formdessin = DrawMillingDemo()
+        Dim interval As Integer = fd.Timertraject.Interval
+        RightClick(fd, At(fd, 20, 80))
+        fd.MenuItem12.PerformClick()
+        Assert.True(fd.Timertraject.Enabled)
+        fd.MenuItem13.PerformClick()
+        Assert.Equal(10, fd.Timertraject.Interval)
+        Pump(300)
+        fd.MenuItem14.PerformClick()
+        Assert.False(fd.Timertraject.Enabled)
+        Assert.InRange(fd.evolutraject, 1, fd.evolutrajectstop)
+        fd.Timertraject.Interval = interval
+    End Sub
+
+    <Fact>
     Public Sub InfoTabShowsTheProgramFiguresAndTheEstimateButtonRunsMachiningEstimateOnIt()
         Dim f As FormPrincipale = Main
         Call New ProgramList(f).loadDemo("FanucExtraExample")
@@ -257,6 +273,7 @@ Public Class UiTests
         Assert.Equal("N0005 G0 X0" & vbLf & "N0015 G1 X10", f.progaffich.Text)
         Raise(f.editmenu, "OnClick")
         Assert.False(f.editfeuil.Visible)
+        Call New ProgramList(f).loadDemo("FanucExtraExample")
     End Sub
 
     <Fact>
@@ -296,6 +313,7 @@ Public Class UiTests
         Assert.Contains(vbLf & "G1 X85. Y0." & vbLf, f.progaffich.Text)
         f.MenuEditInPlace.PerformClick()
         Assert.False(f.MenuEditInPlace.Checked)
+        Call New ProgramList(f).loadDemo("FanucExtraExample")
     End Sub
 
     <Fact>
@@ -336,6 +354,7 @@ Public Class UiTests
         f.progaffich.Text = ""
         f.CopierToutToolStripMenuItem.PerformClick()
         Assert.False(Clipboard.ContainsText())
+        Call New ProgramList(f).loadDemo("FanucExtraExample")
     End Sub
 
     ''' <summary>
