@@ -334,9 +334,10 @@ Public Class UiTests
         Assert.Equal(text.Remove(text.IndexOf("T1 M6"), 5), f.progaffich.Text)
         f.CollerToolStripMenuItem.PerformClick()
         Assert.Equal(text, f.progaffich.Text)
-        Dim shown As List(Of String) = Answering(Sub() f.ImprimerLeProgrammeToolStripMenuItem.PerformClick())
+        Dim windows As New List(Of Type)
+        Answering(Sub() f.ImprimerLeProgrammeToolStripMenuItem.PerformClick(), Sub(w) windows.Add(w.GetType()))
+        Assert.Contains(GetType(PrintPreviewDialog), windows)
         Assert.Same(f.PrintProg, f.PrintPreviewProg.Document)
-        Assert.NotEmpty(shown)
         f.ContextProg.Close()
     End Sub
 
@@ -376,9 +377,8 @@ Public Class UiTests
         ' New, Open and Save open the list of demo programs instead.
         For Each item As Object In New Object() {f.Nouveau, f.Ouvrir, f.Enregistrer, f.Enregistrersous, f.BtnOuvrir, f.BtnSauve}
             Assert.Empty(Messages(Sub() item.PerformClick()))
-            Dim list As ProgramList = OpenForm(Of ProgramList)()
-            Assert.NotNull(list)
-            list.Close()
+            Assert.Equal(before + 1, Application.OpenForms.Count)
+            OpenForm(Of ProgramList)().Close()
         Next
         For Each item As Object In New Object() {f.RecentFile, f.ExportDXF, f.ExportToHtml, f.ExportToPractice}
             Assert.Equal(New String() {f.StrNotInDemo}, Messages(Sub() item.PerformClick()))
