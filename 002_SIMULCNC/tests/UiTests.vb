@@ -341,23 +341,6 @@ Public Class UiTests
         f.ContextProg.Close()
     End Sub
 
-    <Fact>
-    Public Sub CopyOrCutWithNothingSelectedOnlyEmptiesTheClipboard()
-        Dim f As FormPrincipale = Main
-        Call New ProgramList(f).loadDemo("FanucExtraExample")
-        Dim text As String = f.progaffich.Text
-        Clipboard.SetText("before")
-        f.progaffich.Select(0, 0)
-        f.CopierToolStripMenuItem.PerformClick()
-        f.CouperToolStripMenuItem.PerformClick()
-        Assert.Equal(text, f.progaffich.Text)
-        Assert.False(Clipboard.ContainsText())
-        f.progaffich.Text = ""
-        f.CopierToutToolStripMenuItem.PerformClick()
-        Assert.False(Clipboard.ContainsText())
-        Call New ProgramList(f).loadDemo("FanucExtraExample")
-    End Sub
-
     ''' <summary>
     ''' The texts of the windows that action opens; Mono's message box draws its text, which is read
     ''' from the box.

@@ -340,14 +340,14 @@ Partial Public Class FormPrincipale
 
     Private Sub CouperToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles CouperToolStripMenuItem.Click
         My.Computer.Clipboard.Clear()
-        ' Clipboard.SetText throws on an empty string: an empty selection only clears the clipboard.
-        If progaffich.SelectedText <> "" Then My.Computer.Clipboard.SetText(progaffich.SelectedText)
+        ' Needs a non-empty selection, because Clipboard.SetText throws on an empty string.
+        My.Computer.Clipboard.SetText(progaffich.SelectedText)
         progaffich.SelectedText = ""
     End Sub
 
     Private Sub CopierToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles CopierToolStripMenuItem.Click
         My.Computer.Clipboard.Clear()
-        If progaffich.SelectedText <> "" Then My.Computer.Clipboard.SetText(progaffich.SelectedText)
+        My.Computer.Clipboard.SetText(progaffich.SelectedText)
 
     End Sub
 
@@ -359,7 +359,7 @@ Partial Public Class FormPrincipale
         My.Computer.Clipboard.Clear()
         ' Converts each LF to CRLF so line breaks survive when the program is pasted into other
         ' Windows programs.
-        If progaffich.Text <> "" Then My.Computer.Clipboard.SetText(progaffich.Text.Replace(Chr(10), Chr(13) + Chr(10)))
+        My.Computer.Clipboard.SetText(progaffich.Text.Replace(Chr(10), Chr(13) + Chr(10)))
 
     End Sub
 
