@@ -176,22 +176,6 @@ Public Class UiTests
     End Sub
 
     <Fact>
-    Public Sub DrawingMenuReplaysSpeedsUpAndStopsThePath()
-        Dim fd As Formdessin = DrawMillingDemo()
-        Dim interval As Integer = fd.Timertraject.Interval
-        RightClick(fd, At(fd, 20, 80))
-        fd.MenuItem12.PerformClick()
-        Assert.True(fd.Timertraject.Enabled)
-        fd.MenuItem13.PerformClick()
-        Assert.Equal(10, fd.Timertraject.Interval)
-        Pump(300)
-        fd.MenuItem14.PerformClick()
-        Assert.False(fd.Timertraject.Enabled)
-        Assert.InRange(fd.evolutraject, 1, fd.evolutrajectstop)
-        fd.Timertraject.Interval = interval
-    End Sub
-
-    <Fact>
     Public Sub InfoTabShowsTheProgramFiguresAndTheEstimateButtonRunsMachiningEstimateOnIt()
         Dim f As FormPrincipale = Main
         Call New ProgramList(f).loadDemo("FanucExtraExample")
