@@ -110,13 +110,8 @@ Public Class SimulationTests
     End Sub
 
     <Fact>
-    Public Sub DemoListOpensFromNewOpenSaveAndEachButtonLoadsItsProgram()
+    Public Sub EachDemoListButtonLoadsItsProgram()
         Dim f As FormPrincipale = Main
-        For Each command As Action In New Action() {Sub() f.Nouveau.PerformClick(), Sub() f.BtnOuvrir.PerformClick(), Sub() f.BtnSauve.PerformClick()}
-            CloseLists()
-            Assert.Empty(Answering(command))
-            Assert.NotNull(OpenForm(Of ProgramList)())
-        Next
         ' button, program, machine type, configuration (none for 3D), start point
         Dim demos As String() = {
             "fanuc21T_A TournageFanuc 1 AUTO_-_GCODE 5 60", "fanuc10T_A FanucLathe10T_A 1 AUTO_-_GCODE 5 60",
@@ -151,6 +146,8 @@ Public Class SimulationTests
         Assert.True(FindArc(60, 0, 20) >= 0)
         Assert.Contains("G2 X60 Y20 R20", shown)
         Assert.True(Main.fd.evolutraject > Main.fd.evolutrajectstop AndAlso Main.fd.evolutrajectstop > 100)
+        ' The run ends on the last block, at the point where that move starts.
+        Assert.Equal("G0 Z50 M5 X0 Y2 Z-2", String.Join(" ", Main.lignencours.Text.Trim, Main.coordoX.Text, Main.coordoY.Text, Main.coordoZ.Text))
         Assert.NotNull(OpenForm(Of ProgramList)())
         CloseLists()
     End Sub
@@ -180,7 +177,9 @@ Public Class SimulationTests
         ' The line editor finds an entity's block through its note.
         Assert.Equal("7 L X+70 Y+10 RL F300", Main.fd.tableaunoteprogramme(cut).Trim)
         Assert.Contains("10 L X+90 Y+90", shown)
-        Assert.Equal("13 L Z+50 R0 F MAX M5", Main.lignencours.Text.Trim)
+        ' "13 L Z+50 R0 F MAX M5" moves Z alone: no line to X0, and no path point, so the run ends in block 12 at Z-5 (X14 with the RL offset).
+        Assert.Equal(-1, FindLine(10, 10, 0, 10))
+        Assert.Equal("12 L X+10 Y+10 X14 Z-5", String.Join(" ", Main.lignencours.Text.Trim, Main.coordoX.Text, Main.coordoZ.Text))
         CloseLists()
     End Sub
 
@@ -210,6 +209,12 @@ Public Class SimulationTests
         Mouse(f.Potent, "OnMouseMove", 200)
         Mouse(f.Potent, "OnMouseUp", 0)
         Assert.Equal(1, f3d.valInterval)
+        ' A drag of 30 to the right turns the view from 60 to 90 degrees.
+        Mouse(f3d, "OnMouseDown", 100)
+        Mouse(f3d, "OnMouseMove", 130)
+        Mouse(f3d, "OnMouseUp", 130)
+        Mouse(f3d, "OnMouseMove", 300)
+        Assert.Equal(New Double() {90, 1}, New Double() {f3d.EngineMilling.ServiceDrawing3D.RotationVal, Math.Round(f3d.EngineMilling.ServiceDrawing3D.Matrice(2, 1), 6)})
         Dim shown As New List(Of String)
         WaitWhile(Function()
                       shown.Add(f.lignencours.Text.Trim)

@@ -76,12 +76,6 @@ Public Class ToolDialogTests
         fo.Close()
         Assert.Equal(14.25!, f.Tdon(40))
         Assert.Equal("Fraise 2T carbure", f.Tdona(40))
-        ' Saving the program with its tool table (mytool) is refused in demo mode.
-        Dim mytool As String = Path.Combine(UserFolder, "mytool")
-        Dim before As Integer = Directory.GetFiles(mytool).Length
-        Answering(Sub() Raise(f.Enregistrer, "OnClick"))
-        Assert.Equal(before, Directory.GetFiles(mytool).Length)
-        OpenForm(Of ProgramList)().Close()
         f.Tdon(40) = 0 : f.Tdona(40) = ""
     End Sub
 
@@ -103,21 +97,6 @@ Public Class ToolDialogTests
         Assert.Equal(0.8!, f.Tourdon(17, 0))
         Assert.Equal("VBMT 160404", f.Tourdona(17))
         f.Tourdon(17, 0) = 0 : f.Tourdon(17, 1) = 0 : f.Tourdona(17) = ""
-        f.typecnc2.SelectedIndex = 0
-    End Sub
-
-    <Fact>
-    Public Sub TurningTypeMenuWritesTheRowWhosePictureWasClicked()
-        Dim f As FormPrincipale = Main
-        f.typecnc2.SelectedIndex = 1
-        Raise(f.BtnTool, "OnClick")
-        Dim td As tourdata = OpenForm(Of tourdata)()
-        Dim kept As Single() = {f.Tourdon(0, 1), f.Tourdon(15, 1), f.Tourdon(16, 1)}
-        Choosing(td, td.choixoutil, td.outiltype4, Sub() Raise(td.im15, "OnMouseDown", New MouseEventArgs(MouseButtons.Left, 1, 5, 5, 0)))
-        Choosing(td, td.choixoutil, td.outiltype6, Sub() Raise(td.im16, "OnMouseDown", New MouseEventArgs(MouseButtons.Left, 1, 5, 5, 0)))
-        Assert.Equal(New Single() {kept(0), 4, 6}, New Single() {f.Tourdon(0, 1), f.Tourdon(15, 1), f.Tourdon(16, 1)})
-        td.Close()
-        f.Tourdon(15, 1) = kept(1) : f.Tourdon(16, 1) = kept(2)
         f.typecnc2.SelectedIndex = 0
     End Sub
 

@@ -182,7 +182,7 @@ Public Class UiTests
         Raise(f.infomenu, "OnClick")
         Dim grid As DataGridView = f.infofeuil.Controls.OfType(Of info_program)().Single().InformationsGrid
         Dim rows As String() = grid.Rows.Cast(Of DataGridViewRow)().Where(Function(r) Not r.IsNewRow).Select(Function(r) CStr(r.Cells(0).Value & "=" & r.Cells(1).Value)).ToArray()
-        Assert.Equal(New String() {"Type CNC=Mill/Center", "Langage CNC=FANUC", "File size=0 ko", "Number of line=25", "Length G0=246.22"}, rows.Take(5))
+        Assert.Equal(New String() {"Type CNC=Mill/Center", "Langage CNC=FANUC", "File size=0 ko", "Number of line=25", "Length G0=124.86"}, rows.Take(5))
         Assert.Matches("^Time G0=0H 00M \d\dS$", rows(5))
         Assert.Equal("Nb Chg Tool=1", rows(6))
         Raise(f.infomenu, "OnClick")

@@ -62,12 +62,12 @@ Public Class Clignes
                         ctl.TrouveAxeZ(Point.Z)
                         ctl.TrouveF(lastF)
                         ctl.TrouveS(lastS)
-                        ctl.CalculLongueur()
                         ' Point still holds the previous line's end point here, so P1 is where
                         ' this move starts.
                         ctl.P1.X = Point.X
                         ctl.P1.Y = Point.Y
                         ctl.P1.Z = Point.Z
+                        ctl.CalculLongueur()
                         ctl.ligne = strLine
                         If ctl.FCT = 81 Or ctl.FCT = 83 Then
 

@@ -392,7 +392,7 @@ Partial Public Class FormPrincipale
         End If
         ' If the estimator executable is missing, the method exits without a message. The temp
         ' file has already been written by then.
-        Dim xpath As String = Application.StartupPath & "\MachiningEstimate.exe"
+        Dim xpath As String = Application.StartupPath & "/MachiningEstimate.exe"
         If Not System.IO.File.Exists(xpath) Then
             Exit Sub
         End If

@@ -68,6 +68,32 @@ Public Class Fraisage_3D
         EngineMilling.ServiceDrawing3D.Tool_Paint3D(e.Graphics, EngineMilling.origine)
     End Sub
 
+    ''' <summary>
+    ''' A drag turns the view: RotationVal is the rotation at mouse down plus the drag's X.
+    ''' </summary>
+    Protected Overrides Sub OnMouseDown(ByVal e As MouseEventArgs)
+        MyBase.OnMouseDown(e)
+        If EngineMilling Is Nothing Then Exit Sub
+        EngineMilling.ServiceDrawing3D.IsMouve = True
+        EngineMilling.ServiceDrawing3D.MemPoint = e.Location
+        EngineMilling.ServiceDrawing3D.MemRotationVal = EngineMilling.ServiceDrawing3D.RotationVal
+    End Sub
+
+    Protected Overrides Sub OnMouseMove(ByVal e As MouseEventArgs)
+        MyBase.OnMouseMove(e)
+        If EngineMilling Is Nothing OrElse Not EngineMilling.ServiceDrawing3D.IsMouve Then Exit Sub
+        With EngineMilling.ServiceDrawing3D
+            .RotationVal = .MemRotationVal + e.X - .MemPoint.X
+            .Rotation(New FAST_CNC_Milling.Point3D(.RotationVal, 0, 0))
+        End With
+        Invalidate()
+    End Sub
+
+    Protected Overrides Sub OnMouseUp(ByVal e As MouseEventArgs)
+        MyBase.OnMouseUp(e)
+        If EngineMilling IsNot Nothing Then EngineMilling.ServiceDrawing3D.IsMouve = False
+    End Sub
+
     Protected Overrides Sub OnFormClosed(ByVal e As FormClosedEventArgs)
         TimerTraject.Dispose()
         MyBase.OnFormClosed(e)

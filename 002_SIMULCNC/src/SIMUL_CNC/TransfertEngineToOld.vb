@@ -197,8 +197,7 @@ Module TransfertEngineToOld
                 nTtr += 1
             End If
         Next
-        ' Here this is a count, unlike the other two transfers.
-        fd.evolutrajectstop = nTtr
+        fd.evolutrajectstop = nTtr - 1
         fd.Dessin_image.Refresh()
     End Sub
 
@@ -275,6 +274,7 @@ Module TransfertEngineToOld
 
             fd.trajectoire(I).X = fcl.Traject(I).X
             fd.trajectoire(I).Y = fcl.Traject(I).Y
+            fd.trajectoirz(I) = fcl.TrajectZ(I)
             Dim rrSt As String = fcl.SessionProg.RealLigneCNC(fcl.TrajectNumLigne(I))
 
             fd.ligneencours_st(I) = rrSt

@@ -613,8 +613,8 @@ Public Class CEngineMillingHeidenhain
     ''' OldPoint.X 10, IX 5 and DecalagePoint.X 2 give 17.
     ''' </summary>
     Private Sub trouveCoordoG17(ByVal StrLigne As String)
-        ' The X test also matches the X in IX and in MAX.
-        If StrLigne.IndexOf("X") <> -1 Or StrLigne.IndexOf("IX") <> -1 Then
+        ' The X test also matches the X in IX; the X of MAX is left out.
+        If StrLigne.Replace("MAX", "").IndexOf("X") <> -1 Or StrLigne.IndexOf("IX") <> -1 Then
             If StrLigne.IndexOf("IX") <> -1 Then
                 ThisPoint.X = FunctionTools.TrouvevalLigne("IX", StrLigne) + DecalagePoint.X + OriginePoint.X
                 ThisPoint.X = OldPoint.X + ThisPoint.X
