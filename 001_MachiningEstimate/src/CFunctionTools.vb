@@ -150,10 +150,10 @@ foin:   Return trouveval(Resultat)
     End Function
     Function NettoyeLigne(ByVal SourceText As String) As String
         Dim retVar As String = SourceText
+        If retVar = Nothing Then retVar = ""
         ' Heidenhain section headers pass through as they are, CR/LF included.
         If noClean(retVar) = True Then Return retVar
         'on commence par éliminer les retours chariot et les nouvelles lignes
-        If retVar = Nothing Then retVar = ""
         retVar = retVar.Replace(vbLf, "")
         retVar = retVar.Replace(vbCr, "")
         ' This also uppercases the whole line. Every Replace below is case-sensitive, so this call
@@ -185,7 +185,7 @@ foin:   Return trouveval(Resultat)
         retVar = Replace(retVar, "M01", "M1")
         retVar = Replace(retVar, "M02", "M2")
         retVar = Replace(retVar, "M03", "M3")
-        retVar = Replace(retVar, "M04", "M3")
+        retVar = Replace(retVar, "M04", "M4")
         retVar = Replace(retVar, "M05", "M5")
         retVar = Replace(retVar, "M06", "M6")
         retVar = Replace(retVar, "M07", "M7")
@@ -269,7 +269,6 @@ foin:   Return trouveval(Resultat)
         End If
         ' Forms where tool and offset repeat the same number become an explicit change: "T0303"
         ' becomes " M6 T3 ".
-        str = Replace(str, "T101", " M6 T1 ")
         str = Replace(str, "T202", " M6 T2 ")
         str = Replace(str, "T303", " M6 T3 ")
         str = Replace(str, "T404", " M6 T4 ")
@@ -325,6 +324,7 @@ foin:   Return trouveval(Resultat)
             str = Replace(str, "T17" + idd, "M6 T17")
             str = Replace(str, "T18" + idd, "M6 T18")
         Next
+        str = Replace(str, "T101", " M6 T1 ")
         str = Replace(str, "T0112", " M6 T01 ")
         str = Replace(str, "T0212", " M6 T02 ")
         str = Replace(str, "T0312", " M6 T03 ")
@@ -372,6 +372,7 @@ foin:   Return trouveval(Resultat)
         Dim retVar As String = ""
 
         retVar = SourceText
+        retVar = UCase(retVar)
         retVar = retVar.Replace(vbLf, "")
         retVar = retVar.Replace(vbCr, "")
 
@@ -396,7 +397,7 @@ foin:   Return trouveval(Resultat)
         retVar = Replace(retVar, "M01", "M1")
         retVar = Replace(retVar, "M02", "M2")
         retVar = Replace(retVar, "M03", "M3")
-        retVar = Replace(retVar, "M04", "M3")
+        retVar = Replace(retVar, "M04", "M4")
         retVar = Replace(retVar, "M05", "M5")
         retVar = Replace(retVar, "M06", "M6")
         retVar = Replace(retVar, "M07", "M7")
@@ -540,8 +541,8 @@ foin:   Return trouveval(Resultat)
         retVar = retVar + " "
         retVar = Replace(retVar, "   ", "  ")
         retVar = Replace(retVar, "  ", " ")
-        ' Uppercasing comes last, so the case-sensitive replacements above act only on text
-        ' already in uppercase.
+        ' The line is uppercased at the start, so the case-sensitive replacements above act only
+        ' on text already in uppercase.
         retVar = UCase(retVar)
         Return retVar
     End Function
@@ -622,7 +623,7 @@ foin:   Return trouveval(Resultat)
         Dim intLen As Long = c.Length
 
         'supprime les commentaires hors systeme
-        Do While i < intLen
+        Do While i <= intLen
             Select Case Mid(c, CInt(i), 1)
                 Case "="
                     ' From an "=" inside a parenthesis up to the next ")" or line break,
@@ -669,7 +670,7 @@ foin:   Return trouveval(Resultat)
         Dim intLen As Long = c.Length
 
         'supprime les commentaires entre []
-        Do While i < intLen
+        Do While i <= intLen
             ' As in the parenthesis routine, "]" is tested before masking and "[" after, so only
             ' the text inside is masked. Mask and brackets are then dropped: "G1[NOTE]X5" gives
             ' "G1X5".
