@@ -255,13 +255,13 @@ Public Class Cligne
         _NOFCT = 1
         ' G0 is tested last because "G0" also occurs in G01, G02 and G03. When no motion code is
         ' found, the passed-in fct is kept and _NOFCT stays 1.
-        If _ligne.IndexOf("G1") <> -1 OrElse _ligne.IndexOf("G01") <> -1 Then
+        If ContientCode("G1") OrElse ContientCode("G01") Then
             fct = 1 : _NOFCT = 0
-        ElseIf _ligne.IndexOf("G2") <> -1 OrElse _ligne.IndexOf("G02") <> -1 Then
+        ElseIf ContientCode("G2") OrElse ContientCode("G02") Then
             fct = 2 : _NOFCT = 0
-        ElseIf _ligne.IndexOf("G3") <> -1 OrElse _ligne.IndexOf("G03") <> -1 Then
+        ElseIf ContientCode("G3") OrElse ContientCode("G03") Then
             fct = 3 : _NOFCT = 0
-        ElseIf _ligne.IndexOf("G0") <> -1 OrElse _ligne.IndexOf("G00") <> -1 Then
+        ElseIf ContientCode("G0") OrElse ContientCode("G00") Then
             fct = 0 : _NOFCT = 0
         End If
         ' Cycle codes are tested after the motion codes so that they override them. For example,
@@ -364,5 +364,16 @@ Public Class Cligne
             MsgBox("erreur de conversion : " & s)
         End Try
         Return ret
+    End Function
+
+    ' True when code occurs in the line and is not followed by another digit.
+    Private Function ContientCode(ByVal code As String) As Boolean
+        Dim i As Integer = _ligne.IndexOf(code)
+        While i <> -1
+            Dim fin As Integer = i + code.Length
+            If fin >= _ligne.Length OrElse Not Char.IsDigit(_ligne.Chars(fin)) Then Return True
+            i = _ligne.IndexOf(code, i + 1)
+        End While
+        Return False
     End Function
 End Class
