@@ -317,13 +317,13 @@ Public Class Clignes
         Dim i As Integer
 
         longu = 0
+        Dim start_g81 As Single = 0
+        Dim end_g81 As Single = 0
         Try
             For i = 0 To _CpointTs.Count - 1
                 Dim Vobj As Cligne
                 Vobj = _CpointTs(i)
 
-                Dim start_g81 As Single = 0
-                Dim end_g81 As Single = 0
                 Dim isG81 As Boolean
                 isG81 = False
                 If Vobj.FCT = 81 Or Vobj.FCT = 83 Or Vobj.FCT = 84 Then isG81 = True
@@ -566,9 +566,9 @@ Public Class Clignes
         If typ = "T_G0" Then
             If Vobj.FCT = 0 Then
                 If TrouveType() = "Lathe" Then
-                    longu += Vobj.LONGUEUR / Vobj.F_seconde_Lathe
+                    longu += Vobj.LONGUEUR / 133.33333333333334
                 Else
-                    longu += Vobj.LONGUEUR / Vobj.F_seconde
+                    longu += Vobj.LONGUEUR / 133.33333333333334
                 End If
             End If
         End If
@@ -602,7 +602,7 @@ Public Class Clignes
         Dim hr As Integer : hr = 0
         Try
             mn = s
-            sc = Fix(CSng(s) / 60)
+            sc = mn \ 60
             mn = mn - (sc * 60)
             hr = sc \ 60
             sc = sc - (hr * 60)
