@@ -7,6 +7,8 @@ Imports System.Drawing
 Module ColorationSyntaxique
 
 	Public nbligneSTOP As Integer
+	Private policeGras As Font
+	Private policeSouligne As Font
 	''' <summary>
 	''' Returns the RTF of the styled copy, and the caller decides whether to load it back.
 	''' </summary>
@@ -15,6 +17,8 @@ Module ColorationSyntaxique
 		Dim rtbc As New System.Windows.Forms.RichTextBox
 		rtbc.Font = rtb.Font
 		rtbc.Text = rtb.Text
+		policeGras = New Font(rtb.Font.FontFamily, rtb.Font.Size, FontStyle.Bold, rtb.Font.Unit)
+		policeSouligne = New Font(rtb.Font.FontFamily, rtb.Font.Size, FontStyle.Underline, rtb.Font.Unit)
 
 		' At 1000 or more, the copy is returned with no colouring, only the original font.
 		If nbligneSTOP < 1000 Then	'si< 1000 ligne colorise
@@ -51,16 +55,20 @@ Module ColorationSyntaxique
 			Colormot(rtbc, "CYCL DEF", System.Drawing.Color.Purple)
 
 		End If
-		Return (rtbc.Rtf)
+		Dim rtfResultat As String = rtbc.Rtf
+		rtbc.Dispose()
+		policeGras.Dispose()
+		policeSouligne.Dispose()
+		Return (rtfResultat)
 	End Function
 
 	Public Sub Colormot(ByVal rtb As System.Windows.Forms.RichTextBox, ByVal mot As String, ByVal Lcolor As System.Drawing.Color)
-		Dim dep As Integer = 1
+		Dim dep As Integer = 0
 
 		While dep <> -1
 			dep = changebackcouleur(rtb, mot, Lcolor, dep)
 		End While
-		dep = 1
+		dep = 0
 		' The search with a trailing line feed stops after 201 passes; the loop above ends only
 		' when changebackcouleur returns -1.
 		Dim i As Integer = 0 'securité si arret incorrect
@@ -109,7 +117,7 @@ Module ColorationSyntaxique
 				rtb.Focus()
 				rtb.Select(Indexdebut, longeur)
 				rtb.SelectionColor = Lcolor
-				rtb.SelectionFont = New Font(rtb.Font.FontFamily, rtb.Font.Size, FontStyle.Bold, rtb.Font.Unit)
+				rtb.SelectionFont = policeGras
 				rtb.DeselectAll()
 				rtb.SelectionStart = rtb.Text.Length 'desactive le focus
 				prochainechainetesté = Indexdebut + longeur
@@ -144,7 +152,7 @@ Module ColorationSyntaxique
 				rtb.Focus()
 				rtb.Select(Indexdebut, longeur)
 				rtb.SelectionColor = Lcolor
-				rtb.SelectionFont = New Font(rtb.Font.FontFamily, rtb.Font.Size, FontStyle.Underline, rtb.Font.Unit)
+				rtb.SelectionFont = policeSouligne
 				rtb.DeselectAll()
 				rtb.SelectionStart = rtb.Text.Length 'desactive le focus
 				prochainechainetesté = Indexdebut + longeur
