@@ -121,7 +121,7 @@ Module DataToolManage
         ligneActual = ligneActual.ToUpper
         ligneActual = Trim(ligneActual & " ")
         i = ligneActual.IndexOf(TypeTool) + 5 : NumString = ""
-        Do While i < ligneActual.Length
+        Do While i <= ligneActual.Length
             c = Mid(ligneActual, i, 1)
             If c = "1" Or c = "2" Or c = "3" Or c = "4" Or c = "5" Or c = "6" Or c = "7" Or c = "8" Or c = "9" Or c = "0" Then
                 NumString = NumString & Mid(ligneActual, i, 1)
