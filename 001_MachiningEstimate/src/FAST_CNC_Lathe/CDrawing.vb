@@ -21,6 +21,8 @@ Public Class CDrawing
 		' lower-left quarter.
 		g.FillPie(aSolidBrush, Ori.X - oRadius / 2, Ori.Y - oRadius / 2, oRadius, oRadius, 0, -90)
 		g.FillPie(aSolidBrush, Ori.X - oRadius / 2, Ori.Y - oRadius / 2, oRadius, oRadius, 90, 90)
+		aSolidBrush.Dispose()
+		aPen.Dispose()
 	End Sub
 
 	Public Sub PaintPointCotation(ByVal g As Graphics, ByVal PtMesure As PointF)
@@ -34,6 +36,7 @@ Public Class CDrawing
 		' X10".
 		Dim str As String = " Z" & Math.Round(PtMesure.X, 2).ToString & "  X" & Math.Round(PtMesure.Y * 2, 2).ToString
 		g.DrawString(str, MiniFont, Brushes.Red, EngineLathe.Origine.X + PtMesure.X * EngineLathe.zoom, EngineLathe.Origine.Y - PtMesure.Y * EngineLathe.zoom - 16)
+		MiniFont.Dispose()
 	End Sub
 
 	Public Sub PaintBrut(ByVal g As Graphics)
@@ -56,12 +59,15 @@ Public Class CDrawing
 		E_rect_Brut.Height = CInt(h * 2 * EngineLathe.zoom)
 		g.FillRectangle(aSolidBrush, E_rect_Brut)
 		g.DrawRectangle(aPen, E_rect_Brut)
+		aSolidBrush.Dispose()
+		aPen.Dispose()
 	End Sub
 
 	Public Sub PaintAxe(ByVal g As Graphics)
 		Dim aPen As New Pen(Color.Purple, 2.0F)
 		aPen.DashStyle = Drawing2D.DashStyle.DashDot
 		g.DrawLine(aPen, 0, EngineLathe.Origine.Y, EngineLathe.E_Width, EngineLathe.Origine.Y)
+		aPen.Dispose()
 	End Sub
 End Class
 End Namespace
