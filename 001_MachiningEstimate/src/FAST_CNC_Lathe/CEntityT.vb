@@ -216,9 +216,8 @@ Partial Public Class CEntityT
         ' Only a mouse strictly inside the radius is tested; on or beyond it the result is False.
         If anglToMouse < RAYON Then
             x1 = Extrem1.X : y1 = Extrem1.Y
-            ' The first chord runs from Extrem1 straight to Extrem2, then the loop steps back
-            ' along the arc one thirtieth at a time.
-            For i = 30 To 1 Step -1
+            ' The chords run from Extrem1 along the arc to Extrem2, one thirtieth at a time.
+            For i = 1 To 30
                 x2 = ExtremByEcart(i).X
                 y2 = ExtremByEcart(i).Y
                 ' The test below needs the mouse within snap units vertically of the chord, with
@@ -246,7 +245,7 @@ Partial Public Class CEntityT
         Dim anglToMouse As Single
         anglToMouse = FunctionGeo.distancerayon(M.X, M.Y, X, Y, 0) * degrées
 
-        ' Only quarter arcs (sweep 90) starting at 0, 180 or 270 can return True. Each range is
+        ' Only quarter arcs (sweep 90) starting at 0, 90, 180 or 270 can return True. Each range is
         ' the mirrored sweep, so start 0 covers 270 to 360, ends excluded.
         If Math.Round(_AngelDep) = 0 And Math.Round(_AngelEcart) = 90 Then
             If anglToMouse > 270 And anglToMouse < 360 Then Return True
@@ -257,8 +256,8 @@ Partial Public Class CEntityT
         If Math.Round(_AngelDep) = 270 And Math.Round(_AngelEcart) = 90 Then
             If anglToMouse > 0 And anglToMouse < 90 Then Return True
         End If
-        If Math.Round(_AngelDep) = 270 And Math.Round(_AngelEcart) = 90 Then
-            If anglToMouse > 270 And anglToMouse < 360 Then Return True
+        If Math.Round(_AngelDep) = 90 And Math.Round(_AngelEcart) = 90 Then
+            If anglToMouse > 180 And anglToMouse < 270 Then Return True
         End If
         Return False
     End Function
@@ -352,6 +351,8 @@ Partial Public Class CEntityT
         Catch ex As Exception
 
         End Try
+        fontMesure.Dispose()
+        r.Dispose()
 
     End Sub
     Public Sub PaintSelect(ByVal g As Graphics, ByVal Origine As PointF, ByVal zoom As Single)
@@ -363,6 +364,7 @@ Partial Public Class CEntityT
             If _TypeGeo = 3 Then g.DrawArc(p, Origine.X + (X - RAYON) * zoom, Origine.Y - (Y + RAYON) * zoom, RAYON * 2 * zoom, RAYON * 2 * zoom, AngelDep, AngelEcart)
         Catch ex As Exception
         End Try
+        p.Dispose()
         PaintCadre(g, Origine, zoom)
     End Sub
 
@@ -412,6 +414,7 @@ Partial Public Class CEntityT
 
         Catch ex As Exception
         End Try
+        p.Dispose()
 
 
     End Sub
@@ -429,6 +432,7 @@ Partial Public Class CEntityT
 
         Catch ex As Exception
         End Try
+        p.Dispose()
 
 
     End Sub
@@ -453,6 +457,8 @@ Partial Public Class CEntityT
 
         g.FillEllipse(Brushes.Pink, Origine.X + (PtMesure.X * zoom - radius), Origine.Y - (PtMesure.Y * zoom + radius), radius * 2, radius * 2)
         g.DrawEllipse(Pens.Black, Origine.X + (PtMesure.X * zoom - radius), Origine.Y - (PtMesure.Y * zoom + radius), radius * 2, radius * 2)
+        sbg.Dispose()
+        fontMesure.Dispose()
     End Sub
 
     Public Function MinX() As Single
