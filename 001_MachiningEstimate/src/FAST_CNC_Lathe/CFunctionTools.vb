@@ -79,7 +79,7 @@ exitloop:
             Dim ch As String
             Dim valRetour As Integer
             ligneActual = ligneActual.ToUpper()
-            ligneActual = Trim(ligneActual & " ")
+            ligneActual = Trim(ligneActual) & " "
             If Mid(ligneActual, 1, 1) <> "N" Then
 
                 Return -1
@@ -233,7 +233,7 @@ exitloop:
             NettoyeLigne = Replace(NettoyeLigne, "M01", "M1")
             NettoyeLigne = Replace(NettoyeLigne, "M02", "M2")
             NettoyeLigne = Replace(NettoyeLigne, "M03", "M3")
-            NettoyeLigne = Replace(NettoyeLigne, "M04", "M3")
+            NettoyeLigne = Replace(NettoyeLigne, "M04", "M4")
             NettoyeLigne = Replace(NettoyeLigne, "M05", "M5")
 
             NettoyeLigne = Replace(NettoyeLigne, "M06", "M6")
@@ -364,7 +364,6 @@ exitloop:
 
                 End If
             End If
-            str = Replace(str, "T101", " M6 T1 ")
             str = Replace(str, "T202", " M6 T2 ")
             str = Replace(str, "T303", " M6 T3 ")
             str = Replace(str, "T404", " M6 T4 ")
@@ -433,6 +432,7 @@ exitloop:
                 str = Replace(str, "T17" & s1, "M6 T17")
                 str = Replace(str, "T18" & s1, "M6 T18")
             Next
+            str = Replace(str, "T101", " M6 T1 ")
             str = Replace(str, "T0112", " M6 T01 ")
             str = Replace(str, "T0212", " M6 T02 ")
             str = Replace(str, "T0312", " M6 T03 ")
@@ -494,7 +494,7 @@ exitloop:
             strligne = Replace(strligne, "M01", "M1")
             strligne = Replace(strligne, "M02", "M2")
             strligne = Replace(strligne, "M03", "M3")
-            strligne = Replace(strligne, "M04", "M3")
+            strligne = Replace(strligne, "M04", "M4")
             strligne = Replace(strligne, "M05", "M5")
             strligne = Replace(strligne, "M06", "M6")
             strligne = Replace(strligne, "M07", "M7")
@@ -687,8 +687,7 @@ exitloop:
         Function transformeCycleHeidenhain(ByVal Str As String) As String
 
             Str = nettoyerLettre(Str, "BR")
-            ' A line holding G20 is replaced by a fixed spindle command. Because this runs after
-            ' the M04-to-M3 mapping, the "M4" written here stays as it is.
+            ' A line holding G20 is replaced by a fixed spindle command.
             If Str.IndexOf("G20") <> -1 Then Str = "M4 S3000"
             If Str.IndexOf("G14 ") <> -1 Then Str = Str.Replace("G14", " G28 ")
             If Str.IndexOf("G74") <> -1 Then Str = Str.Replace("G74", " G83 ")
@@ -751,7 +750,7 @@ exitloop:
             Valide = False
 
             fintexte = Str2.Length
-            While j < fintexte
+            While j <= fintexte
                 ch = Mid$(Str2, j, 1)
 
                 ' Once an "=" has been seen, bracket contents are kept, so an expression such as
@@ -815,7 +814,7 @@ exitloop:
 
             fintexte = Str2.Length
 
-            While j < fintexte
+            While j <= fintexte
                 ch = Mid$(Str2, j, 1)
 
                 If ch = "]" Then accolade = 0
