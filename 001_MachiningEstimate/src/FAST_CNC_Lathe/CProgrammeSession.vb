@@ -15,7 +15,7 @@ Public Class CMarqueursTemp
         Get
             ' A length of zero or less returns 0 before any division.
             If LgDeplacement <= 0 Then Return 0
-            Dim ldp As Single = CType(Math.Sqrt(((x - x1) * (x - x1)) + (0) + ((z - z1) * (z - z1))), Single)
+            Dim ldp As Single = LgDeplacement
             ' f / 60 turns a per-minute feed into a per-second one. For example, (0,0) to (30,40)
             ' at f = 600 gives 50 / 10 = 5 s. When f is 0 and the length is positive, the Single
             ' division gives Infinity.
@@ -184,7 +184,7 @@ Public Class CProgrammeSession
                 ' Keeps the original spacing for SourceLigneCNC.
                 trueLine = tmp.Trim
                 tmp = tmp.Replace(" ", "")
-                tmp = tmp.Replace(" ", "")
+                tmp = tmp.Replace(vbTab, "")
                 tmp = tmp.Trim
                 ' Lines starting with "$" or "/" are skipped.
                 If tmp.Trim <> "" And Mid(tmp, 1, 1) <> "$" And Mid(tmp, 1, 1) <> "/" Then
