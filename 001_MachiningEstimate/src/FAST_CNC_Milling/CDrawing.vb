@@ -27,6 +27,8 @@ Public Class CDrawing
         ' 20-pixel origin mark.
         g.FillPie(b, Origine.X - (taille / 2), Origine.Y - (taille / 2), taille, taille, 0, -90)
         g.FillPie(b, Origine.X - (taille / 2), Origine.Y - (taille / 2), taille, taille, 90, 90)
+        p.Dispose()
+        b.Dispose()
     End Sub
 
     Public Sub PaintTool(ByVal g As System.Drawing.Graphics, ByVal Origine As System.Drawing.PointF, ByVal zoom As Single)
@@ -37,6 +39,7 @@ Public Class CDrawing
         ' Y is subtracted because screen Y grows downward. taille is not scaled by zoom, so the
         ' marker stays a 4-pixel circle centred on the tool.
         g.DrawEllipse(clr, Origine.X + (EngineMilling.Traject(EngineMilling.TrajectEvol).X * zoom - taille), Origine.Y - (EngineMilling.Traject(EngineMilling.TrajectEvol).Y * zoom + taille), taille * 2, taille * 2)
+        clr.Dispose()
 
     End Sub
 
