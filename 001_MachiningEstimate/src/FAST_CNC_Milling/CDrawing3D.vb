@@ -77,7 +77,7 @@ Public Class CDrawing3D
         ' Ry * Rx.
         p3dnew.X = Matrice(0, 0) * p.X + Matrice(1, 0) * p.Y + Matrice(2, 0) * p.Z
         p3dnew.Y = Matrice(0, 1) * p.X + Matrice(1, 1) * p.Y + Matrice(2, 1) * p.Z
-        p3dnew.Z = Matrice(0, 2) * p.Z + Matrice(1, 2) * p.Z + Matrice(2, 2) * p.Z
+        p3dnew.Z = Matrice(0, 2) * p.X + Matrice(1, 2) * p.Y + Matrice(2, 2) * p.Z
 
         ' Perspective scale: with Distance 400, a rotated point at X 100 and Z 0 lands 100 * 400 /
         ' 200 = 200 pixels right of X0. As Z nears -200 the divisor nears zero and the scale grows
@@ -123,7 +123,7 @@ Public Class CDrawing3D
                         p1 = Return2DPoint(New Point3D(z.X, z.Y * -1, 0))
                         p2 = Return2DPoint(New Point3D(z.X1, z.Y1 * -1, 0))
                     End If
-                    Dim ptrPen As New System.Drawing.Pen(z.ColorTrait)
+                    Using ptrPen As New System.Drawing.Pen(z.ColorTrait)
 
                     ' Rapid moves are drawn dashed so they stand apart from cutting moves.
                     If z.G2G3 = "G0" Then
@@ -131,6 +131,7 @@ Public Class CDrawing3D
                     End If
 
                     g.DrawLine(ptrPen, p1, p2)
+                    End Using
 
                     ' These are only set after a successful DrawLine, so they hold the last
                     ' position actually drawn.
@@ -167,7 +168,9 @@ Public Class CDrawing3D
                         If I <> 30 Then
                             Dim p1 As System.Drawing.PointF = Return2DPoint(New Point3D(X1, Y1 * -1, zHautZ1))
                             Dim p2 As System.Drawing.PointF = Return2DPoint(New Point3D(X2, Y2 * -1, zHautZ1))
-                            g.DrawLine(New System.Drawing.Pen(z.ColorTrait), p1, p2)
+                            Using polyPen As New System.Drawing.Pen(z.ColorTrait)
+                                g.DrawLine(polyPen, p1, p2)
+                            End Using
                         End If
 
                         X1 = X2
@@ -180,7 +183,9 @@ Public Class CDrawing3D
                     Y2 = ptTmp.Y
                     Dim ptrl1 As System.Drawing.PointF = Return2DPoint(New Point3D(X1, Y1 * -1, zHautZ1))
                     Dim ptrl2 As System.Drawing.PointF = Return2DPoint(New Point3D(X2, Y2 * -1, zHautZ1))
-                    g.DrawLine(New System.Drawing.Pen(z.ColorTrait), ptrl1, ptrl2)
+                    Using closePen As New System.Drawing.Pen(z.ColorTrait)
+                        g.DrawLine(closePen, ptrl1, ptrl2)
+                    End Using
 
                 Catch ex As Exception
                 End Try
@@ -233,8 +238,10 @@ Public Class CDrawing3D
         End Try
         Select Case tooltypes
             Case 0
+                clr.Dispose()
                 clr = New Pen(Color.Red)
             Case 1
+                clr.Dispose()
                 clr = New Pen(Color.Green)
         End Select
 
@@ -290,6 +297,7 @@ Public Class CDrawing3D
         p1 = Return2DPoint(New Point3D(X1, Y1 * -1, zTool))
         p2 = Return2DPoint(New Point3D(X2, Y2 * -1, zTool))
         g.DrawLine(clr, p1, p2)
+        clr.Dispose()
 
 
 
