@@ -155,7 +155,7 @@ Public Class CEngineMilling
             End If
 
             ' At most indices 0 to 20001 are scanned.
-            If Indexerror > 20000 Then Exit Sub
+            If Indexerror > 20000 Then Exit While
             Indexerror += 1
         End While
         Rect_Z = G1_MinZ
@@ -455,11 +455,11 @@ Public Class CEngineMilling
 
             If isFonctionPercage(StrLigne) Then
                 G81_er_z = ThisPoint.Z
-                If Not StrLigne.IndexOf("ER ") = 0 Then
+                If Not StrLigne.IndexOf("ER") = -1 Then
                     G81_er_z = FunctionTools.TrouvevalLigne("ER", StrLigne)
                 End If
                 G81_end_z = ThisPoint.Z
-                If Not StrLigne.IndexOf("Z") = 0 Then
+                If Not StrLigne.IndexOf("Z") = -1 Then
                     G81_end_z = FunctionTools.TrouvevalLigne("Z", StrLigne)
                 End If
 
@@ -518,7 +518,7 @@ Public Class CEngineMilling
 
             End If
 
-            If Not StrLigne.IndexOf("G2 ") = -1 Or Not StrLigne.IndexOf("G3 ") = -1 Then
+            If ActualInterpolation = "G2" Or ActualInterpolation = "G3" Then
                 Ent1 = New CEntityF(3)
 
                 If Not StrLigne.IndexOf(" R") = -1 Then
@@ -744,6 +744,7 @@ Public Class CEngineMilling
         Dim Vb As Boolean = False
 
         If Not St.IndexOf(fct & " ") = -1 Then
+            Vb = True
             ' Axes named with G55 to G59 override the stored origin. Missing axes, or a bare G55
             ' to G59 line, take the G55G59 row.
             If Not St.IndexOf("X") = -1 Or Not St.IndexOf("Y") = -1 Or Not St.IndexOf("Z") = -1 Then
@@ -1864,9 +1865,9 @@ Public Class CEngineMilling
 
         If Not z1 = z2 Then
             If G0 Then
-                vz = (z1 - z2) / Fix(longueur / 4)
+                vz = (z2 - z1) / Math.Max(1, Math.Ceiling(longueur / 4))
             Else
-                vz = (z1 - z2) / Fix(longueur / 2)
+                vz = (z2 - z1) / Math.Max(1, Math.Ceiling(longueur / 2))
             End If
         Else
             vz = 0
@@ -2217,6 +2218,7 @@ Public Class CEngineMilling
         ServiceDrawing.PaintOrigine(g, origine)
 
         g.EndContainer(bckCont)
+        g.Dispose()
         Return BackBuff
     End Function
 
