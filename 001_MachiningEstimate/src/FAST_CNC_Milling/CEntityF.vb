@@ -313,9 +313,9 @@ Public Class CEntityF
         If D < RAYON Then
             Dim xStart As Single = Extrem1.X
             Dim yStart As Single = Extrem1.Y
-            ' The segments tested run from Extrem1 to ExtremByEcart(30), then between consecutive
-            ' samples from 30 down to 1.
-            For i = 30 To 1 Step -1
+            ' The segments tested run from Extrem1 to ExtremByEcart(1), then between consecutive
+            ' samples from 1 up to 30.
+            For i = 1 To 30
                 Dim Pts As PointF = ExtremByEcart(i)
                 Dim x2, y2 As Single
                 x2 = Pts.X
@@ -334,7 +334,7 @@ Public Class CEntityF
         End If
     End Function
     ''' <summary>
-    ''' Only quarter arcs (AngelEcart rounding to 90) that start at 0, 180 or 270 are recognised;
+    ''' Only quarter arcs (AngelEcart rounding to 90) that start at 0, 90, 180 or 270 are recognised;
     ''' every other arc returns False. D is the direction of M from the centre, in degrees.
     ''' </summary>
     Public Function MouseOnAngle(ByVal M As PointF) As Boolean
@@ -348,10 +348,9 @@ Public Class CEntityF
         If Math.Round(_AngelDep) = 270 And Math.Round(_AngelEcart) = 90 Then
             If D > 0 And D < 90 Then Return True
         End If
-        ' Together with the block above, a start of 270 accepts D in either 0..90 or 270..360,
-        ' with open bounds.
-        If Math.Round(_AngelDep) = 270 And Math.Round(_AngelEcart) = 90 Then
-            If D > 270 And D < 360 Then Return True
+        ' A start of 90 accepts D in 180..270, with open bounds.
+        If Math.Round(_AngelDep) = 90 And Math.Round(_AngelEcart) = 90 Then
+            If D > 180 And D < 270 Then Return True
         End If
         Return False
     End Function
@@ -460,6 +459,7 @@ Public Class CEntityF
         Catch ex As Exception
 
         End Try
+        p.Dispose()
     End Sub
 
     ''' <summary>
