@@ -53,7 +53,7 @@ Public Class CProgrammeSession
                 ' original spacing.
                 b = a.Trim
                 a = a.Replace(" ", "") ' To avoid tab
-                a = a.Replace(" ", "") ' To avoid tab
+                a = a.Replace(vbTab, "") ' To avoid tab
                 a = a.Trim
                 ' Spaces must be gone before this call, because patterns such as T0101 and XYZ are
                 ' matched unspaced.
@@ -144,7 +144,7 @@ Public Class CProgrammeSession
         NettoyeLigne = Replace(NettoyeLigne, "M01", "M1")
         NettoyeLigne = Replace(NettoyeLigne, "M02", "M2")
         NettoyeLigne = Replace(NettoyeLigne, "M03", "M3")
-        NettoyeLigne = Replace(NettoyeLigne, "M04", "M3")
+        NettoyeLigne = Replace(NettoyeLigne, "M04", "M4")
         NettoyeLigne = Replace(NettoyeLigne, "M05", "M5")
         NettoyeLigne = Replace(NettoyeLigne, "M06", "M6")
         NettoyeLigne = Replace(NettoyeLigne, "M07", "M7")
@@ -237,7 +237,7 @@ Public Class CProgrammeSession
         REMISEENFORMEsupprimparentheses = UCase(str)
         T1 = REMISEENFORMEsupprimparentheses
 
-        For J As Long = 1 To T1.Length - 1
+        For J As Long = 1 To T1.Length
 
             A0 = Mid(T1, J, 1)
             If A0 = ")" Then k = 0
@@ -263,7 +263,7 @@ Public Class CProgrammeSession
         REMISEENFORMEsupprimparentheses2 = UCase(str)
         T1 = REMISEENFORMEsupprimparentheses2
 
-        For J As Long = 1 To T1.Length - 1
+        For J As Long = 1 To T1.Length
 
             A0 = Mid(T1, J, 1)
             If A0 = "]" Then k = 0
