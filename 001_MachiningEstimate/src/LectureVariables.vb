@@ -78,16 +78,15 @@ Public Class LectureVariables
     Public Function TrouveCloseCote(ByVal nbligne() As String, ByVal NbCote As Integer) As Integer
         Dim i As Integer, j As Integer
         j = 0
-        i = nbligne.Length
-        While i > 0
+        i = nbligne.Length - 1
+        While i >= 0
             If nbligne(i) <> "" Then
                 If nbligne(i).IndexOf("{") <> -1 Then
                     j += 1
                     If j = NbCote Then Return i
                 End If
-            Else
-                i += 1
             End If
+            i -= 1
         End While
         Return nbligne.Length
     End Function
@@ -115,7 +114,7 @@ Public Class LectureVariables
                 Case " "
                     ' States are tested from 3 down to 0 so that one space moves only one state
                     ' forward.
-                    If typeVarian = 3 Then
+                    If typeVarian = 3 And WaitString <> "-" Then
                         VarianString = WaitString : WaitString = ""
                         Try
                             ' Only the first word after "=" is stored, without evaluation. A
