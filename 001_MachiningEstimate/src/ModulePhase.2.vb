@@ -218,9 +218,9 @@ Partial Module ModulePhase
             Vobj.LgDeplacement = pha.LgWork
             Vobj.LgAvance = pha.FWork
             RecupValsMilling(ligne)
-            ' The first coordinate block only fixes the start point; no length or time is counted
-            ' for it, because OldPoint is still the origin.
-            If Not First Then
+            ' The first coordinate block other than an M98 call only fixes the start point; no
+            ' length or time is counted for it, because OldPoint is still the origin.
+            If Not First And ligne.IndexOf("M98") = -1 Then
                 First = True
             Else
                 If ligne.IndexOf("M98") <> -1 Then
@@ -641,7 +641,7 @@ Partial Module ModulePhase
                 If compare2lineCNC(obj.lineref, line) Then
                     Dim Vf As Single = LatheCalculF(obj.X)
                     Dim tMarq As Single = obj.LgDeplacement / (Vf / 60)
-                    timeTot += tMarq
+                    If Vf <> 0 Then timeTot += tMarq
                 End If
             End If
         Next
@@ -802,7 +802,7 @@ Partial Module ModulePhase
         Dim heure As Integer = 0
         Try
             sec = Math.Round(s)
-            min = Fix(CSng(s) / 60)
+            min = sec \ 60
             sec = sec - (min * 60)
             heure = min \ 60
             min = min - (heure * 60)
@@ -824,7 +824,7 @@ Partial Module ModulePhase
         Dim heure As Integer = 0
         Try
             sec = Math.Round(s)
-            min = Fix(CSng(s) / 60)
+            min = sec \ 60
             sec = sec - (min * 60)
             heure = min \ 60
             min = min - (heure * 60)
