@@ -46,7 +46,7 @@ Public Class PhaseDetail
 
         LabelTime.Left = LabelNameFonction.Left + LabelNameFonction.Width + 4 
         LabelTime.Top = LabelNameFonction.Top
-        LabelTime.Height = LabelTime.Height
+        LabelTime.Height = LabelNameFonction.Height
 
         ProgressG1.Left = LabelTool.Left
         ProgressG1.Top = LabelTool.Top + LabelTool.Height + 2
