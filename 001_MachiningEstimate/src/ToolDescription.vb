@@ -6,6 +6,7 @@ Public Class ToolDescription
 
     Public IDindex As Integer
     Private FormReload As FormP
+    Private InitDone As Boolean
 
 
     ''' <summary>
@@ -16,13 +17,14 @@ Public Class ToolDescription
         ' Cet appel est requis par le concepteur de composants.
         FormReload = fe
         InitializeComponent()
+        InitDone = True
 
         ' Ajoutez une initialisation quelconque après l'appel InitializeComponent().
 
     End Sub
 
     Private Sub NumericVal_ValueChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles NumericVal.ValueChanged
-        TailleToolType(IDindex) = NumericVal.Value
+        If InitDone Then TailleToolType(IDindex) = NumericVal.Value
     End Sub
 
     Private Sub BtnSuiv_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles BtnSuiv.Click
