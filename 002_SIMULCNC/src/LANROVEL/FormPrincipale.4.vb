@@ -272,9 +272,11 @@ Partial Public Class FormPrincipale
 
         ' File number 1 is shared by both save paths. Output mode replaces the file, and PrintLine
         ' adds a final line break.
+        Err.Clear()
         FileOpen(1, chemin, OpenMode.Output)
         PrintLine(1, programmecourant)
         FileClose(1)
+        If Err.Number <> 0 Then MessageBox.Show(Err.Description, "", MessageBoxButtons.OK, MessageBoxIcon.Error)
     End Sub
     Private Sub enregistrer_sous()
         fd = ActiveMdiChild
@@ -283,8 +285,8 @@ Partial Public Class FormPrincipale
         On Error GoTo Fichier
         SaveFileDialog1.Title = "Enregistrer sous"
 
-        SaveFileDialog1.ShowDialog()
-        ' An empty FileName means the dialog was cancelled. Any error later in this routine jumps
+        If SaveFileDialog1.ShowDialog() <> System.Windows.Forms.DialogResult.OK Then Exit Sub
+        ' A cancelled dialog or an empty FileName ends here. Any error later in this routine jumps
         ' to the end without saving.
         If SaveFileDialog1.FileName = "" Then Exit Sub
         Dim chemin As String
@@ -298,6 +300,8 @@ Partial Public Class FormPrincipale
         PrintLine(1, programmecourant)
         FileClose(1)
 Fichier:
+        FileClose(1)
+        If Err.Number <> 0 Then MessageBox.Show(Err.Description, "", MessageBoxButtons.OK, MessageBoxIcon.Error)
     End Sub
     Private Sub lectureessai2(ByRef xfile As String)
 
@@ -346,15 +350,17 @@ Fichier:
         C_OUVRIR.Filter = "Programmes ISO(*.iso)|*.iso |Fichiers textes(*.txt)|*.txt"
         C_OUVRIR.Filter = "iso files (*.iso)|*.iso|All files (*.*)|*.*"
         On Error GoTo Fichier
-        C_OUVRIR.ShowDialog()
+        If C_OUVRIR.ShowDialog() <> System.Windows.Forms.DialogResult.OK Then Exit Sub
         If C_OUVRIR.FileName = "" Then Exit Sub
 
         Dim chemin As String
         chemin = C_OUVRIR.FileName
-        ' The path is stored before reading so that a later Save writes back to this file.
-        Labelprog.Text = chemin
+        ' The path is stored once the read has succeeded so that a later Save writes back to this
+        ' file. Until then Save falls back to Save as.
+        Labelprog.Text = "PROGRAM"
 
         lectureessai2(chemin)
+        Labelprog.Text = chemin
 Fichier:
     End Sub
     Friend Sub Fichiercharge(ByVal sFile As String, ByVal frmd As Formdessin)
@@ -404,6 +410,7 @@ Fichier:
         ' The last test covers text made only of spaces. The first three are special cases of it.
         If prog.Text = "" Or prog.Text = " " Or prog.Text = "  " Or Trim(Replace(prog.Text, " ", "")) = "" Then
             MessageBox.Show("Aucun programme à éxécuter!!", "", MessageBoxButtons.OK, MessageBoxIcon.Error)
+            barre.Visible = False : barre2.Visible = False
             Exit Sub
         End If
 
@@ -413,27 +420,28 @@ Fichier:
         Dim CR As String
         xchaine = prog.Text
         CR = vbCrLf
+        If Not xchaine.EndsWith(CR) Then xchaine = xchaine + CR
         ' configfraisage(1) picks the end code that is required: 0 needs M2, 1 needs M30 and 2
         ' needs M60. Any occurrence in the text counts, even inside a longer word such as M20.
         If configfraisage(1) = 0 Then
             If xchaine.IndexOf("M2") = -1 Then
-                MessageBox.Show("Fin de programme M2 attendu!!", "", MessageBoxButtons.OK, MessageBoxIcon.Error) : Exit Sub
+                MessageBox.Show("Fin de programme M2 attendu!!", "", MessageBoxButtons.OK, MessageBoxIcon.Error) : barre.Visible = False : barre2.Visible = False : Exit Sub
             End If
         End If
         If configfraisage(1) = 1 Then
             If xchaine.IndexOf("M30") = -1 Then
-                MessageBox.Show("Fin de programme M30 attendu!!", "", MessageBoxButtons.OK, MessageBoxIcon.Error) : Exit Sub
+                MessageBox.Show("Fin de programme M30 attendu!!", "", MessageBoxButtons.OK, MessageBoxIcon.Error) : barre.Visible = False : barre2.Visible = False : Exit Sub
             End If
         End If
         If configfraisage(1) = 2 Then
             If xchaine.IndexOf("M60") = -1 Then
-                MessageBox.Show("Fin de programme M60 attendu!!", "", MessageBoxButtons.OK, MessageBoxIcon.Error) : Exit Sub
+                MessageBox.Show("Fin de programme M60 attendu!!", "", MessageBoxButtons.OK, MessageBoxIcon.Error) : barre.Visible = False : barre2.Visible = False : Exit Sub
             End If
         End If
 
         'affaire de tiret via le g79 dans la sub géneration
         Dim ligtraiter As String
-        Dim X1, X2 As Short
+        Dim X1, X2 As Integer
         X2 = 0
         X1 = 0
 
@@ -453,8 +461,8 @@ Fichier:
 
 
             X2 = X1
-            ' The search starts one past the current offset. A final line with no CRLF after it is
-            ' never passed to génèreprogdes. Text loaded by lectureessai2 always ends with CRLF.
+            ' The search starts one past the current offset. A CRLF is added above when the text
+            ' does not end with one, so the final line is passed to génèreprogdes too.
             X1 = xchaine.IndexOf(CR, X1 + 1)
             If X1 < 0 Then Exit While
 
@@ -557,13 +565,13 @@ Fichier:
 
 
         Dim ligtraiter As String
-        Dim X1, X2 As Short
+        Dim X1, X2 As Integer
         Dim L1 As String
 
         Dim h As Long
 
 
-        Dim longligne As Short
+        Dim longligne As Integer
         Dim CR As String
         Dim prog2 As String
         CR = vbCrLf
@@ -579,16 +587,16 @@ Fichier:
         While h < longligne
             X2 = X1
             X1 = prog2.IndexOf(CR, X1 + 1)
-            If X1 < 0 Then Exit Function
+            If X1 < 0 Then stoppro = 1 : Exit Function
 
             ligtraiter = Mid(prog2, X2 + 1, X1 + 1 - X2)
             ligtraiter = LTrim(ligtraiter)
 
 
-            ' This is a plain substring match, and the first line containing it wins, so N1 also
-            ' matches N10. Lines holding G79 or G64 are excluded so the jump line itself is not
-            ' taken as the target.
-            If ligtraiter.IndexOf(L1) <> -1 And ligtraiter.IndexOf("G79") = -1 And ligtraiter.IndexOf("G64") = -1 Then
+            ' The label must not be followed by another digit, so N1 does not match N10. The first
+            ' line containing it wins. Lines holding G79 or G64 are excluded so the jump line itself
+            ' is not taken as the target.
+            If contientlabel(ligtraiter, L1) And ligtraiter.IndexOf("G79") = -1 And ligtraiter.IndexOf("G64") = -1 Then
                 ' forcage du dessin du tiret pour la solution tiret --- gestion en plus du sauting du g79
                 ' et du saut des tires du G64
                 traductionG79 = X2
@@ -597,17 +605,25 @@ Fichier:
             X1 = X1 + 1
         End While
     End Function
+    Private Function contientlabel(ByVal ligne As String, ByVal numero As String) As Boolean
+        Dim p As Integer = ligne.IndexOf(numero)
+        While p <> -1
+            If p + numero.Length >= ligne.Length OrElse Not Char.IsDigit(ligne(p + numero.Length)) Then Return True
+            p = ligne.IndexOf(numero, p + 1)
+        End While
+        Return False
+    End Function
     'traduction de la boucle g77 identique au g79 sauf
     Friend Sub traductionG77(ByVal ND As Short, ByVal NF As Short)
 
         On Error Resume Next
         lignep1 = lignep2
         Dim ligtraiter As String
-        Dim X1, X2 As Short
+        Dim X1, X2 As Integer
         Dim L1, L2 As String
         Dim Flecheg77 As Short
         Dim h As Short
-        Dim longligne As Short
+        Dim longligne As Integer
         Dim CR As String
         Dim prog2 As String
         CR = vbCrLf
@@ -653,11 +669,11 @@ Fichier:
         On Error Resume Next
         lignep1 = lignep2
         Dim ligtraiter As String
-        Dim X1, X2 As Short
+        Dim X1, X2 As Integer
         Dim L1, L2, L3, L4, L5 As String
         Dim Flecheg77 As Short
         Dim h As Short
-        Dim longligne As Short
+        Dim longligne As Integer
         Dim CR As String
         Dim prog2 As String
         CR = vbCrLf
