@@ -224,7 +224,7 @@ Partial Public Class FormPrincipale
                         ' value and EX, EY are ignored.
                         If Mid(LL, 1, 2) = "EB" And (lignep1.pocheg45 <> 45) Then lignep1.EB = Val(Mid(LL, 3)) * similzoom
                         If Mid(LL, 1, 2) = "EB" And (lignep1.pocheg45 = 45) Then lignep1.pocheg45r = Val(Mid(LL, 3))
-                        If Mid(LL, 1, 2) = "EF" Then lignep1.EB = Val(Mid(LL, 3))
+                        If Mid(LL, 1, 2) = "EF" Then lignep1.EF = Val(Mid(LL, 3))
                         If Mid(LL, 1, 2) = "EX" And (lignep1.pocheg45 = 45) Then lignep1.pocheg45EX = Val(Mid(LL, 3)) * similzoom
                         If Mid(LL, 1, 2) = "EY" And (lignep1.pocheg45 = 45) Then lignep1.pocheg45EY = Val(Mid(LL, 3)) * similzoom
                     Case "X"
@@ -297,7 +297,7 @@ Partial Public Class FormPrincipale
                     Case "R"
 
                         If lignep1.pocheg87 = 87 And (typecnc.SelectedIndex = 0) Then
-                            lignep1.pocheg45r = Val(Mid(LL, 2)) * similzoom
+                            lignep1.pocheg87r = Val(Mid(LL, 2)) * similzoom
                         End If
                         lignep1.R = Val(Mid(LL, 2)) * similzoom
                     Case "M"
