@@ -84,7 +84,7 @@ Partial Public Class FormPrincipale
     Private Sub traitecercle()
         On Error Resume Next
         Dim angle1, angle2 As Single
-        Dim prog As Long
+        Dim prog As Single
         Dim tpstbtveben As Single      'temps entre bt
         prog = progr.F
         Dim f As Single
@@ -97,6 +97,11 @@ Partial Public Class FormPrincipale
             lignep2.G = 1
             lignep2.X = CSng(DepaX.Value)
             lignep2.Y = CSng(DepaY.Value)
+        End If
+        If (Me.lignep1.G = 2 Or Me.lignep1.G = 3) And Me.progr.F = 0 Then
+            MessageBox.Show("Pour une Fonction: G2 ou G3 ; il faut une avance: F", "", MessageBoxButtons.OK, MessageBoxIcon.Error)
+            Me.stoppro = 1
+            Exit Sub
         End If
         If lignep1.G = 2 Or lignep1.G = 3 Then
             If Me.lignep1.I = -0.001 And Me.lignep1.j = -0.001 And Me.lignep1.R <> -0.001 Then
@@ -282,7 +287,7 @@ Partial Public Class FormPrincipale
         'oup 1: modification de la coordonnée issue du 'programme pour la rendre en correction par rapport au diamètre d'outil
         Dim newcoordonné As Module1.CadLine
         Dim n1, d1, deltax, deltay, distancerestante As Single
-        Dim prog As Long
+        Dim prog As Single
         Dim tpstbtveben As Single      'temps entre bt
 
         prog = progr.F
@@ -366,7 +371,7 @@ Partial Public Class FormPrincipale
     End Sub
     Private Sub génère_traject_cercle(ByVal x1 As Single, ByVal y1 As Single, ByVal r As Single, ByVal a1 As Single, ByVal a2 As Single)
 
-        Dim prog As Long
+        Dim prog As Single
         Dim narc As Single
         Dim angleplandepart, pas, angleduplan, angle, ycercle As Single
         Dim rayoncercle, reste As Single
@@ -421,7 +426,7 @@ Partial Public Class FormPrincipale
     End Sub
     Private Sub génère_traject_cercleg3(ByVal x1 As Single, ByVal y1 As Single, ByVal r As Single, ByVal a1 As Single, ByVal a2 As Single)
         Dim narc, reste, rayoncercle, angle, pas, angleplandepart As Single
-        Dim prog As Long
+        Dim prog As Single
         Dim angleduplan As Single
         Dim angleparcourir As Single
         Dim tpstbtveben As Single      'temps entre bts
