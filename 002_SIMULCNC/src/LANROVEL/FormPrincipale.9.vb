@@ -400,7 +400,12 @@ Partial Public Class FormPrincipale
 
     Private Sub configbox_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles configbox.SelectedIndexChanged
 
-        lectureconfigf(configbox.Text)
+        On Error Resume Next
+        If typecnc.SelectedIndex = 0 Then
+            lectureconfigf(configbox.Text)
+        Else
+            lectureconfigt(configbox.Text)
+        End If
 
     End Sub
     ''' <summary>
