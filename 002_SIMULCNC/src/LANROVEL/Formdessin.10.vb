@@ -22,8 +22,8 @@ Partial Public Class Formdessin
         If tableaudessin(3, XYCORDO(0, 1)) = 0 Then tableaudessin(3, XYCORDO(0, 1)) = 0.02
         If tableaudessin(5, XYCORDO(0, 1)) = 0 Then tableaudessin(5, XYCORDO(0, 1)) = 0.02
 
-        If tableaudessin(3, XYCORDO(0, 2)) = 0 Then tableaudessin(2, XYCORDO(0, 2)) = 0.02
-        If tableaudessin(5, XYCORDO(0, 2)) = 0 Then tableaudessin(2, XYCORDO(0, 2)) = 0.02
+        If tableaudessin(3, XYCORDO(0, 2)) = 0 Then tableaudessin(3, XYCORDO(0, 2)) = 0.02
+        If tableaudessin(5, XYCORDO(0, 2)) = 0 Then tableaudessin(5, XYCORDO(0, 2)) = 0.02
 
         Dim ax, ay, bx, by As Single ' coordonnees point selectionné
         Dim rayon As Single
