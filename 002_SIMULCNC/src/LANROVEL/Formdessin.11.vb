@@ -311,7 +311,7 @@ Partial Public Class Formdessin
             ok = 1
 
         End If
-        If cotn(1) = 1 And cotn(0) = 2 And tableaudessin(1, cotfonc(0, 1)) = 1 Then
+        If cotn(1) = 1 AndAlso cotn(0) = 2 AndAlso tableaudessin(1, cotfonc(0, 1)) = 1 Then
 
             droite.p1.X = tableaudessin(3, cotfonc(0, 1))
             droite.p1.Y = tableaudessin(4, cotfonc(0, 1))
@@ -427,8 +427,8 @@ Partial Public Class Formdessin
             y2 = tableaudessin(4, cotfonc(1, 1))
             ok = 1
         End If
-        If cotn(1) = 1 And cotn(0) = 2 And tableaudessin(1, cotfonc(0, 1)) = 2 Or
-           cotn(1) = 1 And cotn(0) = 2 And tableaudessin(1, cotfonc(0, 1)) = 3 Then
+        If cotn(1) = 1 AndAlso cotn(0) = 2 AndAlso tableaudessin(1, cotfonc(0, 1)) = 2 Or
+           cotn(1) = 1 AndAlso cotn(0) = 2 AndAlso tableaudessin(1, cotfonc(0, 1)) = 3 Then
             X1 = cotfonc(1, 1)
             y1 = cotfonc(1, 2)
             X2 = tableaudessin(3, cotfonc(0, 1))
