@@ -12,7 +12,7 @@ Partial Public Class Formdessin
         Dim police As Font
         Dim sizetext As Short
         Dim tablenombre(7) As Double
-        Dim tailletxt(7) As Short
+        Dim tailletxt(7) As Single
         e.Graphics.PageUnit = GraphicsUnit.Millimeter
         Dim dX As Single
         Dim dY As Single
@@ -30,7 +30,7 @@ Partial Public Class Formdessin
                 textcotation(j, 2) = Replace(textcotation(j, 2), ",", ".")
                 tablenombre(2) = Val(textcotation(j, 2))
                 textcotation(j, 3) = Replace(textcotation(j, 3), ",", ".")
-                tailletxt(1) = CType(Val(textcotation(j, 3)), Short)
+                tailletxt(1) = CType(Val(textcotation(j, 3)), Single)
                 textcotation(j, 4) = Replace(textcotation(j, 4), ",", ".")
                 tablenombre(4) = Val(textcotation(j, 4))
                 textcotation(j, 5) = Replace(textcotation(j, 5), ",", ".")
@@ -50,6 +50,7 @@ Partial Public Class Formdessin
                         .Graphics.TranslateTransform(CType(tablenombre(1) * -1, Single), CType(tablenombre(2) + cptcotation, Single))
 
                     End With
+                    police.Dispose()
                 Else
                     tailletxt(1) = tailletxt(1) * renvoieechelle()
                     dX = fichierimprime(5)
@@ -65,11 +66,13 @@ Partial Public Class Formdessin
                         .Graphics.TranslateTransform(CType(((tablenombre(1) - dX) * renvoieechelle()) * -1, Single), CType(((tablenombre(2) + dY) * renvoieechelle()) * -1, Single))
 
                     End With
+                    police.Dispose()
                 End If
             End If
             'END TEXT ANGULAIRE
             j += 1
         Loop
+        brosse3.Dispose()
         'end cotation normal
         dessinecotationimp(e)
         'end cotation random
