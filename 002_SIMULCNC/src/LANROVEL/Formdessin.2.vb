@@ -521,7 +521,7 @@ Partial Public Class Formdessin
         ' repeated on the next move.
         If outilast <> outil Then
             If outil = 36 Then clickoutil = 1
-            If Not outil = 9 Or Not outil = 40 Then texteprovisoire(0) = 0
+            If Not outil = 9 And Not outil = 40 Then texteprovisoire(0) = 0
 
             initialoutil()
 
