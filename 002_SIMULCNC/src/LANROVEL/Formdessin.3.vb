@@ -83,6 +83,7 @@ Partial Public Class Formdessin
                         .Graphics.RotateTransform(ctexte(5) * -1)
                         .Graphics.TranslateTransform((ctexte(1) * zoom + origine.Left) * -1, (origine.Top - (ctexte(2) + ot) * zoom) * -1)
                     End With
+                    police.Dispose()
 
                 End If
                 ' définition de la zone du texte type 1
@@ -138,6 +139,7 @@ Partial Public Class Formdessin
                 .Graphics.TranslateTransform((ctexte(1) * zoom + origine.Left) * -1, (origine.Top - (ctexte(2) + ot) * zoom) * -1)
 
             End With
+            police3.Dispose()
 
 
 
@@ -146,6 +148,8 @@ Partial Public Class Formdessin
         DESSINEtype(e)
         dessine_fonction_imprime(e)
         DESSINEtraject(e)
+        brtext.Dispose()
+        brtextcalque.Dispose()
 
     End Sub
 
@@ -204,6 +208,11 @@ Partial Public Class Formdessin
                 ctexte(5) = Val(textcotation(i, 5))
                 textcotation(i, 7) = Replace(textcotation(i, 7), ",", ".")
                 ctexte(7) = Val(textcotation(i, 7))
+                If fichiercotation(1, i) = 7 Then
+                    ctexte(1) = ctexte(1) / renvoieechelle() + fichierimprime(5)
+                    ctexte(2) = ctexte(2) / renvoieechelle() + fichierimprime(6)
+                    hauteur = hauteur / renvoieechelle()
+                End If
                 Dim txy(5) As Single
                 txy(2) = ctexte(1)
                 txy(3) = ctexte(2)
