@@ -295,7 +295,7 @@ L2:
                         ' The radius is divided by the scale but not shifted.
                         Module_graphique.dessine(e, (((tableaudessin(3, X)) / renvoieechelle()) + ratiox) * zoom, (((tableaudessin(4, X)) / renvoieechelle()) + ratioy) * zoom, (((tableaudessin(5, X)) / renvoieechelle()) * zoom), ((tableaudessin(6, X)) / renvoieechelle()) * zoom, tableaudessin(7, X) * zoom, tableaudessin(8, X) * zoom, 2, couleur, origine.Left, origine.Top, "", 0)
                     Case 13
-                        Module_graphique.dessine(e, (((tableaudessin(3, X)) / renvoieechelle()) + ratiox) * zoom, (((tableaudessin(4, X)) / renvoieechelle()) + ratioy) * zoom, ((tableaudessin(5, X)) / renvoieechelle()) * zoom, (tableaudessin(6, X)) * zoom, tableaudessin(7, X) * zoom, tableaudessin(8, X) * zoom, 3, couleur, origine.Left, origine.Top, "", 0)
+                        Module_graphique.dessine(e, (((tableaudessin(3, X)) / renvoieechelle()) + ratiox) * zoom, (((tableaudessin(4, X)) / renvoieechelle()) + ratioy) * zoom, ((tableaudessin(5, X)) / renvoieechelle()) * zoom, (tableaudessin(6, X)), tableaudessin(7, X), tableaudessin(8, X), 3, couleur, origine.Left, origine.Top, "", 0)
                 End Select
 
 
