@@ -418,7 +418,7 @@ erre:
                 taraudval(0) = 10 : taraudval(1) = 8.75
             Case 20 To 22
                 taraudval(0) = 11 : taraudval(1) = 9.75
-            Case 24 To 27
+            Case 22 To 27
                 taraudval(0) = 12 : taraudval(1) = 10.5
             Case 27 To 30
                 taraudval(0) = 13.5 : taraudval(1) = 12
