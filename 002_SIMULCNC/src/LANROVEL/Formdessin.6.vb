@@ -294,6 +294,7 @@ Partial Public Class Formdessin
         Dim ptsans As CadPoint
         Dim ptsans2 As CadPoint
         Dim scrox, scroy As Single
+        Dim trouve As Boolean
 
         ' When the second slot has type 0, the zero point is returned and the marker does not
         ' move.
@@ -303,6 +304,7 @@ Partial Public Class Formdessin
             Select Case tableaudessin(1, ent)
 
                 Case 1
+                    trouve = True
 
                     '*** cote gauche de la fenetre ****
                     ptsans.X = tableaudessin(3, ent)
@@ -394,7 +396,7 @@ Partial Public Class Formdessin
         End While
         ' Snaps only within 4 whole units. Screen Y grows downward, hence origine.Top minus the
         ' scaled Y, and the marker is centred on the point.
-        If Dsoeur < 4 Then
+        If trouve And Dsoeur < 4 Then
             scrox = Math.Round(tempoaccrox, 2)
             scroy = Math.Round(tempoaccroy, 2)
             accrotempo.Left = scrox * zoom + origine.Left - accrotempo.Width / 2
