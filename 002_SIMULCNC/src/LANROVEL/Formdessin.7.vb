@@ -673,7 +673,7 @@ L1:
                         x3 = k - fichierfonction(3, 1)
                         y4 = n - fichierfonction(4, 1)
 
-                        r = agl2L(x3, y4)
+                        r = agl2L(x3, y4) * degrées
                         r = Math.Round(r, 2)
 
                         If r <= az And r >= bz And az >= bz Then
@@ -721,7 +721,7 @@ L1:
                         x3 = k - fichierfonction(3, 1)
                         y4 = n - fichierfonction(4, 1)
 
-                        r = agl2L(x3, y4)
+                        r = agl2L(x3, y4) * degrées
                         r = Math.Round(r, 2)
 
                         If r <= az And r >= bz And az >= bz Then
