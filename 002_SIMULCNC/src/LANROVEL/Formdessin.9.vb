@@ -47,7 +47,7 @@ Partial Public Class Formdessin
 
         'Cherche les pt d'intersection de l'Arc
         While (fichierintersec(3, ind) <> 0)
-            If fichierintersec(4, ind) = cc Or fichierintersec(5, ind) = cc Then
+            If fichierintersec(3, ind) <> 255 And (fichierintersec(4, ind) = cc Or fichierintersec(5, ind) = cc) Then
                 ' Crossings at either end angle (to 2 decimals) are skipped, since a cut there
                 ' leaves no piece. The value distancerayon returns is compared with the end angles
                 ' and kept as the cut angle in column 3.
