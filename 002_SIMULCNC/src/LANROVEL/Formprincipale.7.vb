@@ -356,16 +356,14 @@ Partial Public Class FormPrincipale
             If progr.PERCAGE = 64 Then Exit Sub
             If progr.T > 0 And progr.T < 13 Then c = Tdon(progr.T) / 2 * similzoom Else c = 2
 
-            Dim t As Long
             Dim z As Single
             Dim x As Single
             x = zperc
             If x < 0 Then x = x * -1
-            t = CType(progr.F, Long)
-            ' F is rounded to a whole Long before dividing, so F below 0.5 gives 0 and makes z
-            ' infinite. For Z=-20 and F=120, z=0.5, so distance grows by 20 and time by 10. Only
+            ' F is used unrounded as the divisor, and with no positive feed z stays 0 and no time
+            ' is added. For Z=-20 and F=120, z=0.5, so distance grows by 20 and time by 10. Only
             ' the cycle depth is counted, not the move to the hole.
-            z = 60 / t
+            If progr.F > 0 Then z = 60 / progr.F
             distancet = distancet + x
             timet = timet + x * z
 
@@ -519,7 +517,7 @@ Partial Public Class FormPrincipale
 
         If p = 1 Then MessageBox.Show("Le cycle " + a + " est incomplet", "", MessageBoxButtons.OK, MessageBoxIcon.Error) : stoppro = 1 : Exit Sub
 
-        If progr.PERCAGE <> 80 And progr.T <> 1 Then
+        If progr.PERCAGE <> 80 And progr.T <> 0 Then
             If progr.PERCAGE = 64 Then Exit Sub
             If progr.T > 0 And progr.T < 13 Then c = Tdon(progr.T) / 2 * similzoom Else c = 2
             If progr.ABSOLUE = 91 Then
