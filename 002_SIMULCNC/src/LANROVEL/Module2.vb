@@ -242,6 +242,8 @@ Module Module2
 			pic.Graphics.DrawLine(bluePen, (o.left + xtp * z), (o.top - ytp * z), (o.left + xtemp * z), (o.top - ytemp * z))
 
 		End If
+		redPen.Dispose()
+		bluePen.Dispose()
 	End Sub
 End Module
 End Namespace
