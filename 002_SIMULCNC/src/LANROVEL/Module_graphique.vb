@@ -95,6 +95,9 @@ Module Module_graphique
                 PB.Graphics.DrawLine(monta, x1, y1, x1, y1)
 
         End Select
+        monta.Dispose()
+        MyFont.Dispose()
+        noir.Dispose()
 
     End Sub
     Sub dessinepb(ByVal PB As PictureBox, ByVal x1 As Single, ByVal y1 As Single, ByVal x2 As Single, ByVal y2 As Single, _
@@ -138,21 +141,26 @@ Module Module_graphique
                 monta.Color = Color.Pink
                 monta.Width = 1
         End Select
+        Dim g As Graphics = PB.CreateGraphics()
         Select Case typedessin
             Case 1
 
-                PB.CreateGraphics.DrawLine(monta, ol + x1, ot - y1, ol + x2, ot - y2)
+                g.DrawLine(monta, ol + x1, ot - y1, ol + x2, ot - y2)
             Case 2
-                PB.CreateGraphics.DrawEllipse(monta, ol + x1 - x2, ot - y1 - x2, x2 * 2, x2 * 2)
+                g.DrawEllipse(monta, ol + x1 - x2, ot - y1 - x2, x2 * 2, x2 * 2)
             Case 3
 
-                PB.CreateGraphics.DrawArc(monta, ol + x1 - x2, ot - y1 - x2, x2 * 2, x2 * 2, y2, x3)
+                g.DrawArc(monta, ol + x1 - x2, ot - y1 - x2, x2 * 2, x2 * 2, y2, x3)
             Case 4
-                PB.CreateGraphics.DrawString(s, MyFont, noir, ol + x1, ot - y1)
+                g.DrawString(s, MyFont, noir, ol + x1, ot - y1)
             Case 5
-                PB.CreateGraphics.DrawLine(monta, x1, y1, x1, y1)
+                g.DrawLine(monta, x1, y1, x1, y1)
 
         End Select
+        g.Dispose()
+        monta.Dispose()
+        MyFont.Dispose()
+        noir.Dispose()
 
     End Sub
 
@@ -209,6 +217,9 @@ Module Module_graphique
                 pb.Graphics.DrawLine(monta, x1, y1, x1, y1)
 
         End Select
+        monta.Dispose()
+        MyFont.Dispose()
+        noir.Dispose()
 
     End Sub
 
