@@ -27,13 +27,11 @@ Module Modulefonction1
         If longX < 0 And longY = 0 Then agl2L = 180 * radians
     End Function
     Function TROUVEAB(ByRef DX1 As Single, ByRef DY1 As Single, ByRef DX2 As Single, ByRef DY2 As Single, ByRef AB As Byte)
-        Dim A As Single
         On Error Resume Next
         ' Treats the line through both points as y = A·x + B. AB = 2 returns the intercept B and
         ' any other value returns the slope. Example: (1, 3), (2, 5) give B = 1 and slope 2.
         If AB = 2 Then Return ((DY1 * DX2 + DY2 * DX1 * -1) / (DX2 - DX1))
-        A = (DY1 * DX2 + DY2 * DX1 * -1) / (DX2 - DX1)
-        TROUVEAB = (DY1 - A) / DX1
+        TROUVEAB = (DY2 - DY1) / (DX2 - DX1)
     End Function
     Function TROUVECOORXYINTER(ByRef a1 As Single, ByRef b1 As Single, ByRef a2 As Single, ByRef b2 As Single, ByRef XY As Byte)
         Dim a As Single
