@@ -82,7 +82,6 @@ Public Class imprimeform
         Dim nom As String
         'effacage du cartouche actuel
         donnéesimprimeregisted()
-        des.Supprimercartouche()
         On Error Resume Next
         nom = cheminapply
         ' Only portrait A4 loads formatA4.ang; every other orientation and format combination
@@ -92,6 +91,8 @@ Public Class imprimeform
         Else
             nom = nom + "\formatA4p.ang"
         End If
+        If Not System.IO.File.Exists(nom) Then MsgBox(nom, MsgBoxStyle.Exclamation) : Exit Sub
+        des.Supprimercartouche()
         des.lecture_mise_en_plan1(nom)
         des.lecture_mise_en_plan2(nom)
         des.Dessin_image.Refresh()
@@ -192,7 +193,9 @@ Public Class imprimeform
         Me.donnéesimprimeregisted()
         ' The settings were stored just above, so the form can close before des prints.
         Me.Close()
+        Err.Clear()
         des.imprimedoc()
+        If Err.Number <> 0 Then MsgBox(Err.Description, MsgBoxStyle.Exclamation)
     End Sub
 
     Private Sub Button1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button1.Click
