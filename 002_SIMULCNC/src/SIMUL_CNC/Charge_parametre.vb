@@ -38,6 +38,7 @@ Module charge_parametre
         End If
         Try
             For Each f In Directory.GetFileSystemEntries(s_path)
+                Try
                 Dim fi As String = Mid$(f, Len(s_path) + 1)
                 fi = Strings.Replace(fi, "\", "",,,CompareMethod.Binary)
                 'format du fichier doit etre xml et existant
@@ -60,6 +61,8 @@ Module charge_parametre
                         frp.configbox.Items.Add(nom_config)
                     End If
                 End If
+                Catch ex As Exception
+                End Try
             Next
         Catch ex As Exception
 
@@ -93,10 +96,11 @@ Module charge_parametre
         If dico_cnc_config.Contains("scripts") Then
             For Each nscript As String In dico_cnc_config.Item("scripts").ToString.Split(";"c)
                 If nscript <> "" Then
-                    ' The slot is counted even when loading fails, keeping whatever text it held
-                    ' before.
+                    ' The slot is cleared first and counted only when a script source was loaded.
+                    ScriptCNCSource(NbScriptCNC) = ""
+                    ScriptCNCCondition(NbScriptCNC) = ""
                     ChargeOneScript(nscript, NbScriptCNC)
-                    NbScriptCNC = NbScriptCNC + 1
+                    If ScriptCNCSource(NbScriptCNC) <> "" Then NbScriptCNC = NbScriptCNC + 1
                 End If
             Next
         End If
