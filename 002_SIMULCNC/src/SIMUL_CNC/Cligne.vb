@@ -261,16 +261,16 @@ Public Class Cligne
     Public Sub TrouveFct(ByVal fct As Short)
         _NOFCT = 1 ' 0=caraacteristique !!!
         ' G1 and G2 are checked before G0 because "G01" and "G02" also contain "G0".
-        If _ligne.IndexOf("G1") <> -1 Or _ligne.IndexOf("G01") <> -1 Then
+        If ContientCode("G1") Or ContientCode("G01") Then
             fct = 1
             _NOFCT = 0
-        ElseIf _ligne.IndexOf("G2") <> -1 Or _ligne.IndexOf("G02") <> -1 Then
+        ElseIf ContientCode("G2") Or ContientCode("G02") Then
             fct = 2
             _NOFCT = 0
-        ElseIf _ligne.IndexOf("G3") <> -1 Or _ligne.IndexOf("G03") <> -1 Then
+        ElseIf ContientCode("G3") Or ContientCode("G03") Then
             fct = 3
             _NOFCT = 0
-        ElseIf _ligne.IndexOf("G0") <> -1 Or _ligne.IndexOf("G00") <> -1 Then
+        ElseIf ContientCode("G0") Or ContientCode("G00") Then
             fct = 0
             _NOFCT = 0
         End If
@@ -307,6 +307,17 @@ Public Class Cligne
 
         _FCT = fct
     End Sub
+
+    ' True when the code occurs in the line and is not followed by another digit.
+    Private Function ContientCode(ByVal code As String) As Boolean
+        Dim pos As Integer = _ligne.IndexOf(code)
+        Do While pos <> -1
+            Dim fin As Integer = pos + code.Length
+            If fin >= _ligne.Length OrElse Not Char.IsDigit(_ligne(fin)) Then Return True
+            pos = _ligne.IndexOf(code, pos + 1)
+        Loop
+        Return False
+    End Function
 
 
     Public Sub TrouveAxeX(ByVal oldA As Single)
