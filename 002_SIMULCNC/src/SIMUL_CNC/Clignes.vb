@@ -355,13 +355,13 @@ Public Class Clignes
         Dim i As Integer
         Dim ctl As Cligne
         longu = 0.0F
+        z_g81 = 0.0F
+        z_g81_end = 0.0F
         Try
             For i = 0 To _CpointTs.Count() - 1
                 ctl = CType(_CpointTs(i), Cligne)
-                ' These locals hide the fields of the same name and are reset to 0 on every line.
+                ' z_g81 and z_g81_end are the fields and keep the last G8x line's heights.
                 ' f_g81 stays a field and keeps the last G8x line's feed for traiteAction.
-                Dim z_g81 As Single = 0.0F
-                Dim z_g81_end As Single = 0.0F
                 Dim bol_g81 As Boolean = False
                 If ctl.FCT = 81 Or ctl.FCT = 83 Or ctl.FCT = 84 Then
                     bol_g81 = True
@@ -406,8 +406,8 @@ Public Class Clignes
     End Function
     ''' <summary>
     ''' The rapid rate from AppConfig is per minute, so /60 gives per second. Example: 12000 / 60 =
-    ''' 200, so a move of 100 takes 0.5 s. Lines inside called blocks use the line's own feed
-    ''' instead (traiteAction "T_G0").
+    ''' 200, so a move of 100 takes 0.5 s. Lines inside called blocks use the same rate (traiteAction
+    ''' "T_G0").
     ''' </summary>
     Public Function tempsG0() As String
         Dim i As Integer
@@ -563,7 +563,7 @@ Public Class Clignes
                 End If
                 If Not (strLigne.IndexOf(strN_END) = -1) And strLigne.IndexOf("G77") = -1 And strLigne.IndexOf("G64") = -1 Then
                     If I_PROG = 1 Then
-                        Exit Sub
+                        Exit For
                     End If
                 End If
             Next j
@@ -632,9 +632,9 @@ Public Class Clignes
         If typ = "T_G0" Then
             If Vobj.FCT = 0 Then
                 If TrouveType() = "Lathe" Then
-                    longu += Vobj.LONGUEUR / Vobj.F_seconde_Lathe
+                    longu += Vobj.LONGUEUR / (AppConfig.f_g0_lathe / 60)
                 Else
-                    longu += Vobj.LONGUEUR / Vobj.F_seconde
+                    longu += Vobj.LONGUEUR / (AppConfig.f_g0_milling / 60)
                 End If
 
 
@@ -662,7 +662,7 @@ Public Class Clignes
 
     End Sub
     ''' <summary>
-    ''' Example: 3725.6 s gives seconds 3726, minutes Fix(62.09) = 62, seconds 3726 - 3720 = 6, then
+    ''' Example: 3725.6 s gives seconds 3726, minutes 3726 \ 60 = 62, seconds 3726 - 3720 = 6, then
     ''' 1 hour and 2 minutes, so "1H 02M 06S". Hours are not padded.
     ''' </summary>
     Public Function timeSecondtoString(ByVal s As Double) As String
@@ -671,7 +671,7 @@ Public Class Clignes
         Dim heure As Integer = 0
         Try
             seconde = CInt(Math.Round(s))
-            minute = CInt(Microsoft.VisualBasic.Fix(CSng(s) / 60))
+            minute = seconde \ 60
             seconde -= (minute * 60)
             heure = minute \ 60
             minute -= (heure * 60)
