@@ -1,3 +1,5 @@
+Imports System.Text.RegularExpressions
+
 Namespace SIMUL_CNC
 Module ColorScript
 
@@ -5,16 +7,16 @@ Module ColorScript
 
     Public Sub PS_Color_Rapide(ByVal rtb As RichTextBox)
         Dim position_curseur As Integer = rtb.SelectionStart
-        ' Replace is case-sensitive and matches inside words, so "modifier" becomes "modIFier";
+        ' Replacement is case-sensitive and only touches whole words (keyword parts may join, as in "drawline");
         ' each pair keeps length.
-        rtb.Text = rtb.Text.Replace("if", "IF")
-        rtb.Text = rtb.Text.Replace("iF", "IF")
-        rtb.Text = rtb.Text.Replace("FLOAT", "Float")
-        rtb.Text = rtb.Text.Replace("float", "Float")
-        rtb.Text = rtb.Text.Replace("draw", "Draw")
-        rtb.Text = rtb.Text.Replace("line", "Line")
-        rtb.Text = rtb.Text.Replace("saw", "Saw")
-        rtb.Text = rtb.Text.Replace("target", "Target")
+        rtb.Text = Regex.Replace(rtb.Text, "\bif\b", "IF")
+        rtb.Text = Regex.Replace(rtb.Text, "\biF\b", "IF")
+        rtb.Text = Regex.Replace(rtb.Text, "\bFLOAT\b", "Float")
+        rtb.Text = Regex.Replace(rtb.Text, "\bfloat\b", "Float")
+        rtb.Text = Regex.Replace(rtb.Text, "\bdraw(?=(?:line|Line|saw|Saw)?\b)", "Draw")
+        rtb.Text = Regex.Replace(rtb.Text, "(?<=\b(?:draw|Draw|target|Target)?)line\b", "Line")
+        rtb.Text = Regex.Replace(rtb.Text, "(?<=\b(?:draw|Draw|target|Target)?)saw\b", "Saw")
+        rtb.Text = Regex.Replace(rtb.Text, "\btarget(?=(?:line|Line|saw|Saw)?\b)", "Target")
 
         ' PSColoration must be set beforehand; colouring is done there and its RTF copied back.
         PSColoration.Text = rtb.Text
