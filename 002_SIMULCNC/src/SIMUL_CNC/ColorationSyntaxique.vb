@@ -113,13 +113,13 @@ Module ColorationSyntaxique
     Public Sub Colormot(ByVal rtb As RichTextBox, ByVal mot As String, ByVal Lcolor As System.Drawing.Color)
         Dim dep As Integer
         Dim cpt As Integer
-        cpt = 1
+        cpt = 0
         While Not (cpt = -1)
             cpt = changecouleur(rtb, mot & " ", Lcolor, cpt)
             If dep > 30 Then Exit While
             dep = dep + 1
         End While
-        cpt = 1
+        cpt = 0
         dep = 0
         While Not (cpt = -1)
             If dep > 30 Then Exit While
@@ -132,7 +132,7 @@ Module ColorationSyntaxique
     ''' Matches anywhere, even inside longer words, and stops after 101 matches.
     ''' </summary>
     Public Sub ColorlettreLarg(ByVal rtb As RichTextBox, ByVal mot As String, ByVal Lcolor As System.Drawing.Color)
-        Dim cpt As Integer = 1
+        Dim cpt As Integer = 0
         Dim dep As Integer = 0
         While Not (cpt = -1)
 
@@ -146,7 +146,7 @@ Module ColorationSyntaxique
     ''' Stops after 31 matches.
     ''' </summary>
     Public Sub Colorlettre(ByVal rtb As RichTextBox, ByVal mot As String, ByVal Lcolor As System.Drawing.Color)
-        Dim cpt As Integer = 1
+        Dim cpt As Integer = 0
         Dim dep As Integer = 0
         While Not (cpt = -1)
 
@@ -158,7 +158,7 @@ Module ColorationSyntaxique
     End Sub
 
     Public Sub ColorlettreSpe(ByVal rtb As RichTextBox, ByVal mot As String, ByVal Lcolor As System.Drawing.Color)
-        Dim cpt As Integer = 1
+        Dim cpt As Integer = 0
         Dim dep As Integer = 0
         While Not (cpt = -1)
 
