@@ -26,14 +26,14 @@ Module ExecuteScriptsCNC
     End Function
 
     ''' <summary>
-    ''' Whether the condition is split on ";" depends on the command line containing ";", not on the
-    ''' condition.
+    ''' Whether the condition is split on ";" depends on the condition containing ";", not on the
+    ''' command line.
     ''' </summary>
     Public Function IsGoodLigne(ByVal TextSource As String, ByVal ScriptCNCCondition As String) As Boolean
 
         Dim returnvar As Boolean = False
 
-        If TextSource.IndexOf(";") <> -1 Then
+        If ScriptCNCCondition.IndexOf(";") <> -1 Then
 
             Dim cptcompteur As Integer = 0
             Dim Bool As Boolean = True
