@@ -93,7 +93,7 @@ Public Class ExportPracticeForm
                             ' or sign change used in the DXF export.
                             ToWrite = ToWrite & "<dep>" & ent.AngelDep & "</dep>" & sl
                             ToWrite = ToWrite & "<ecart>" & ent.AngelEcart & "</ecart>" & sl
-                            ToWrite = ToWrite & "<fin>" & ent.AngelDep & "</fin>" & sl
+                            ToWrite = ToWrite & "<fin>" & (ent.AngelDep + ent.AngelEcart) & "</fin>" & sl
                             ToWrite = ToWrite & "</arc>" & sl
                     End Select
                 End If
