@@ -351,6 +351,8 @@ Public Class CDrawing
         ' lower-left quarters.
         g.FillPie(MyBrush, Ori.X - w / 2, Ori.Y - w / 2, w, w, 0, -90)
         g.FillPie(MyBrush, Ori.X - w / 2, Ori.Y - w / 2, w, w, 90, 90)
+        MyPen.Dispose()
+        MyBrush.Dispose()
     End Sub
     Public Sub PaintPointCotation(ByVal g As Graphics, ByVal PtMesure As PointF)
         Dim s As Single = 3
@@ -363,6 +365,7 @@ Public Class CDrawing
         Dim txt As String = " Z" & Math.Round(PtMesure.X, 2).ToString & "  X" & Math.Round(PtMesure.Y * 2, 2).ToString
         ' The text is placed 16 pixels above the point.
         g.DrawString(txt, F, Brushes.Red, EngineLathe.Origine.X + PtMesure.X * EngineLathe.zoom, EngineLathe.Origine.Y - PtMesure.Y * EngineLathe.zoom - 16)
+        F.Dispose()
 
 
     End Sub
@@ -393,6 +396,8 @@ Public Class CDrawing
 
         g.FillRectangle(MyBrush, r)
         g.DrawRectangle(MyPen, r)
+        MyPen.Dispose()
+        MyBrush.Dispose()
     End Sub
 
     Public Sub PaintAxe(ByVal g As Graphics)
@@ -401,6 +406,7 @@ Public Class CDrawing
 
         ' Spans the full drawing width at model Y = 0.
         g.DrawLine(MyPen, 0, EngineLathe.Origine.Y, EngineLathe.E_Width, EngineLathe.Origine.Y)
+        MyPen.Dispose()
 
     End Sub
 
