@@ -1301,9 +1301,10 @@ Namespace SIMUL_CNC.FAST_CNC_Lathe
                 Else
                     ThisPoint.Y = OldPoint.Y
                 End If
-                If StrLigne.IndexOf("U") <> -1 Then
-                    ThisPoint.X = FunctionTools.TrouvevalLigne("U", StrLigne)
-                    ThisPoint.X = OldPoint.X + ThisPoint.X
+                ' U is an increment on the diameter, except on G71 to G73 lines, where it is a cycle setting.
+                If StrLigne.IndexOf("U") <> -1 And StrLigne.IndexOf("G71") = -1 And StrLigne.IndexOf("G72") = -1 And StrLigne.IndexOf("G73") = -1 Then
+                    ThisPoint.Y = (FunctionTools.TrouvevalLigne("U", StrLigne)) / 2
+                    ThisPoint.Y = OldPoint.Y + ThisPoint.Y
 
                 End If
                 ' W is always an increment on Z from OldPoint, whatever the G90/G91 mode.
@@ -4323,6 +4324,7 @@ Namespace SIMUL_CNC.FAST_CNC_Lathe
             ServiceDrawing.PaintOrigine(g, Origine)
 
             g.EndContainer(cont)
+            g.Dispose()
 
             Return tmp_img
 
