@@ -203,7 +203,7 @@ Public Class CEntityT
             Dim i As Integer
             ' The arc is approximated by chords between the ExtremByEcart points, and each chord
             ' gets the same band test as MouseOnLine.
-            For i = 30 To 1 Step -1
+            For i = 1 To 30
                 Dim ptx1 As PointF = ExtremByEcart(i)
                 Dim Ax As Single = ptx.X
                 Dim Ay As Single = ptx.Y
@@ -227,7 +227,7 @@ Public Class CEntityT
     End Function
 
     ''' <summary>
-    ''' Only quarter arcs (sweep 90) starting at 0, 180 or 270 are tested. Alpha is the mouse angle
+    ''' Only quarter arcs (sweep 90) starting at 0, 90, 180 or 270 are tested. Alpha is the mouse angle
     ''' around the centre in degrees.
     ''' </summary>
     Public Function MouseOnAngle(M As PointF) As Boolean
@@ -239,7 +239,7 @@ Public Class CEntityT
             Return True
         ElseIf Math.Round(_AngelDep) = 270 And Math.Round(_AngelEcart) = 90 AndAlso Alpha > 0 And Alpha < 90 Then
             Return True
-        ElseIf Math.Round(_AngelDep) = 270 And Math.Round(_AngelEcart) = 90 AndAlso Alpha > 270 And Alpha < 360 Then
+        ElseIf Math.Round(_AngelDep) = 90 And Math.Round(_AngelEcart) = 90 AndAlso Alpha > 180 And Alpha < 270 Then
             Return True
         End If
         Return False
@@ -328,6 +328,8 @@ Public Class CEntityT
         Catch ex As Exception
 
         End Try
+        fnt.Dispose()
+        p.Dispose()
 
     End Sub
 
@@ -346,6 +348,7 @@ Public Class CEntityT
         Catch ex As Exception
 
         End Try
+        p.Dispose()
         PaintCadre(g, Origine, zoom)
 
     End Sub
@@ -394,6 +397,7 @@ Public Class CEntityT
         Catch ex As Exception
 
         End Try
+        p.Dispose()
 
 
     End Sub
@@ -415,6 +419,7 @@ Public Class CEntityT
         Catch ex As Exception
 
         End Try
+        p.Dispose()
     End Sub
     Public Sub PaintPointExtrem(ByVal g As Graphics, ByVal Origine As PointF, ByVal zoom As Single, ByVal PtMesure As PointF)
         Dim CP As String = vbCrLf
@@ -437,6 +442,8 @@ Public Class CEntityT
 
         g.FillEllipse(Brushes.Pink, Origine.X + (PtMesure.X * zoom - tb), Origine.Y - (PtMesure.Y * zoom + tb), tb * 2, tb * 2)
         g.DrawEllipse(Pens.Black, Origine.X + (PtMesure.X * zoom - tb), Origine.Y - (PtMesure.Y * zoom + tb), tb * 2, tb * 2)
+        br.Dispose()
+        fnt.Dispose()
     End Sub
 
 
