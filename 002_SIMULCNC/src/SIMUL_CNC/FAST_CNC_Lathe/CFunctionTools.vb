@@ -67,7 +67,7 @@ Namespace SIMUL_CNC.FAST_CNC_Lathe
 
 			Dim trouve As Boolean
 			ligneActual = ligneActual.ToUpper
-			ligneActual = Trim(ligneActual + " ")
+			ligneActual = Trim(ligneActual) + " "
 
 			If Mid(ligneActual, 1, 1) <> "N" Then
 				Return -1
@@ -213,8 +213,7 @@ Namespace SIMUL_CNC.FAST_CNC_Lathe
 			ligneenCour = Replace(ligneenCour, "M01", "M1")
 			ligneenCour = Replace(ligneenCour, "M02", "M2")
 			ligneenCour = Replace(ligneenCour, "M03", "M3")
-			' M04 is rewritten as M3, so both spindle directions reach the simulator as M3.
-			ligneenCour = Replace(ligneenCour, "M04", "M3")
+			ligneenCour = Replace(ligneenCour, "M04", "M4")
 			ligneenCour = Replace(ligneenCour, "M05", "M5")
 			ligneenCour = Replace(ligneenCour, "M06", "M6")
 			ligneenCour = Replace(ligneenCour, "M07", "M7")
@@ -353,7 +352,6 @@ Namespace SIMUL_CNC.FAST_CNC_Lathe
 				End If
 			End If
 
-			str = Replace(str, "T101", " " + "M6" + " " + "T1" + " ")
 			str = Replace(str, "T202", " " + "M6" + " " + "T2" + " ")
 			str = Replace(str, "T303", " " + "M6" + " " + "T3" + " ")
 			str = Replace(str, "T404", " " + "M6" + " " + "T4" + " ")
@@ -427,6 +425,7 @@ Namespace SIMUL_CNC.FAST_CNC_Lathe
 				str = Replace(str, "T18" + istr, "" + "M6" + " " + "T18")
 
 			Next
+			str = Replace(str, "T101", " " + "M6" + " " + "T1" + " ")
 			str = Replace(str, "T0112", " " + "M6" + " " + "T01" + " ")
 			str = Replace(str, "T0212", " " + "M6" + " " + "T02" + " ")
 			str = Replace(str, "T0312", " " + "M6" + " " + "T03" + " ")
@@ -492,7 +491,7 @@ Namespace SIMUL_CNC.FAST_CNC_Lathe
 			ligneenCour = Replace(ligneenCour, "M01", "M1")
 			ligneenCour = Replace(ligneenCour, "M02", "M2")
 			ligneenCour = Replace(ligneenCour, "M03", "M3")
-			ligneenCour = Replace(ligneenCour, "M04", "M3")
+			ligneenCour = Replace(ligneenCour, "M04", "M4")
 			ligneenCour = Replace(ligneenCour, "M05", "M5")
 			ligneenCour = Replace(ligneenCour, "M06", "M6")
 			ligneenCour = Replace(ligneenCour, "M07", "M7")
@@ -737,9 +736,7 @@ Namespace SIMUL_CNC.FAST_CNC_Lathe
 			ch = UCase(str)
 			Dim egale As Boolean = False
 			s = ch
-			' The loop stops one short of the length, so the last character is never examined or
-			' marked.
-			For i = 1 To s.Length - 1
+			For i = 1 To s.Length
 				car = Mid(s, i, 1)
 				If car = "=" Then
 					egale = True
@@ -793,7 +790,7 @@ Namespace SIMUL_CNC.FAST_CNC_Lathe
 			ch = UCase(str)
 
 			s = ch
-			For i = 1 To s.Length - 1
+			For i = 1 To s.Length
 				car = Mid(s, i, 1)
 				If car = "]" Then
 					trouveparentheses = 0
