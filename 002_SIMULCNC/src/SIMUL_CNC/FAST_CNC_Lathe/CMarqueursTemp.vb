@@ -18,9 +18,9 @@ Namespace SIMUL_CNC.FAST_CNC_Lathe
         Public ReadOnly Property time As Single
             Get
                 ' A zero or negative stored length returns 0 before the feed is used. Past this
-                ' gate the time uses the distance between the points, not LgDeplacement.
+                ' gate the time uses the stored LgDeplacement.
                 If LgDeplacement <= 0 Then Return 0
-                Return CSng(Math.Sqrt((_x - _x1) * (_x - _x1) + 0 + (_z - _z1) * (_z - _z1))) / (f / 60)
+                Return CSng(LgDeplacement / (f / 60))
 
             End Get
         End Property
