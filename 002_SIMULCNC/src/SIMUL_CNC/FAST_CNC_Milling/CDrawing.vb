@@ -20,6 +20,8 @@ Namespace SIMUL_CNC.FAST_CNC_Milling
             g.DrawEllipse(pen, Origine.X - (size / 2), Origine.Y - (size / 2), size, size)
             g.FillPie(Brosh, Origine.X - (size / 2), Origine.Y - (size / 2), size, size, 0, -90)
             g.FillPie(Brosh, Origine.X - (size / 2), Origine.Y - (size / 2), size, size, 90, 90)
+            pen.Dispose()
+            Brosh.Dispose()
         End Sub
         Public Sub PaintTool(ByVal g As Graphics, ByVal Origine As PointF, ByVal zoom As Single)
             ' A TrajectEvol of -1 draws nothing.
@@ -29,6 +31,7 @@ Namespace SIMUL_CNC.FAST_CNC_Milling
             ' The position follows zoom and the same Y flip as CEntityF.Paint. The 2-pixel circle
             ' does not scale.
             g.DrawEllipse(pen, Origine.X + ((EngineMilling.Traject(EngineMilling.TrajectEvol).X * zoom) - rayon), Origine.Y - ((EngineMilling.Traject(EngineMilling.TrajectEvol).Y * zoom) + rayon), rayon * 2, rayon * 2)
+            pen.Dispose()
         End Sub
 
     End Class
