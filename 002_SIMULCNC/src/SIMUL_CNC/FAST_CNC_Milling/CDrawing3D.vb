@@ -49,7 +49,7 @@ Public Class CDrawing3D
         'p2 = Matrice x P3D
         p2.X = Matrice(0, 0) * p.X + Matrice(1, 0) * p.Y + Matrice(2, 0) * p.Z
         p2.Y = Matrice(0, 1) * p.X + Matrice(1, 1) * p.Y + Matrice(2, 1) * p.Z
-        p2.Z = Matrice(0, 2) * p.Z + Matrice(1, 2) * p.Z + Matrice(2, 2) * p.Z
+        p2.Z = Matrice(0, 2) * p.X + Matrice(1, 2) * p.Y + Matrice(2, 2) * p.Z
         Dim p3 As New PointF()
         ' Perspective scale is Distance / (p2.Z + 200). With Distance 400, p2.Z = 0 gives 2 and
         ' p2.Z = 200 gives 1. p2.Z must stay above -200, or the divisor reaches zero or turns
@@ -84,12 +84,13 @@ Public Class CDrawing3D
                             ScreenPos = Return2DPoint(New Point3D(E.X, E.Y * -1, 0.0))
                             ScreenPos2 = Return2DPoint(New Point3D(E.X1, E.Y1 * -1, 0.0))
                         End If
-                        Dim p As New Pen(E.ColorTrait)
-                        ' Rapid (G0) moves are dashed to set them apart from cutting moves.
-                        If E.G2G3 = "G0" Then
-                            p.DashStyle = Drawing.Drawing2D.DashStyle.Dash
-                        End If
-                        g.DrawLine(p, ScreenPos, ScreenPos2)
+                        Using p As New Pen(E.ColorTrait)
+                            ' Rapid (G0) moves are dashed to set them apart from cutting moves.
+                            If E.G2G3 = "G0" Then
+                                p.DashStyle = Drawing.Drawing2D.DashStyle.Dash
+                            End If
+                            g.DrawLine(p, ScreenPos, ScreenPos2)
+                        End Using
                         ' The projected ends are stored on the entity for later use.
                         E.Xscreen1 = ScreenPos.X
                         E.Yscreen1 = ScreenPos.Y
@@ -123,7 +124,9 @@ Public Class CDrawing3D
                             If Not (j = 30) Then
                                 Dim ScreenPos As PointF = Return2DPoint(New Point3D(X, Y * -1, Z))
                                 Dim ScreenPos2 As PointF = Return2DPoint(New Point3D(X1, Y1 * -1, Z))
-                                g.DrawLine(New Pen(E.ColorTrait), ScreenPos, ScreenPos2)
+                                Using arcPen As New Pen(E.ColorTrait)
+                                    g.DrawLine(arcPen, ScreenPos, ScreenPos2)
+                                End Using
                             End If
                             X = X1
                             Y = Y1
@@ -134,7 +137,9 @@ Public Class CDrawing3D
                         Y1 = E.Extrem1.Y
                         Dim ScreenPos3 As PointF = Return2DPoint(New Point3D(X, Y * -1, Z))
                         Dim ScreenPos4 As PointF = Return2DPoint(New Point3D(X1, Y1 * -1, Z))
-                        g.DrawLine(New Pen(E.ColorTrait), ScreenPos3, ScreenPos4)
+                        Using endPen As New Pen(E.ColorTrait)
+                            g.DrawLine(endPen, ScreenPos3, ScreenPos4)
+                        End Using
                     Catch ex
                     End Try
                 End If
@@ -172,8 +177,10 @@ Public Class CDrawing3D
         ' Type 0 draws red and type 1 draws green. Any other type keeps the red pen from above.
         Select Case typetool
             Case 0
+                p.Dispose()
                 p = New Pen(System.Drawing.Color.Red)
             Case 1
+                p.Dispose()
                 p = New Pen(System.Drawing.Color.Green)
         End Select
 
@@ -223,6 +230,7 @@ Public Class CDrawing3D
         Dim ScreenPos3 As PointF = Return2DPoint(New Point3D(X, Y * -1, ZTraject))
         Dim ScreenPos4 As PointF = Return2DPoint(New Point3D(X1, Y1 * -1, ZTraject))
         g.DrawLine(p, ScreenPos3, ScreenPos4)
+        p.Dispose()
     End Sub
 End Class
 
