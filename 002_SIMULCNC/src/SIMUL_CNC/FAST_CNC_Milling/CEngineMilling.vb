@@ -453,9 +453,9 @@ Namespace SIMUL_CNC.FAST_CNC_Milling
                 Else
                     If isFonctionPercage(StrLigne) Then
                         G81_er_z = ThisPoint.Z
-                        If StrLigne.IndexOf("ER ") <> 0 Then G81_er_z = FunctionTools.TrouvevalLigne("ER", StrLigne)
+                        If StrLigne.IndexOf("ER") <> -1 Then G81_er_z = FunctionTools.TrouvevalLigne("ER", StrLigne)
                         G81_end_z = ThisPoint.Z
-                        If StrLigne.IndexOf("Z") <> 0 Then G81_end_z = FunctionTools.TrouvevalLigne("Z", StrLigne)
+                        If StrLigne.IndexOf("Z") <> -1 Then G81_end_z = FunctionTools.TrouvevalLigne("Z", StrLigne)
                         If StrLigne.IndexOf("G81 ") <> -1 Then ActualCycleG = "G81"
                         If StrLigne.IndexOf("G82 ") <> -1 Then ActualCycleG = "G82"
                         If StrLigne.IndexOf("G83 ") <> -1 Then ActualCycleG = "G83"
@@ -745,6 +745,7 @@ Namespace SIMUL_CNC.FAST_CNC_Milling
             Dim v As Boolean = False
             If St.IndexOf(fct & " ") <> -1 Then
                 If St.IndexOf("X") <> -1 Or St.IndexOf("Y") <> -1 Or St.IndexOf("Z") <> -1 Then
+                    v = True
                     If St.IndexOf("X") <> -1 Then OriginePoint.X = FunctionTools.TrouvevalLigne("X", St) Else OriginePoint.X = G55G59(renvoiNbOri(fct), 0)
                     If St.IndexOf("Y") <> -1 Then OriginePoint.Y = FunctionTools.TrouvevalLigne("Y", St) Else OriginePoint.Y = G55G59(renvoiNbOri(fct), 1)
                     If St.IndexOf("Z") <> -1 Then
@@ -1263,7 +1264,7 @@ Namespace SIMUL_CNC.FAST_CNC_Milling
             linx4.RAYON = Rayon
             linx4.T = ToolActive
             Entitys.Add(linx4)
-            Dim linx5 As CEntityF = New CEntityF(3)
+            Dim linx5 As CEntityF = New CEntityF(1)
             linx5.X = OldPoint.X
             linx5.Y = OldPoint.Y
             linx5.Z = OldPoint.Z
@@ -1509,7 +1510,7 @@ Namespace SIMUL_CNC.FAST_CNC_Milling
                 TpCircln4.RAYON = r
                 TpCircln4.AngelDep = 180
                 TpCircln4.AngelEcart = 90 : TpCircln4.ColorTrait = c
-                TpCircln3.T = ToolActive
+                TpCircln4.T = ToolActive
                 Entitys.Add(TpCircln4)
                 TpCircln4 = TpCircln4.Clone
                 TpCircln4.Z = Z2 : TpCircln4.Z1 = Z2
@@ -1830,9 +1831,9 @@ Namespace SIMUL_CNC.FAST_CNC_Milling
 
             If z1 <> z2 Then
                 If G0 Then
-                    longQ = (z1 - z2) / Fix(longX / 4)
+                    longQ = (z2 - z1) / Math.Max(1, Math.Ceiling(longX / 4))
                 Else
-                    longQ = (z1 - z2) / Fix(longX / 2)
+                    longQ = (z2 - z1) / Math.Max(1, Math.Ceiling(longX / 2))
                 End If
             Else
 
@@ -2142,6 +2143,7 @@ Namespace SIMUL_CNC.FAST_CNC_Milling
             ServiceDrawing.PaintOrigine(grp, origine)
 
             grp.EndContainer(p1)
+            grp.Dispose()
             Return ft
         End Function
 
