@@ -324,9 +324,9 @@ Namespace SIMUL_CNC.FAST_CNC_Milling
             Dim Point1 As PointF
             Dim Ret As Boolean = False
             If FunctionGeo.distancepyta(Me.X, Me.Y, M.X, M.Y) < RAYON Then
-                Point1.X = Extrem1.X
-                Point1.Y = Extrem1.Y
-                For i As Integer = 30 To 1 Step -1
+                Point1.X = Me.ExtremByEcart(30).X
+                Point1.Y = Me.ExtremByEcart(30).Y
+                For i As Integer = 29 To 0 Step -1
                     Dim pts As PointF = Me.ExtremByEcart(i)
                     Dim x As Single = pts.X
                     Dim y As Single = pts.Y
@@ -354,7 +354,7 @@ Namespace SIMUL_CNC.FAST_CNC_Milling
             Return Ret
         End Function
         ''' <summary>
-        ''' Recognises only 90-degree arcs starting at 0, 180 or 270, using the quadrant of the
+        ''' Recognises only 90-degree arcs starting at 0, 90, 180 or 270, using the quadrant of the
         ''' point seen from the centre. Any other arc gives False.
         ''' </summary>
         Public Function MouseOnAngle(ByVal M As PointF) As Boolean
@@ -366,7 +366,7 @@ Namespace SIMUL_CNC.FAST_CNC_Milling
                 Return True
             ElseIf Math.Round(_AngelDep) = 270 And Math.Round(_AngelEcart) = 90 AndAlso a > 0 And a < 90 Then
                 Return True
-            ElseIf Math.Round(_AngelDep) = 270 And Math.Round(_AngelEcart) = 90 AndAlso a > 270 And a < 360 Then
+            ElseIf Math.Round(_AngelDep) = 90 And Math.Round(_AngelEcart) = 90 AndAlso a > 180 And a < 270 Then
                 Return True
             End If
             Return False
@@ -484,6 +484,8 @@ Namespace SIMUL_CNC.FAST_CNC_Milling
                 End If
 
             Catch ex As Exception
+            Finally
+                pen.Dispose()
             End Try
         End Sub
         ''' <summary>
