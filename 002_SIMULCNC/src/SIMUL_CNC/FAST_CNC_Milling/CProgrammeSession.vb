@@ -57,7 +57,7 @@ Public Class CProgrammeSession
                 ' Spaces are removed so the token rewrites in NettoyeLigne see words joined up; "G
                 ' 01" becomes "G01" and then "G1".
                 ChaineTravail = ChaineTravail.Replace(" ", "")
-                ChaineTravail = ChaineTravail.Replace(" ", "")
+                ChaineTravail = ChaineTravail.Replace(vbTab, "")
                 ChaineTravail = ChaineTravail.Trim
 
                 ChaineTravail = NettoyeLigne(ChaineTravail)
@@ -152,7 +152,7 @@ Public Class CProgrammeSession
         ChaineTravail = Replace(ChaineTravail, "M01", "M1")
         ChaineTravail = Replace(ChaineTravail, "M02", "M2")
         ChaineTravail = Replace(ChaineTravail, "M03", "M3")
-        ChaineTravail = Replace(ChaineTravail, "M04", "M3")
+        ChaineTravail = Replace(ChaineTravail, "M04", "M4")
         ChaineTravail = Replace(ChaineTravail, "M05", "M5")
         ChaineTravail = Replace(ChaineTravail, "M06", "M6")
         ChaineTravail = Replace(ChaineTravail, "M07", "M7")
@@ -327,7 +327,7 @@ Public Class CProgrammeSession
         Ok = 0
         i = 1
         Pp = ChaineTravail.Length
-        While i < Pp
+        While i <= Pp
             C = Mid(ChaineTravail, i, 1)
             If C = ")" Then Ok = 0
             If Ok = 1 Then
@@ -357,7 +357,7 @@ Public Class CProgrammeSession
         Ok = 0
         i = 1
         Pp = ChaineTravail.Length
-        While i < Pp
+        While i <= Pp
             C = Mid(ChaineTravail, i, 1)
             If C = "]" Then Ok = 0
             If Ok = 1 Then
