@@ -134,6 +134,7 @@ Partial Public Class FormPrincipale
                     End If
                     lignep1.X = lignep2.X + lignep1.X
                     lignep1.Y = lignep2.Y + lignep1.Y
+                    lignep1.Z = lignep2.Z + lignep1.Z
                 Else
                     If lignep1.X = -0.001F Then
                         lignep1.X = lignep2.X
@@ -194,8 +195,8 @@ Partial Public Class FormPrincipale
 
     Private Sub traite_changement_outil()
 
-        ' A tool change always cancels correction 41.
-        If lignep1.M6 = 6 And progr.CORRECTION = 41 Or lignep1.M6 = 6 And progr.CORRECTION = 41 Then progr.CORRECTION = 40
+        ' A tool change always cancels correction 41 or 42.
+        If lignep1.M6 = 6 And progr.CORRECTION = 41 Or lignep1.M6 = 6 And progr.CORRECTION = 42 Then progr.CORRECTION = 40
         If lignep1.M6 = 6 Then
             ' alors cette opération va consister a générer le changement d'outil
             If typecnc2.SelectedIndex = 0 Then
@@ -335,7 +336,7 @@ Partial Public Class FormPrincipale
         Dim pointx, pointy As Single
         dist = 0
         If stepZ <> 0 Then
-            stepZ = stepZ / (distance / 3)
+            stepZ = stepZ / distance
         End If
         Dim stepreverse As Short = 1
         ' Cancelling the correction (40) starts with writing switched off. For tool radius 4, the
@@ -451,8 +452,8 @@ Partial Public Class FormPrincipale
         If a2 < 0 Then a2 = a2 * -1
         rapcirc = a2 / 360
         rapcirc = circonf * rapcirc
-        distancet = distancet + angdecal
-        timet = timet + (print_ang * vitesse_mr_seconde)
+        distancet = distancet + rapcirc
+        timet = timet + (rapcirc * vitesse_mr_seconde)
         ' One point per 5° of sweep, rounded up. A 90° sweep gives 18 points and a 92° sweep gives
         ' 19. Z stays at lignep1.Z, so the arc is flat.
         While tmp > 0
@@ -521,8 +522,8 @@ Partial Public Class FormPrincipale
         If a2 < 0 Then a2 = a2 * -1
         rapcirc = a2 / 360
         rapcirc = circonf * rapcirc
-        distancet = distancet + angdecal
-        timet = timet + (print_ang * vitesse_mr_seconde)
+        distancet = distancet + rapcirc
+        timet = timet + (rapcirc * vitesse_mr_seconde)
         If tmp < 0 Then angdecal = -5 * radians
         If tmp < 0 Then tmp = tmp * -1
         While tmp > 0
