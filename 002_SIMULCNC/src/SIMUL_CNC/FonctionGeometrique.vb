@@ -107,7 +107,7 @@ Module FonctionGeometrique
         Else
             Dim B As Single
             B = (DY1 * DX2 + DY2 * DX1 * -1.0F) / (DX2 - DX1)
-            TROUVEAB = (DY1 - B) / DX1
+            TROUVEAB = (DY2 - DY1) / (DX2 - DX1)
         End If
     End Function
 
