@@ -218,6 +218,7 @@ Partial Public Class Formdessin
             pas1 = pas1 + pas / 2
         End While
         e.DrawLine(penc, origine.Left + pt1.X * zoom, origine.Top - pt1.Y * zoom, origine.Left + x2 * zoom, origine.Top - y2 * zoom)
+        penc.Dispose()
 
 
     End Sub
