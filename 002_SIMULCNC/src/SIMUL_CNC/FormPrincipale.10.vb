@@ -88,7 +88,9 @@ Partial Class FormPrincipale
             If AutoLoad > 0 And AutoLoad < 16 Then
                 Dim fichload As String = Application.StartupPath & "\load\load 0" & AutoLoad & ".jpg"
                 If System.IO.File.Exists(fichload) = True Then
+                    Dim ancienneImage As Image = PicLoad.Image
                     PicLoad.Image = Image.FromFile(fichload)
+                    If ancienneImage IsNot Nothing Then ancienneImage.Dispose()
                     PicLoad.Refresh()
                 End If
             End If
@@ -935,8 +937,8 @@ Partial Class FormPrincipale
     Private Sub numauto()
         Dim ch As String
         ch = progaffich.Text
-        Dim noligne As Short
-        Dim newligne As Short
+        Dim noligne As Integer
+        Dim newligne As Integer
         Dim lencar As Long
         Dim intnewligne As String
         newligne = 5
