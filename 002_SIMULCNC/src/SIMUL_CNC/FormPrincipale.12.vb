@@ -125,17 +125,19 @@ Partial Public Class FormPrincipale
         Dim buf As String = Str
         Dim t_prog As String = Str
         Try
-            Dim fs As Stream = File.OpenRead(xfile)
+            Using fs As Stream = File.OpenRead(xfile)
             ' The file is read as ASCII, so bytes above 127 do not come through as read.
-            Dim sr As StreamReader = New StreamReader(fs, System.Text.Encoding.ASCII)
+            Using sr As StreamReader = New StreamReader(fs, System.Text.Encoding.ASCII)
             sr.BaseStream.Seek(0, SeekOrigin.Begin)
-            Dim j As Short = 0
+            Dim j As Integer = 0
             While sr.Peek > -1
                 Dim lines As String = sr.Peek
                 buf = sr.ReadLine
                 t_prog = t_prog + buf + Str
                 j = j + 1
             End While
+            End Using
+            End Using
         Catch ex As Exception
 
         End Try
@@ -564,10 +566,11 @@ Partial Public Class FormPrincipale
                 myBrush.Color = Color.Gray
             End If
             If NumberBtn = 0 Then
-                e.Graphics.DrawImage(Image.FromFile(ImgStartP), btnStart)
+                DrawImageFile(e.Graphics, ImgStartP, btnStart)
             Else
-                e.Graphics.DrawImage(Image.FromFile(ImgStart), btnStart)
+                DrawImageFile(e.Graphics, ImgStart, btnStart)
             End If
+            myBrush.Dispose()
         End If
         If System.IO.File.Exists(ImgStop) Then
             btnStop.X = btnStart.X
@@ -577,10 +580,11 @@ Partial Public Class FormPrincipale
                 myBrush.Color = Color.Gray
             End If
             If NumberBtn = 1 Then
-                e.Graphics.DrawImage(Image.FromFile(ImgStopP), btnStop)
+                DrawImageFile(e.Graphics, ImgStopP, btnStop)
             Else
-                e.Graphics.DrawImage(Image.FromFile(ImgStop), btnStop)
+                DrawImageFile(e.Graphics, ImgStop, btnStop)
             End If
+            myBrush.Dispose()
         End If
         If MODE_DEMO = False Then
             If System.IO.File.Exists(ImgStep) Then
@@ -591,10 +595,11 @@ Partial Public Class FormPrincipale
                     myBrush.Color = Color.Gray
                 End If
                 If NumberBtn = 2 Then
-                    e.Graphics.DrawImage(Image.FromFile(ImgStepP), btnStep)
+                    DrawImageFile(e.Graphics, ImgStepP, btnStep)
                 Else
-                    e.Graphics.DrawImage(Image.FromFile(ImgStep), btnStep)
+                    DrawImageFile(e.Graphics, ImgStep, btnStep)
                 End If
+                myBrush.Dispose()
             End If
         Else
             ' In demo mode the step image is not drawn. Its rectangle is moved to Y 500 rather
@@ -609,8 +614,15 @@ Partial Public Class FormPrincipale
         btnEncoche.X = encoche_ptsb.X - 7
         btnEncoche.Y = encoche_ptsb.Y - 7
         If System.IO.File.Exists(ImgEncoche) Then
-            e.Graphics.DrawImage(Image.FromFile(ImgEncoche), btnEncoche)
+            DrawImageFile(e.Graphics, ImgEncoche, btnEncoche)
         End If
+        myFont.Dispose()
+        stringFormat.Dispose()
+    End Sub
+    Private Sub DrawImageFile(ByVal g As Graphics, ByVal path As String, ByVal rect As Rectangle)
+        Using img As Image = Image.FromFile(path)
+            g.DrawImage(img, rect)
+        End Using
     End Sub
     Private Sub PictureInterface_MouseDown(sender As System.Object, e As System.Windows.Forms.MouseEventArgs) Handles PictureInterface.MouseDown
         ' A drag of the feed dial can only start left of x = 200. The start x and value are saved
