@@ -604,7 +604,7 @@ Partial Public Class FormPrincipale
             SaveFileDialog1.Title = "Save as"
             SaveFileDialog1.Filter = "Programs ISO(*.iso)|*.iso|Fichiers CNC LASER (*.lst)|*.lst  |Fichiers TEXTES(*.txt)|*.txt|Fichiers NC(*.NC)|*.NC|All files (*.*)|*.*"
 
-            SaveFileDialog1.ShowDialog()
+            If SaveFileDialog1.ShowDialog() <> Windows.Forms.DialogResult.OK Then Exit Sub
 
             ' An empty file name ends the method without writing anything.
             If SaveFileDialog1.FileName = "" Then Exit Sub
@@ -697,9 +697,9 @@ Partial Public Class FormPrincipale
 
         C_OUVRIR.Title = "Open program"
         C_OUVRIR.FilterIndex = 1
-        C_OUVRIR.Filter = "All files (*.*)|*.*|iso files (*.iso)|*.iso|Files CNC LASER (*.lst)|*.lst|Files NC(*.NC)|*.NC|Files CNC(*.CNC)|*.CNC|Files DIN(*.DIN)|*.CNCDIN"
+        C_OUVRIR.Filter = "All files (*.*)|*.*|iso files (*.iso)|*.iso|Files CNC LASER (*.lst)|*.lst|Files NC(*.NC)|*.NC|Files CNC(*.CNC)|*.CNC|Files DIN(*.DIN)|*.DIN"
 
-        C_OUVRIR.ShowDialog()
+        If C_OUVRIR.ShowDialog() <> Windows.Forms.DialogResult.OK Then Exit Sub
         If C_OUVRIR.FileName <> "" Then
             ' Resetting subProgramme to -1 before reading turns on sub-program detection in
             ' lectureFILE.
@@ -713,8 +713,8 @@ Partial Public Class FormPrincipale
 
 
             C_OUVRIR.Dispose()
-            Labelprog.Text = xpath
             Call lectureFILE(xpath)
+            Labelprog.Text = xpath
             Call openfiletool()
 
 
@@ -944,12 +944,12 @@ Partial Public Class FormPrincipale
         Dim liernoline As String = vbNewLine
         Dim progtexte As String = prog.Text & liernoline
         Dim n1 As Long
-        Dim nbchar As Short
-        Dim ps2 As Short
+        Dim nbchar As Integer
+        Dim ps2 As Integer
 
         Dim finsteN As String
 
-        Dim positionN As Short
+        Dim positionN As Integer
         Dim cut As String
 
         finsteN = sautG79N
@@ -970,17 +970,17 @@ Partial Public Class FormPrincipale
 
 
             If ps2 < 0 Then
-
+                stoppro = 1
                 Exit Function
             End If
             cut = Mid(progtexte, positionN + 1, ps2 + 1 - positionN)
             cut = LTrim(cut)
-            ' This is a substring test, so with sautG79N = "12" a line holding N120 also matches.
-            ' Lines holding G79 are skipped.
-            If cut.IndexOf(finsteN) <> -1 And cut.IndexOf("G79") = -1 Then
+            ' The number must not run on into another digit, so with sautG79N = "12" a line holding
+            ' N120 does not match. Lines holding G79 are skipped.
+            If ContientEntete(cut, finsteN) And cut.IndexOf("G79") = -1 Then
                 variablebox.Text = variablebox.Text & cut & liernoline
                 ' The return value is the character offset where the matching line starts. A match
-                ' on the first line returns 0, the same as no match.
+                ' on the first line returns 0.
                 Return positionN 'ligne trouvé
             End If
             ps2 = ps2 + 1
