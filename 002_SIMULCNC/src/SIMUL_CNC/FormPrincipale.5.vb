@@ -22,7 +22,7 @@ Partial Public Class FormPrincipale
 #Region "Traduction sous-programme appel (G77)"
     Friend Sub traductionG77(ByVal ND As Integer, ByVal NF As Integer)
         Dim debutm As String
-        Dim n0, n2, NT, x As Short
+        Dim n0, n2, NT, x As Integer
         Dim lign, textp As String
         Dim passag As Short
         Dim ND3, NF3 As String
@@ -80,7 +80,7 @@ Partial Public Class FormPrincipale
     Friend Sub traductionM98(ByVal P As Short)
         On Error Resume Next
         Dim debutm As String
-        Dim n0, n2, NT, x As Short
+        Dim n0, n2, NT, x As Integer
         Dim lign, textp As String
         Dim passag As Short
         Dim O7, O7a, O7b, O7c, O7d As String
@@ -126,7 +126,7 @@ Partial Public Class FormPrincipale
             lign = Mid(textp, n0 + 1, (NT + 1 - n0))
             lign = LTrim(lign)
             ' Four header forms are accepted; for P = 6 these are "O6", "O06", ":6" and ":06".
-            If lign.IndexOf(O7) >= 0 Or lign.IndexOf(O7b) >= 0 Or lign.IndexOf(O7a) >= 0 Or lign.IndexOf(O7c) >= 0 Then
+            If ContientEntete(lign, O7) Or ContientEntete(lign, O7b) Or ContientEntete(lign, O7a) Or ContientEntete(lign, O7c) Then
                 passag = 1 'debut du sous-programme trouvé
             End If
             If passag <> 0 Then
@@ -140,6 +140,16 @@ Partial Public Class FormPrincipale
             x = x + 1
         End While
     End Sub
+
+    Private Function ContientEntete(ByVal lign As String, ByVal entete As String) As Boolean
+        Dim p As Integer = lign.IndexOf(entete)
+        While p >= 0
+            Dim fin As Integer = p + entete.Length
+            If fin >= lign.Length OrElse Not Char.IsDigit(lign(fin)) Then Return True
+            p = lign.IndexOf(entete, p + 1)
+        End While
+        Return False
+    End Function
 #End Region
 
 #Region "Affichage des derniers fichiers lu"
@@ -342,7 +352,7 @@ Partial Public Class FormPrincipale
 
             Dim n2, NT, donc As Long
             Dim textp, lign As String
-            Dim K, i As Short
+            Dim K, i As Integer
             Dim NbLigne As Integer
 
             InitVariables()
