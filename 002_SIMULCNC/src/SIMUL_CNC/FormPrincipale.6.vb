@@ -95,7 +95,7 @@ Partial Public Class FormPrincipale
                 ' IndexOf returned -1, meaning no further space, so this is the last word of the
                 ' line.
                 If i = 0 Then
-                    i = p.Length
+                    i = c.Length + 1
                     nd = 1
                 End If
                 gy = Mid(c, j, i - j)
@@ -233,7 +233,6 @@ Partial Public Class FormPrincipale
                             lignep1.Gtournage = 64
                         End If
                         If reponse = 45 Then
-                            lignep1.pocheg45 = 45
                             If charge_parametre.DicoCNC.Contains("cyclepoche") AndAlso charge_parametre.DicoCNC.Item("cyclepoche").ToString() = "G45" Then
                                 lignep1.pocheg45 = 45
                             End If
@@ -255,7 +254,7 @@ Partial Public Class FormPrincipale
                     Case "E"
                         ' Word order matters here too. EB counts as the pocket radius only if G45
                         ' came earlier on the line; otherwise it is scaled into lignep1.EB. EF
-                        ' sets EB without scaling.
+                        ' is kept in lignep1.EF.
                         If Mid(gy, 1, 2) = "EB" And lignep1.pocheg45 <> 45 Then
                             lignep1.EB = Val(Mid(gy, 3)) * similzoom
                         End If
@@ -263,7 +262,7 @@ Partial Public Class FormPrincipale
                             lignep1.pocheg45r = Val(Mid(gy, 3))
                         End If
                         If Mid(gy, 1, 2) = "EF" Then
-                            lignep1.EB = Val(Mid(gy, 3))
+                            lignep1.EF = Val(Mid(gy, 3))
                         End If
                         If Mid(gy, 1, 2) = "EX" And lignep1.pocheg45 = 45 Then
                             lignep1.pocheg45EX = Val(Mid(gy, 3)) * similzoom
@@ -307,7 +306,7 @@ Partial Public Class FormPrincipale
                         End If
                         If (typecnc2.SelectedIndex = 0) Or (typecnc2.SelectedIndex = 2) Then
                             If progr.g17g18g19 = 0 Or progr.g17g18g19 = 17 Then
-                                lignep1.Y = Val(Mid(gy, 2)) * similzoom
+                                lignep1.Y = (Val(Mid(gy, 2)) + Ydec) * similzoom
                             End If
                             If progr.g17g18g19 = 18 Then
                                 lignep1.Z = Val(Mid(gy, 2)) * similzoom
@@ -374,7 +373,7 @@ Partial Public Class FormPrincipale
 
                     Case "R"
                         If lignep1.pocheg87 = 87 And typecnc2.SelectedIndex = 0 Then
-                            lignep1.pocheg45r = Val(Mid(gy, 2)) * similzoom
+                            lignep1.pocheg87r = Val(Mid(gy, 2)) * similzoom
                         End If
                         lignep1.R = Val(Mid(gy, 2)) * similzoom
                     Case "M"
@@ -453,7 +452,7 @@ Partial Public Class FormPrincipale
                 lignep1.I = lignep1.I + Xdec                       'ok experience du 131010
                 lignep1.j = lignep1.j + Ydec
             End If
-            If lignep1.G = 3 And lignep1.G = 2 Then
+            If lignep1.G = 3 Or lignep1.G = 2 Then
                 If charge_parametre.DicoCNC.Item("ijk").ToString() = "relatif" And typecnc2.SelectedIndex = 0 And lignep1.X = -0.001F And lignep1.Y = -0.001F And lignep1.R <> -0.001F And lignep1.I <> -0.001F And lignep1.j <> -0.001F Then
                     lignep1.I = lignep2.X + lignep1.I                    'ok experience du 131010
                     lignep1.j = lignep2.Y + lignep1.j
