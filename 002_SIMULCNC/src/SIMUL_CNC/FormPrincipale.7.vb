@@ -92,11 +92,13 @@ Partial Public Class FormPrincipale
                     ppar = "#" & exten
                     retour = retour.Replace(ppar, resa)
                     vtext = 0
+                    exten = ""
                 End If
             End If
             If vtext = 0 And Mid(p, i, 1) = "#" Then vtext = 1
 
         Next
+        If vtext = 1 Then retour = retour.Replace("#" & exten, param(Val(exten)))
         Return retour
     End Function
     ''' <summary>
