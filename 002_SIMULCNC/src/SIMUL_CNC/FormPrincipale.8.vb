@@ -149,9 +149,11 @@ Partial Public Class FormPrincipale
                 If long0 < 0 Then
                     long0 = long0 * -1
                 End If
-                temps = 60 / speed
                 distancet = distancet + long0
-                timet = timet + (long0 * temps)
+                If speed <> 0 Then
+                    temps = 60 / speed
+                    timet = timet + (long0 * temps)
+                End If
                 ' sens du parcours si absolu inversion nécessaire
                 If progr.ABSOLUE = 91 Then
                     If lignep1.X = -0.001 Then
