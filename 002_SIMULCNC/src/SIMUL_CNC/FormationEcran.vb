@@ -96,7 +96,9 @@ Public Class FormationEcran
         cTexte = cTexte.Replace("[br]", vbCrLf)
         cTexte = cTexte.Replace("[Br]", vbCrLf)
         LabelComment.Text = cTexte
+        Dim ancienneImage As Image = PictureEcran.Image
         PictureEcran.Image = Nothing
+        If ancienneImage IsNot Nothing Then ancienneImage.Dispose()
         Try
             PictureEcran.Image = Image.FromFile(Application.StartupPath & "/formationdata/" & imagetuto(IDTuto))
         Catch ex As Exception
