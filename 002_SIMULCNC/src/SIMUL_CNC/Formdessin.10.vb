@@ -38,11 +38,9 @@ Partial Public Class Formdessin
                 End If
                 If tableaudessin(4, ic) > z_ymaxi Then
                     z_ymaxi = tableaudessin(4, ic)
-                    If z_ymaxi > 2000 Then Stop
                 End If
                 If tableaudessin(6, ic) > z_ymaxi Then
                     z_ymaxi = tableaudessin(6, ic)
-                    If z_ymaxi > 2000 Then Stop
                 End If
                 If tableaudessin(4, ic) < z_ymini Then
                     z_ymini = tableaudessin(4, ic)
@@ -66,19 +64,15 @@ Partial Public Class Formdessin
                 If rayota < 150 Then
                     If tableaudessin(3, ic) + rayota > z_xmaxi Then
                         z_xmaxi = tableaudessin(3, ic) + rayota
-                        If z_ymaxi > 2000 Then Stop
                     End If
                     If tableaudessin(3, ic) - rayota > z_xmaxi Then
                         z_xmaxi = tableaudessin(3, ic) - rayota
-                        If z_ymaxi > 2000 Then Stop
                     End If
                     If tableaudessin(4, ic) + rayota > z_ymaxi Then
                         z_ymaxi = tableaudessin(4, ic) + rayota
-                        If z_ymaxi > 2000 Then Stop
                     End If
                     If tableaudessin(4, ic) - rayota > z_ymaxi Then
                         z_ymaxi = tableaudessin(4, ic) - rayota
-                        If z_ymaxi > 2000 Then Stop
                     End If
                     If tableaudessin(4, ic) + rayota < z_ymini Then
                         z_ymini = tableaudessin(4, ic) + rayota
@@ -178,7 +172,7 @@ Partial Public Class Formdessin
             pl.Y = fichierintersec(2, c)
             ' Only intersections that name cc in column 4 or 5, and that controleligneajust places
             ' on the line, are kept.
-            If (fichierintersec(4, c) = cc And controleligneajust(a, pl) = 1) Or (fichierintersec(5, c) = cc And controleligneajust(a, pl) = 1) Then
+            If fichierintersec(3, c) <> 255 And ((fichierintersec(4, c) = cc And controleligneajust(a, pl) = 1) Or (fichierintersec(5, c) = cc And controleligneajust(a, pl) = 1)) Then
                 ' Points equal to either endpoint at 2 decimals are skipped, since they would give
                 ' zero-length pieces.
                 If Round(fichierintersec(1, c), 2) <> Round(tableaudessin(3, cc), 2) Or Round(fichierintersec(2, c), 2) <> Round(tableaudessin(4, cc), 2) Then
@@ -314,7 +308,7 @@ Partial Public Class Formdessin
         '==============================================
         While fichierintersec(3, c) <> 0
             ' Unlike ajustage, points are not checked to lie on the circle.
-            If fichierintersec(4, c) = cc Or fichierintersec(5, c) = cc Then
+            If fichierintersec(3, c) <> 255 And (fichierintersec(4, c) = cc Or fichierintersec(5, c) = cc) Then
                 flexo(ci, 1) = fichierintersec(1, c) : flexo(ci, 2) = fichierintersec(2, c)
                 ' This value is later compared with agl2L of the click offset, so both must use
                 ' the same angular scale.
