@@ -53,7 +53,7 @@ Partial Public Class Formdessin
         '''''''''TROUVE les intersection SUR details'''''' 
         While fichierintersec(3, i) <> 0
 
-            If fichierintersec(4, i) = cc Or fichierintersec(5, i) = cc Then
+            If fichierintersec(3, i) <> 255 And (fichierintersec(4, i) = cc Or fichierintersec(5, i) = cc) Then
                 ' Intersections whose rounded value equals either mirrored end angle are skipped,
                 ' so the arc's own ends are not taken as cuts.
                 If (System.Math.Round((distancerayon(fichierintersec(1, i), fichierintersec(2, i), xyarc(3), xyarc(4), 0)), 2) <> System.Math.Round((xyarc(6)), 2)) And (System.Math.Round((distancerayon(fichierintersec(1, i), fichierintersec(2, i), xyarc(3), xyarc(4), 0)), 2) <> System.Math.Round((xyarc(7)), 2)) Then
@@ -80,7 +80,7 @@ Partial Public Class Formdessin
         pp = 0
         prive = area(0, 3)
         While area(pp, 4) <> 0
-            If area(pp, 3) > prive Then
+            If area(pp, 3) < prive Then
 
                 prive = area(pp, 3)
             End If
@@ -89,18 +89,18 @@ Partial Public Class Formdessin
         ydes = prive
         pp = 0
         ' Selection sort on column 3. Each pass runs to the row with column 4 = 0, copies the
-        ' smallest unused value into area1, marks it 2 and restarts at row 0. ydes holds the
-        ' maximum so that prive can be reset after each pass. area1 keeps only the value, not the
+        ' largest unused value into area1, marks it 2 and restarts at row 0. ydes holds the
+        ' minimum so that prive can be reset after each pass. area1 keeps only the value, not the
         ' point.
         While ni < pi
-            If area(pp, 3) <= prive And area(pp, 4) = 1 Then
-                pm = pp ' recupere id du plus petit
+            If area(pp, 3) >= prive And area(pp, 4) = 1 Then
+                pm = pp ' recupere id du plus grand
                 prive = area(pp, 3)
 
             End If
             If area(pp, 4) = 0 Then
                 xdes = 1
-                area1(ni, 3) = area(pm, 3) ' envoi le plus petit dans le nouveau tableaux
+                area1(ni, 3) = area(pm, 3) ' envoi le plus grand dans le nouveau tableaux
                 area1(ni, 4) = 1
                 area(pm, 4) = 2 'elliminer du tableau a ordonné
 
@@ -115,7 +115,7 @@ Partial Public Class Formdessin
                 xdes = 0
             End If
         End While
-        '''''''''''''''so area1() sur point orientation 0 a 360 degrées juste et triés'''''''
+        '''''''''''''''so area1() sur point orientation 360 a 0 degrées juste et triés'''''''
         '''''''''''''''fusionne les points trier pour arc juste'''''''
         'SI IL ON A DES DOUBLON DU A LA TOLERENCE DES POINTS EN ERREUR sans le centre et sans les conflis
         'NOUS LES SUPPRIME
@@ -155,7 +155,7 @@ Partial Public Class Formdessin
         End If
         Dim pkyui As Single
         ' Each baloney row is one piece: columns 1 to 3 hold the centre and radius, 5 the first
-        ' bound, 4 the second, and 6 = 1 while in use. With kept cuts a < b, the rows run xyarc(7)
+        ' bound, 4 the second, and 6 = 1 while in use. With kept cuts a > b, the rows run xyarc(7)
         ' to a, a to b, and b to xyarc(6). The zero row after them ends the list.
         baloney(0, 1) = xyarc(3) : baloney(0, 2) = xyarc(4) : baloney(0, 3) = xyarc(5) : baloney(0, 5) = xyarc(7) : baloney(0, 4) = vf(0, 3) : baloney(0, 6) = 1 : pkyui = vf(0, 3)
         pp = 1
