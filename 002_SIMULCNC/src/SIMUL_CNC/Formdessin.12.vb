@@ -10,8 +10,8 @@ Partial Public Class Formdessin
         deselectionne()
         If tableaudessin(3, XYCORDO(0, 1)) = 0 Then tableaudessin(3, XYCORDO(0, 1)) = 0.02
         If tableaudessin(5, XYCORDO(0, 1)) = 0 Then tableaudessin(5, XYCORDO(0, 1)) = 0.02
-        If tableaudessin(3, XYCORDO(0, 2)) = 0 Then tableaudessin(2, XYCORDO(0, 2)) = 0.02
-        If tableaudessin(5, XYCORDO(0, 2)) = 0 Then tableaudessin(2, XYCORDO(0, 2)) = 0.02
+        If tableaudessin(3, XYCORDO(0, 2)) = 0 Then tableaudessin(3, XYCORDO(0, 2)) = 0.02
+        If tableaudessin(5, XYCORDO(0, 2)) = 0 Then tableaudessin(5, XYCORDO(0, 2)) = 0.02
 
         Dim pointG, point1r1fin, point1r2fin, pointr As CadPoint
         Dim ptr1, ptr2 As CadLine
