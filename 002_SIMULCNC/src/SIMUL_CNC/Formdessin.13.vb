@@ -253,7 +253,7 @@ Partial Public Class Formdessin
         ' The two blocks mirror each other for point-then-line and line-then-point selection.
         ' Either way the free point goes into xh1/yh1 and the point l3 returned on the line goes
         ' into xh2/yh2.
-        If cotn(0) = 1 And cotn(1) = 2 And tableaudessin(1, cotfonc(1, 1)) = 1 Then
+        If cotn(0) = 1 AndAlso cotn(1) = 2 AndAlso tableaudessin(1, cotfonc(1, 1)) = 1 Then
             l1.p1.X = CType(tableaudessin(3, cotfonc(1, 1)), Single)
             l1.p1.Y = CType(tableaudessin(4, cotfonc(1, 1)), Single)
             l1.p2.X = CType(tableaudessin(5, cotfonc(1, 1)), Single)
@@ -267,7 +267,7 @@ Partial Public Class Formdessin
             yh2 = l3.Y
             err = 1
         End If
-        If cotn(1) = 1 And cotn(0) = 2 And tableaudessin(1, cotfonc(0, 1)) = 1 Then
+        If cotn(1) = 1 AndAlso cotn(0) = 2 AndAlso tableaudessin(1, cotfonc(0, 1)) = 1 Then
             l1.p1.X = CType(tableaudessin(3, cotfonc(0, 1)), Single)
             l1.p1.Y = CType(tableaudessin(4, cotfonc(0, 1)), Single)
             l1.p2.X = CType(tableaudessin(5, cotfonc(0, 1)), Single)
@@ -350,16 +350,16 @@ Partial Public Class Formdessin
 
         ' The circle centre, rows 3 and 4, is the second end, so the label measures point to
         ' centre, not point to rim.
-        If cotn(0) = 1 And cotn(1) = 2 And tableaudessin(1, cotfonc(1, 1)) = 2 Or _
-                cotn(0) = 1 And cotn(1) = 2 And tableaudessin(1, cotfonc(1, 1)) = 3 Then
+        If cotn(0) = 1 AndAlso cotn(1) = 2 AndAlso tableaudessin(1, cotfonc(1, 1)) = 2 Or _
+                cotn(0) = 1 AndAlso cotn(1) = 2 AndAlso tableaudessin(1, cotfonc(1, 1)) = 3 Then
             xh1 = CType(cotfonc(0, 1), Single)
             yh1 = CType(cotfonc(0, 2), Single)
             xh2 = CType(tableaudessin(3, cotfonc(1, 1)), Single)
             yh2 = CType(tableaudessin(4, cotfonc(1, 1)), Single)
             err = 1
         End If
-        If cotn(1) = 1 And cotn(0) = 2 And tableaudessin(1, cotfonc(0, 1)) = 2 Or _
-                cotn(1) = 1 And cotn(0) = 2 And tableaudessin(1, cotfonc(0, 1)) = 3 Then
+        If cotn(1) = 1 AndAlso cotn(0) = 2 AndAlso tableaudessin(1, cotfonc(0, 1)) = 2 Or _
+                cotn(1) = 1 AndAlso cotn(0) = 2 AndAlso tableaudessin(1, cotfonc(0, 1)) = 3 Then
             xh1 = CType(cotfonc(1, 1), Single)
             yh1 = CType(cotfonc(1, 2), Single)
             xh2 = CType(tableaudessin(3, cotfonc(0, 1)), Single)
