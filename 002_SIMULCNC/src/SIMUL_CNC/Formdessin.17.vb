@@ -294,7 +294,7 @@ Partial Public Class Formdessin
         Dim pen As New SolidBrush(Color.Black)
 
         Dim tempo(7) As Double
-        Dim fontsize As Short
+        Dim fontsize As Single
         Dim p As Short
         Dim cptcot As Short = 0
 
@@ -330,9 +330,9 @@ Partial Public Class Formdessin
                         .Graphics.RotateTransform(tempo(5) * -1)
                         .Graphics.TranslateTransform((tempo(1)) * -1, tempo(2) + cptcot)
                     End With
+                    newfont.Dispose()
                 Else
-                    ' The font follows the print scale: size 10 at a 1:2 scale becomes 5. fontsize
-                    ' is Short, so the product is rounded.
+                    ' The font follows the print scale: size 10 at a 1:2 scale becomes 5.
                     fontsize *= renvoieechelle()
 
                     x = fichierimprime(5) : y = fichierimprime(6)
@@ -349,12 +349,14 @@ Partial Public Class Formdessin
                         .Graphics.RotateTransform(tempo(5) * -1)
                         .Graphics.TranslateTransform(((tempo(1) - x) * renvoieechelle()) * -1, ((tempo(2) + y) * renvoieechelle()) * -1)
                     End With
+                    newfont.Dispose()
 
                 End If
 
             End If
             p = p + 1
         Loop
+        pen.Dispose()
         ' Annotations are printed first, then dimensions, then shapes, so later items cover
         ' earlier ones.
         Call dessinecotationimp(e)
