@@ -273,7 +273,7 @@ Partial Public Class Formdessin
                     GoTo jump
             End Select
             If Not u = -1 And u < 8 Then
-                tempoligne = Replace(tempoligne, ",", ".")
+                If Not u = 4 And Not u = 6 Then tempoligne = Replace(tempoligne, ",", ".")
                 ' Reverses the save mapping. This applies to every field of the block, so a "?",
                 ' "!" or "^" in any field reads back as Ø, ° or é.
                 tempoligne = Replace(tempoligne, "?", "Ø")
@@ -289,6 +289,7 @@ Partial Public Class Formdessin
             ' u reaches 8 once field 7 has been read, and only then is the block registered.
             If u = 8 Then
                 enregistrecotation(7, texteprovisoire(6))
+                u = -1
             End If
         End While
         texteprovisoire(0) = 0
