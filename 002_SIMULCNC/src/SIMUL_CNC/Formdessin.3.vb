@@ -74,8 +74,8 @@ Partial Public Class Formdessin
             If distancepyta(Me.PointEditOriginestart.X, Me.PointEditOriginestart.Y, e.X, e.Y) < 16 Then
 
                 Me.Dessin_image.Cursor = Cursors.Hand
-                Me.accrox = -1000
-                Me.accroy = -1000
+                Me.accrox = -10000
+                Me.accroy = -10000
                 Exit Sub
             End If
 
@@ -91,7 +91,7 @@ Partial Public Class Formdessin
             If outil = 36 Then
                 clickoutil = 1
             End If
-            If (outil <> 9 Or outil <> 40) Then
+            If (outil <> 9 And outil <> 40) Then
                 texteprovisoire(0) = 0 'permet de supprimer la renseigne cotatat position
             End If
             initialoutil()
@@ -211,10 +211,11 @@ Partial Public Class Formdessin
         If Messages IsNot Nothing Then
             Dim fontDrawString As Font = New Font(FontFamily.GenericSansSerif, 12, FontStyle.Regular, GraphicsUnit.Pixel)
 
-            ' Mid from position 200 keeps the text from character 200 on. A 250-character message
-            ' becomes 51 characters.
-            If Messages.Length > 200 Then Messages = Mid(Messages, 200) 'verifie la taile max
+            ' Mid from position 1 keeps the first 200 characters. A 250-character message
+            ' becomes 200 characters.
+            If Messages.Length > 200 Then Messages = Mid(Messages, 1, 200) 'verifie la taile max
             e.Graphics.DrawString(Messages, fontDrawString, Brushes.BlueViolet, 50, 10)
+            fontDrawString.Dispose()
 
         End If
 
@@ -235,9 +236,12 @@ Partial Public Class Formdessin
             ' The snap label sits 15 px right of and 14 px above the marker, on a semi-transparent
             ' white box.
             Dim RectMouse As New Rectangle(Me.accrocherond.Left + 15, Me.accrocherond.Top - 14, 10 * 10, 18)
-            e.Graphics.FillRectangle(New SolidBrush(Color.FromArgb(180, Color.White)), RectMouse)
+            Using BrushMouse As New SolidBrush(Color.FromArgb(180, Color.White))
+                e.Graphics.FillRectangle(BrushMouse, RectMouse)
+            End Using
             e.Graphics.DrawString(messou, fontdraw, Brushes.Black, RectMouse)
         End If
+        fontdraw.Dispose()
 
         DrawHelpForDemo(e)
     End Sub
@@ -270,7 +274,10 @@ Partial Public Class Formdessin
             MyRectangleF.Height = ImageHelp.Height
 
             Dim HelpSTR As String = HelpStart()
-            e.Graphics.DrawString(HelpSTR, New Font("Arial", 10, FontStyle.Regular), Brushes.Black, MyRectangleF, ConTent)
+            Using HelpFont As New Font("Arial", 10, FontStyle.Regular)
+                e.Graphics.DrawString(HelpSTR, HelpFont, Brushes.Black, MyRectangleF, ConTent)
+            End Using
+            ImageHelp.Dispose()
         End If
     End Sub
     ''' <summary>
@@ -357,9 +364,9 @@ Partial Public Class Formdessin
             End If
             Dim dimh As Integer = Me.origine.Left + (xyzActual.X * zoom)
             Dim dimV As Double = Me.origine.Top - (xyzActual.Y * zoom)
-            ' Integer conversion rounds the extents. 10.6 becomes 11.
-            Dim distanceL As Integer = xyzHaut.X - xyzBas.X
-            Dim distanceH As Integer = xyzHaut.Y - xyzBas.Y
+            ' The extents keep their fractional part. 10.6 stays 10.6.
+            Dim distanceL As Double = xyzHaut.X - xyzBas.X
+            Dim distanceH As Double = xyzHaut.Y - xyzBas.Y
             If distanceL < 0 Then
                 distanceL = distanceL * -1
             End If
@@ -379,6 +386,7 @@ Partial Public Class Formdessin
                 .Graphics.FillRectangle(Drawing.Brushes.Gainsboro, RectangleBrut)
                 .Graphics.DrawRectangle(peDash, RectangleBrut)
             End With
+            peDash.Dispose()
         End If
 
 
@@ -495,6 +503,7 @@ Partial Public Class Formdessin
                         .Graphics.RotateTransform(-xyzeditor(5))
                         .Graphics.TranslateTransform(-((xyzeditor(1) * zoom) + Me.origine.Left), -(Me.origine.Top - ((xyzeditor(2) + I) * zoom)))
                     End With
+                    fontdraw.Dispose()
                 End If
 
                 'renvoie la position de la cotation
@@ -543,8 +552,11 @@ Partial Public Class Formdessin
                 .Graphics.RotateTransform(-xyzeditor(5))
                 .Graphics.TranslateTransform(-((xyzeditor(1) * zoom) + Me.origine.Left), -(Me.origine.Top - ((xyzeditor(2) + I) * zoom)))
             End With
+            fontdraw.Dispose()
 
         End If
+        cotationText.Dispose()
+        cotationTextEdit.Dispose()
     End Sub
     ' --------------------------------- Dessine Line Edit Editer --------------------------------------------
     Private Sub DESSINE_Edit_Ligne_Programme(e As PaintEventArgs)
