@@ -29,6 +29,11 @@ Partial Public Class Formdessin
                 tb(5) = Val(textcotation(i, 5))
                 textcotation(i, 7) = Replace(textcotation(i, 7), ",", ".", 1, -1)
                 tb(7) = Val(textcotation(i, 7))
+                If fichiercotation(1, i) = 7 Then
+                    tb(1) = tb(1) / renvoieechelle() + fichierimprime(5)
+                    tb(2) = tb(2) / renvoieechelle() + fichierimprime(6)
+                    zz = zz / renvoieechelle()
+                End If
 
                 xyc(2) = tb(1)
                 xyc(3) = tb(2)
@@ -86,9 +91,8 @@ Partial Public Class Formdessin
     End Function
     Private Sub enregistrecotation(ByRef t As Short,
                                  ByVal cota As String)
-        ' Any error in this sub is skipped and the next statement runs, so a failed step can leave
-        ' a slot partly written.
-        On Error Resume Next
+        ' An error while writing the slot gives the slot back and keeps the pending dimension.
+        On Error GoTo echec
         Dim c As Short
         Dim d As Short = -1
         While fichiercotation(1, c) <> 0
@@ -190,6 +194,7 @@ Partial Public Class Formdessin
                 fichiercotation(10, c) = PXYcotation(10)
                 fichiercotation(11, c) = PXYcotation(11)
         End Select
+        On Error GoTo 0
         ' After saving, the pending dimension state is reset so the next click starts a new one.
         Dessin_image.Refresh()
         clickoutil = 0
@@ -199,6 +204,9 @@ Partial Public Class Formdessin
         cotn(3) = 0
         deselectionne()
         texteprovisoire(0) = 0
+        Exit Sub
+echec:
+        fichiercotation(1, c) = If(d <> -1, CShort(255), CShort(0))
     End Sub
     Sub texte_enregistre(ByVal a As Short, ByVal angle As Single, ByVal texte As String, ByVal police As String, ByVal taille As String, ByVal x1 As String, ByVal y1 As String)
 
@@ -295,13 +303,15 @@ Partial Public Class Formdessin
     End Sub
     Public Sub resetDessin()
         Dim i As Short
-        ' Only the first 500 slots are cleared. A type of 0 in slot 0 already empties both lists.
-        While i < 500
+        ' Every drawing slot is cleared, with the dimension slots that exist at the same index.
+        While i <= tableaudessin.GetUpperBound(1)
             tableaudessin(0, i) = 0
             tableaudessin(1, i) = 0
             tableaudessin(2, i) = 0
-            fichiercotation(0, i) = 0
-            fichiercotation(1, i) = 0
+            If i <= fichiercotation.GetUpperBound(1) Then
+                fichiercotation(0, i) = 0
+                fichiercotation(1, i) = 0
+            End If
             i += 1
         End While
         ' Moves the origin marker out of view.
@@ -310,7 +320,7 @@ Partial Public Class Formdessin
     End Sub
     Public Sub DeleteDessinRed()
         Dim i As Short
-        While i < 500
+        While i <= tableaudessin.GetUpperBound(1)
             If tableaudessin(10, i) = 10 Then
                 tableaudessin(0, i) = 0
                 ' Marking the slot 255 keeps the list continuous. Setting 0 would end it here and
