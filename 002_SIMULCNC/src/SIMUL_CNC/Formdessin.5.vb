@@ -149,7 +149,7 @@ Partial Public Class Formdessin
                 t = 1
                 élement = " intersection "
             End If
-L1:         i += 1
+L2:         i += 1
         End While
 
         ' The origin is checked last, so it overrides any other match at the same spot.
@@ -165,7 +165,9 @@ L1:         i += 1
         ' The picture is redrawn only when something snapped. Otherwise accrox and accroy keep
         ' their previous values.
         If t = 1 Then Dessin_image.Refresh()
-
+        Exit Sub
+L1:
+        Resume L2
     End Sub
 
 
@@ -278,7 +280,7 @@ L1:         i += 1
                         ' An arc stored with start exactly 0.01 and sweep exactly 270.01 gets
                         ' those same two values written back after mirroring, instead of the
                         ' computed ones. The F suffix makes the comparison use Single values.
-                        If agl1 = 0.01F And agl2 = 270.01F Then tt = 1
+                        If agl1 = 0.01F And agl2 = 270.01F Then tt = 1 Else tt = 0
 
                         lrv3 = agl1 * radians + agl2 * radians
                         ' The end angle is start + sweep, wrapped back once past 360°. For
@@ -492,7 +494,7 @@ L1:         i += 1
                     Case 3
                         agl1 = tableaudessin(6, i)
                         agl2 = tableaudessin(7, i)
-                        If agl1 = 0.01F And agl2 = 270.01F Then tt = 1
+                        If agl1 = 0.01F And agl2 = 270.01F Then tt = 1 Else tt = 0
                         lrv3 = agl1 * radians + agl2 * radians
                         If lrv3 > 360 * radians Then lrv3 -= 360 * radians
                         agl2 = agl1 * radians
