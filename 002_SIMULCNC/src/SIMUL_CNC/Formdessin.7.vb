@@ -37,15 +37,20 @@ Partial Public Class Formdessin
         While fichierintersec(3, para) <> 0
             ' A zero in row 3 ends the list and 255 marks an entry to skip. The array therefore
             ' needs a column with zero in row 3 after the last point.
+            On Error GoTo l1
             If fichierintersec(3, para) <> 255 Then
                 Dim valx As Single = fichierintersec(1, para) * zoom
                 Dim valy As Single = fichierintersec(2, para) * zoom
                 dessine(e, valx, valy, 2.5, 0, 0, 0, 2, 5, origine.Left, origine.Top, "", 0)
             End If
-' An error on an entry lands here and only moves on to the next index.
-l1:
+' An error on an entry is cleared and resumes here, and only moves on to the next index.
+l2:
+            On Error GoTo 0
             para += 1
         End While
+        Exit Sub
+l1:
+        Resume l2
     End Sub
 
     Friend Sub DESSINEtaraudage(ByVal clickval As Short, ByVal x1 As Single, ByVal y1 As Single, ByVal m As Single, ByVal x2 As Single, ByVal y2 As Single, ByVal x3 As Single, ByVal y3 As Single)
@@ -361,7 +366,7 @@ l1:
             Case 20 To 22
                 taraudval(0) = 11
                 taraudval(1) = 9.75
-            Case 24 To 27
+            Case 22 To 27
                 taraudval(0) = 12
                 taraudval(1) = 10.5
             Case 27 To 30
@@ -630,6 +635,8 @@ l1:
             Dim pointp As CadPoint
             pointp.X = point.X + distance * Cos(angle)
             pointp.Y = point.Y + distance * Sin(angle)
+            x3 = pointp.X
+            y3 = pointp.Y
         Else
             distance = Math.Round(distancepyta(point.X, point.Y, x3, y3), 2)
         End If
