@@ -30,14 +30,14 @@ Partial Public Class Formdessin
     Private Function approxipoint(ByVal D1 As CadLine) As CadPoint
         Dim pointapp, pointi As CadPoint
         Dim droite As CadLine
-        Dim precis As Single
+        Dim precis As Single = Single.MaxValue
         Dim compt As Short
 
         ' Any error inside the scan is skipped and the loop goes on.
         On Error Resume Next
 
-        ' Returns with no snap unless slot 1 holds an entity.
-        If tableaudessin(1, 1) = 0 Then
+        ' Returns with no snap unless slot 0 holds an entity.
+        If tableaudessin(1, 0) = 0 Then
             Exit Function
         End If
 
@@ -61,13 +61,12 @@ Partial Public Class Formdessin
 
                     Dim prece As Single
                     ' Fix after Round keeps whole units only: a distance of 3.87 becomes 3 and 0.7
-                    ' becomes 0, and 0 is then never taken as a closer match.
+                    ' becomes 0.
                     prece = Fix(Round(distancepyta(D1.p2.X, D1.p2.Y, pointapp.X, pointapp.Y), 2))
 
-                    ' And binds tighter than Or, so the first candidate is always taken while
-                    ' precis is still 0. After that, only a smaller distance of at least 1
-                    ' replaces it.
-                    If prece < precis And prece > 0 Or precis = 0 Then
+                    ' precis starts at Single.MaxValue, so the first candidate is always taken.
+                    ' After that, only a smaller distance replaces it.
+                    If prece < precis Then
                         precis = prece
                         tempoaccrox = pointapp.X : tempoaccroy = pointapp.Y
                         droiteaccrox = pointi.X : droiteaccroy = pointi.Y
@@ -83,7 +82,7 @@ Partial Public Class Formdessin
 
                     prece = Fix(Round(distancepyta(D1.p2.X, D1.p2.Y, pointapp.X, pointapp.Y), 2))
 
-                    If prece < precis And prece > 0 Or precis = 0 Then
+                    If prece < precis Then
                         precis = prece
                         tempoaccrox = pointapp.X : tempoaccroy = pointapp.Y
                         droiteaccrox = pointi.X : droiteaccroy = pointi.Y
@@ -103,7 +102,7 @@ Partial Public Class Formdessin
 
                     prece = Fix(Round(distancepyta(D1.p2.X, D1.p2.Y, pointapp.X, pointapp.Y), 2))
 
-                    If prece < precis And prece > 0 Or precis = 0 Then
+                    If prece < precis Then
                         precis = prece
                         tempoaccrox = pointapp.X : tempoaccroy = pointapp.Y
                         droiteaccrox = pointi.X : droiteaccroy = pointi.Y
@@ -121,7 +120,7 @@ Partial Public Class Formdessin
 
                     prece = Fix(Round(distancepyta(D1.p2.X, D1.p2.Y, pointapp.X, pointapp.Y), 2))
 
-                    If prece < precis And prece > 0 Or precis = 0 Then
+                    If prece < precis Then
                         precis = prece
                         tempoaccrox = pointapp.X : tempoaccroy = pointapp.Y
                         droiteaccrox = pointi.X : droiteaccroy = pointi.Y
