@@ -129,7 +129,7 @@ Partial Public Class Formdessin
         ElseIf fichierfonction(3, 2) <> fichierfonction(5, 2) Then
             'le cas d'intersection d'une ligne non o ou verticale est entrepris ici
 
-            If Math.Sqrt(((fichierfonction(3 + po, 2) - fichierfonction(3, 1)) * (fichierfonction(3 + po, 2) - fichierfonction(3, 1)))) > Math.Sqrt((fichierfonction(4, 1) - fichierfonction(4 + po, 2)) * (fichierfonction(4, 1) - fichierfonction(4 + po, 2))) Then 'faire premier test sur x
+            If res1 = 0 Or Math.Sqrt(((fichierfonction(3 + po, 2) - fichierfonction(3, 1)) * (fichierfonction(3 + po, 2) - fichierfonction(3, 1)))) > Math.Sqrt((fichierfonction(4, 1) - fichierfonction(4 + po, 2)) * (fichierfonction(4, 1) - fichierfonction(4 + po, 2))) Then 'faire premier test sur x
 
                 ' debut exploration par x  a partir de depart
 
@@ -656,10 +656,9 @@ Partial Public Class Formdessin
         If temp2 < 0 Then temp2 = temp2 * -1
         Dim largeur As Single
         Dim hauteur As Single
-        ' The width is the sum of absolute bounds. When the bounds straddle zero this equals xmax
-        ' - xmin; for example, -20 and 80 give 100.
-        largeur = largeurEtendue + temp1
-        hauteur = hauteurEtendue + temp2
+        ' The width is xmax - xmin; for example, -20 and 80 give 100.
+        largeur = z_xmaxi - z_xmini
+        hauteur = z_ymaxi - z_ymini
 
         'calcul du zoom minimal nécessaire pour contenir le dessin vertical ou Horizontal
         Horizontal = (Dessin_image.Width - VScrollBar1.Width) / largeur
@@ -703,10 +702,10 @@ Partial Public Class Formdessin
 
         If HauteurDessin < HauteurImage Then 'une marge sera necessaire en y
 
-            ' With a vertical margin, the origin is put at the bottom of the centred box: the
-            ' margin plus the full drawn height.
+            ' With a vertical margin, the origin is put ymax * zoom below the top of the centred
+            ' box: the margin plus ymax * zoom.
             TopTemp2 = (HauteurImage - HauteurDessin) / 2
-            TopTemp = TopTemp2 + HauteurDessin
+            TopTemp = TopTemp2 + TopTemp
         End If
 
         TopTemp2 = TopTemp
