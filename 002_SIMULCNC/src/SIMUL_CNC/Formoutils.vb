@@ -491,6 +491,11 @@ Public Class Formoutils
         e.Graphics.DrawLine(myPen, x1 + max, 100, x1 + max, 100 + 40 * interligne)
         e.Graphics.DrawLine(myPen, x1 + fin - 10, 100, x1 + fin - 10, 100 + 40 * interligne)
 
+        myFont2.Dispose()
+        myFont.Dispose()
+        myPen.Dispose()
+        myBrush.Dispose()
+
     End Sub
 
     ''' <summary>
