@@ -24,6 +24,8 @@ Public Class CDrawing
         ' angles run clockwise.
         g.FillPie(Brosse, Origine.X - taille / 2, Origine.Y - taille / 2, taille, taille, 0, -90)
         g.FillPie(Brosse, Origine.X - taille / 2, Origine.Y - taille / 2, taille, taille, 90, 90)
+        Brosse.Dispose()
+        PenTrait.Dispose()
     End Sub
     Public Sub PaintTool(ByVal g As Graphics, ByVal Origine As PointF, ByVal zoom As Single)
         ' A TrajectEvol of -1 means there is no current tool position, so nothing is drawn.
@@ -33,6 +35,7 @@ Public Class CDrawing
         ' Draws a 4-pixel circle centred on the current path point, with world Y flipped for the
         ' screen.
         g.DrawEllipse(PenAxeZ, Origine.X + (EngineMilling.Traject(EngineMilling.TrajectEvol).X * zoom - TailleCroix), Origine.Y - (EngineMilling.Traject(EngineMilling.TrajectEvol).Y * zoom + TailleCroix), TailleCroix * 2, TailleCroix * 2)
+        PenAxeZ.Dispose()
     End Sub
 
 #End Region
