@@ -95,13 +95,14 @@ Namespace SIMUL_CNC.HEIDENHAIN_CNC
                             o2 = Return2DPoint(New Point3D(e.X1, e.Y1 * -1, 0))
                         End If
 
-                        Dim p As Pen = New Pen(e.ColorTrait)
+                        Using p As Pen = New Pen(e.ColorTrait)
 
-                        ' Rapid G0 moves are dashed to set them apart from cutting moves.
-                        If e.G2G3 = "G0" Then
-                            p.DashStyle = Drawing2D.DashStyle.Dash
-                        End If
-                        g.DrawLine(p, o1, o2)
+                            ' Rapid G0 moves are dashed to set them apart from cutting moves.
+                            If e.G2G3 = "G0" Then
+                                p.DashStyle = Drawing2D.DashStyle.Dash
+                            End If
+                            g.DrawLine(p, o1, o2)
+                        End Using
 
 
                         ' Screen end points are stored only for lines, and only when projection
@@ -129,7 +130,9 @@ Namespace SIMUL_CNC.HEIDENHAIN_CNC
                                 Dim p1 As PointF = Return2DPoint(New Point3D(xa, ya * -1, z))
                                 Dim p2 As PointF = Return2DPoint(New Point3D(xc, yc * -1, z))
 
-                                g.DrawLine(New Pen(e.ColorTrait), p1, p2)
+                                Using ap As Pen = New Pen(e.ColorTrait)
+                                    g.DrawLine(ap, p1, p2)
+                                End Using
                             End If
                             xa = xc
                             ya = yc
@@ -141,7 +144,9 @@ Namespace SIMUL_CNC.HEIDENHAIN_CNC
                         Dim p11 As PointF = Return2DPoint(New Point3D(xa, ya * -1, z))
                         Dim p22 As PointF = Return2DPoint(New Point3D(xc, yc * -1, z))
 
-                        g.DrawLine(New Pen(e.ColorTrait), p11, p22)
+                        Using ap As Pen = New Pen(e.ColorTrait)
+                            g.DrawLine(ap, p11, p22)
+                        End Using
 
 
                     Catch ex As Exception
@@ -187,8 +192,10 @@ Namespace SIMUL_CNC.HEIDENHAIN_CNC
             ' red.
             Select Case typ
                 Case 0
+                    p.Dispose()
                     p = New Pen(Color.Red)
                 Case 1
+                    p.Dispose()
                     p = New Pen(Color.Green)
             End Select
 
@@ -247,6 +254,7 @@ Namespace SIMUL_CNC.HEIDENHAIN_CNC
             Dim p222 As PointF = Return2DPoint(New Point3D(xc, yc * -1, z))
 
             g.DrawLine(p, p111, p222)
+            p.Dispose()
 
         End Sub
 
