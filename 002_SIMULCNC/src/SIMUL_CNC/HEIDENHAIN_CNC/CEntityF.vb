@@ -305,7 +305,7 @@ Public Class CEntityF
             Dim ptsy As Single = Extrem1.Y
             'TRAIT PAR TRAITS
             Dim i As Integer
-            For i = 30 To 1 Step -1
+            For i = 1 To 30
                 Dim pt As PointF = ExtremByEcart(i)
                 Dim ptsx1 As Single = pt.X
                 Dim ptsy1 As Single = pt.Y
@@ -327,15 +327,15 @@ Public Class CEntityF
 
     Public Function MouseOnAngle(ByVal M As PointF) As Boolean
         Dim Dist1 As Single = FunctionGeo.distancerayon(M.X, M.Y, X, Y, 0) * degrées
-        ' Only 90-degree arcs that start at 0, 180 or 270 can match. Start 270 accepts either of
-        ' two quadrants. Any other arc returns False.
+        ' Only 90-degree arcs that start at 0, 90, 180 or 270 can match. Any other arc returns
+        ' False.
         If (Math.Round(_AngelDep) = 0 And Math.Round(_AngelEcart) = 90) AndAlso (Dist1 > 270 And Dist1 < 360) Then
             Return True
         ElseIf (Math.Round(_AngelDep) = 180 And Math.Round(_AngelEcart) = 90) AndAlso (Dist1 > 90 And Dist1 < 180) Then
             Return True
         ElseIf (Math.Round(_AngelDep) = 270 And Math.Round(_AngelEcart) = 90) AndAlso (Dist1 > 0 And Dist1 < 90) Then
             Return True
-        ElseIf (Math.Round(_AngelDep) = 270 And Math.Round(_AngelEcart) = 90) AndAlso (Dist1 > 270 And Dist1 < 360) Then
+        ElseIf (Math.Round(_AngelDep) = 90 And Math.Round(_AngelEcart) = 90) AndAlso (Dist1 > 180 And Dist1 < 270) Then
             Return True
         Else
             Return False
@@ -431,6 +431,8 @@ Public Class CEntityF
             If _TypeGeo = 3 Then g.DrawArc(PenTrait, Origine.X + (X - RAYON) * zoom, Origine.Y - (Y + RAYON) * zoom, RAYON * 2 * zoom, RAYON * 2 * zoom, AngelDep, AngelEcart)
 
         Catch ex As Exception
+        Finally
+            PenTrait.Dispose()
         End Try
 
     End Sub
