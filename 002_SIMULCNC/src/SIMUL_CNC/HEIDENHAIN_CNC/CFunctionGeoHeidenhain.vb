@@ -65,15 +65,10 @@ Public Class CFunctionGeoHeidenhain
     ''' </summary>
     Function TROUVEAB(ByVal DX1 As Single, ByVal DY1 As Single, ByVal DX2 As Single, ByVal DY2 As Single, ByVal AB As Byte)
         ' on trouve AB de f(x)=ax+b(mode ) ou f(y)=cx+d(mode 2)
-        If DX1 = 0 Then DX1 = 0.001 ' EVITER DES DIVISION PAR 0..
-        If DY1 = 0 Then DY1 = 0.001
-        If DX2 = 0 Then DX2 = 0.001
-        If DY2 = 0 Then DY2 = 0.001
         If AB = 2 Then
             TROUVEAB = (DY1 * DX2 + DY2 * DX1 * -1) / (DX2 - DX1)
         Else
-            Dim tempb As Double = (DY1 * DX2 + DY2 * DX1 * -1) / (DX2 - DX1)
-            TROUVEAB = (DY1 - tempb) / DX1
+            TROUVEAB = (DY2 - DY1) / (DX2 - DX1)
         End If
     End Function
 
