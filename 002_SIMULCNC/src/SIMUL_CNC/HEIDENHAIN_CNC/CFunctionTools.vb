@@ -156,7 +156,7 @@ Public Class CFunctionTools
         ResultText = Replace(ResultText, "M01", "M1")
         ResultText = Replace(ResultText, "M02", "M2")
         ResultText = Replace(ResultText, "M03", "M3")
-        ResultText = Replace(ResultText, "M04", "M3")
+        ResultText = Replace(ResultText, "M04", "M4")
         ResultText = Replace(ResultText, "M05", "M5")
         ResultText = Replace(ResultText, "M06", "M6")
         ResultText = Replace(ResultText, "M07", "M7")
