@@ -199,7 +199,7 @@ Public Class CProgrammeSessionHeidenhain
         Dim ok As Short
         str = UCase(str)
         Dim c As String
-        For i = 1 To str.Length - 1
+        For i = 1 To str.Length
             c = Mid(str, i, 1)
 
             If c = ")" Then ok = 0
@@ -220,7 +220,7 @@ Public Class CProgrammeSessionHeidenhain
         Dim ok As Short
         str = UCase(str)
         Dim c As String
-        For i = 1 To str.Length - 1
+        For i = 1 To str.Length
             c = Mid(str, i, 1)
 
             If c = "]" Then ok = 0
