@@ -59,9 +59,9 @@ Public Class LectureScript
 
                 Case " "
 
-                    ' Hashtable.Add throws on a key that is already present, so a line must not
-                    ' repeat the same letter.
-                    Params.Add("$" + SuFix + Str_Compt, val_Compt)
+                    ' Item overwrites a key that is already present, so a repeated letter keeps
+                    ' its last value.
+                    Params.Item("$" + SuFix + Str_Compt) = val_Compt
                     Str_Compt = ""
                     val_Compt = ""
                 Case Else
@@ -130,8 +130,8 @@ Public Class LectureScript
 
         Dim NBCT As Integer = 0
 
-        Dim i As Integer = nbligne.Length
-        While i > 0
+        Dim i As Integer = nbligne.Length - 1
+        While i >= 0
 
             If nbligne(i) <> "" Then
 
@@ -142,9 +142,8 @@ Public Class LectureScript
 
                 End If
 
-            Else
-                i += 1
             End If
+            i -= 1
 
         End While
 
@@ -237,7 +236,7 @@ Public Class LectureScript
 
                     ' States are tested from highest to lowest, so a change made on this space is
                     ' not acted on again until the next word.
-                    If Step_ = 3 Then
+                    If Step_ = 3 AndAlso tmp <> "-" Then
                         Val_Vari = tmp
                         tmp = ""
 
