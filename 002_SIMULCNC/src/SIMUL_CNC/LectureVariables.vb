@@ -20,7 +20,9 @@ Public Class LectureVariables
         ' The appended space makes sure the last word gets stored.
         Dim ligne As String = LigneCommande & " "
         ligne = ligne.Replace(";", " ")
-        ligne = ligne.Replace("  ", " ")
+        While ligne.IndexOf("  ") <> -1
+            ligne = ligne.Replace("  ", " ")
+        End While
         ligne = ligne.Replace(",", ".")
         While y < ligne.Length
             Dim t As String = Mid(ligne, y + 1, 1)
@@ -54,8 +56,8 @@ Public Class LectureVariables
     End Sub
     Public Function TrouveCloseCote(ByVal nbligne As String(), ByVal NbCote As Integer) As Integer
         Dim x As Integer = 0
-        Dim y As Integer = nbligne.Length
-        While y > 0
+        Dim y As Integer = nbligne.Length - 1
+        While y >= 0
             If nbligne(y) <> "" Then
                 If nbligne(y).IndexOf("{") <> -1 Then
                     x += 1
@@ -63,9 +65,8 @@ Public Class LectureVariables
                         Return y
                     End If
                 End If
-            Else
-                y += 1
             End If
+            y -= 1
         End While
         Return nbligne.Length()
     End Function
@@ -343,23 +344,23 @@ Public Class LectureVariables
                         If AffectedCalc = 0 And Params <> "" Then
                             If Calc <> "" Then
                                 If Calc = "/" Then
-                                    Total = Total / CSng(Params)
+                                    Total = Total / Single.Parse(Params, System.Globalization.CultureInfo.InvariantCulture)
                                     Calc = ""
                                 End If
                                 If Calc = "*" Then
-                                    Total = Total * CSng(Params)
+                                    Total = Total * Single.Parse(Params, System.Globalization.CultureInfo.InvariantCulture)
                                     Calc = ""
                                 End If
                                 If Calc = "+" Then
-                                    Total = Total + CSng(Params)
+                                    Total = Total + Single.Parse(Params, System.Globalization.CultureInfo.InvariantCulture)
                                     Calc = ""
                                 End If
                                 If Calc = "-" Then
-                                    Total = Total - CSng(Params)
+                                    Total = Total - Single.Parse(Params, System.Globalization.CultureInfo.InvariantCulture)
                                     Calc = ""
                                 End If
                             Else
-                                Total = Total + CSng(Params)
+                                Total = Total + Single.Parse(Params, System.Globalization.CultureInfo.InvariantCulture)
                             End If
                         End If
                         Params = ""
