@@ -224,7 +224,9 @@ Public Class LinesCounter
         MyBase.OnPaint(e)
 
         'lines
-        e.Graphics.DrawLine(New Pen(Color.SlateGray, 1), New Point(CInt(Me.Width - 0.5), 0), New Point(CInt(Me.Width - 0.5), Me.Height - 1))
+        Using sepPen As New Pen(Color.SlateGray, 1)
+            e.Graphics.DrawLine(sepPen, New Point(CInt(Me.Width - 0.5), 0), New Point(CInt(Me.Width - 0.5), Me.Height - 1))
+        End Using
 
         If Me.mParent IsNot Nothing Then
             Dim computedY As Integer
@@ -268,6 +270,9 @@ Public Class LinesCounter
                 e.Graphics.ResetClip()
             Next
             If brush IsNot Nothing Then brush.Dispose()
+            br.Dispose()
+            pen.Dispose()
+            sf.Dispose()
         End If
 
     End Sub
