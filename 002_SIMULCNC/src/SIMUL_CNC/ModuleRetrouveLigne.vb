@@ -13,10 +13,11 @@ Module ModuleRetrouveLigne
             X = 1
 
             'decomposer le programme ligne par ligne
-            Dim strT As String = programme
+            Array.Clear(lignes, 0, lignes.Length)
+            Dim strT As String = programme & Chr(10)
 
             s = ""
-            While X < strT.Length
+            While X <= strT.Length
 
                 ' CR and LF each end a line. Blank lines, including the empty gap between CR and
                 ' LF, are not stored.
