@@ -19,8 +19,7 @@ Module ModuleTournageTool
         Dim zoom As Single
         zoom = zom
 
-        Dim Pen As New Pen(Color.Red, 2)
-        Dim PenB As New Pen(Color.Blue, 2)
+        Using Pen As New Pen(Color.Red, 2), PenB As New Pen(Color.Blue, 2)
         ' In cases 1 to 4, 7 and 8, each step copies the current end into x1, y1, moves x, y by an
         ' offset and draws between them. Every vertex is therefore relative to the one before it,
         ' and changing one offset shifts every later vertex of that shape.
@@ -478,6 +477,7 @@ Module ModuleTournageTool
             pic.DrawLine(PenB, o.Left + x2 * zoom, o.Top - y2 * zoom, o.Left + x * zoom, o.Top - y * zoom)
 
         End Select
+        End Using
     End Sub
 
 
@@ -495,7 +495,9 @@ Module ModuleTournageTool
     ''' the next repaint of pic clears them.
     ''' </summary>
     Public Sub tracoutilbox(pic As PictureBox, p As PointF, outilselect As Short, zoomoutil As Single, o As PictureBox, zom As Single)
-        tracoutilbox(pic.CreateGraphics(), p, outilselect, zoomoutil, o, zom)
+        Using g As System.Drawing.Graphics = pic.CreateGraphics()
+            tracoutilbox(g, p, outilselect, zoomoutil, o, zom)
+        End Using
     End Sub
 
     ''' <summary>
@@ -512,8 +514,7 @@ Module ModuleTournageTool
         Dim zoom As Single
         zoom = zom
 
-        Dim Pen As New Pen(Color.Red, 2)
-        Dim PenB As New Pen(Color.Blue, 2)
+        Using Pen As New Pen(Color.Red, 2), PenB As New Pen(Color.Blue, 2)
         Select Case outilselect
             Case 1
                 x = p.X
@@ -804,6 +805,7 @@ Module ModuleTournageTool
             Case Else
 
         End Select
+        End Using
     End Sub
 
 End Module
