@@ -55,6 +55,9 @@ Module Module_graphique
 
 
         End Select
+        pen1.Dispose()
+        arial_fnt.Dispose()
+        Brush1.Dispose()
 
     End Sub
     ''' <summary>
@@ -199,6 +202,9 @@ Module Module_graphique
 
 
         End Select
+        pen1.Dispose()
+        arial_fnt.Dispose()
+        Brush1.Dispose()
 
     End Sub
 
@@ -259,33 +265,38 @@ Module Module_graphique
 
         End Select
 
+        Dim g As Graphics = PB.CreateGraphics
         Select Case typedessin
 
             Case 1 'line
                 ' CreateGraphics draws straight onto the control, so these shapes are not redrawn
                 ' when the PictureBox repaints.
-                PB.CreateGraphics.DrawLine(pen1, ol + x1, ot - y1, ol + x2, ot - y2)
+                g.DrawLine(pen1, ol + x1, ot - y1, ol + x2, ot - y2)
 
             Case 2 ' circle
                 ' L'origine de l'ellipse est le point de sa boite englobante
-                PB.CreateGraphics.DrawEllipse(pen1, ol + x1 - x2, ot - y1 - x2, (x2 * 2), (x2 * 2))
+                g.DrawEllipse(pen1, ol + x1 - x2, ot - y1 - x2, (x2 * 2), (x2 * 2))
 
             Case 3 'ARC
 
-                PB.CreateGraphics.DrawArc(pen1, ol + x1 - x2, ot - y1 - x2, (x2 * 2), (x2 * 2), y2, x3)
+                g.DrawArc(pen1, ol + x1 - x2, ot - y1 - x2, (x2 * 2), (x2 * 2), y2, x3)
 
             Case 4 'Texte
-                PB.CreateGraphics.DrawString(s, arial_fnt, Brush1, ol + x1, ot - y1)
+                g.DrawString(s, arial_fnt, Brush1, ol + x1, ot - y1)
 
 
             Case 5 ' point
-                PB.CreateGraphics.DrawLine(pen1, x1, y1, x1, y1)
+                g.DrawLine(pen1, x1, y1, x1, y1)
 
 
             Case Else
 
 
         End Select
+        g.Dispose()
+        pen1.Dispose()
+        arial_fnt.Dispose()
+        Brush1.Dispose()
 
     End Sub
     ''' <summary>
@@ -359,6 +370,9 @@ Module Module_graphique
 
 
         End Select
+        pen1.Dispose()
+        arial_fnt.Dispose()
+        Brush1.Dispose()
 
     End Sub
 
