@@ -16,6 +16,7 @@ Public Class Options_Time
         AppConfig.chg_tool_milling = num_chg_tool_milling.Value
         AppConfig.chg_tool_lathe = num_chg_tool_lathe.Value
 
+        AppConfig.save_data_config()
         Me.Close()
             
     End Sub
