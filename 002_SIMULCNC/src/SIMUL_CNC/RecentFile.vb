@@ -29,6 +29,7 @@ Public Class RecentFile
             Fp.configbox.Text = LabelConfig.Text
         Catch ex As Exception
             Fp.PanelRecentFile.Visible = False
+            System.Windows.Forms.MessageBox.Show("Impossible d'ouvrir le fichier : " & PathFile.Text & vbCrLf & ex.Message, "SIMUL_CNC", System.Windows.Forms.MessageBoxButtons.OK, System.Windows.Forms.MessageBoxIcon.Error)
         End Try
 
     End Sub
