@@ -242,7 +242,7 @@ Public Class CEntity
             ' The arc is treated as straight segments between sample points from ExtremByEcart,
             ' starting at Extrem1. Each one uses the same slope band as MouseOnLine, and the first
             ' hit ends the search.
-            For i As Integer = 30 To 1 Step -1
+            For i As Integer = 1 To 30
                 'Tracer du Segment
                 Dim pt As PointF = ExtremByEcart(i)
                 Dim ptx As Single = pt.X, pty As Single = pt.Y, pfx As Single = pf.X, pfy As Single = pf.Y
@@ -275,7 +275,7 @@ Public Class CEntity
 
     Public Function MouseOnAngle(ByVal M As PointF) As Boolean
         Dim nb As Single = FonctionGeometrique.distancerayon(M.X, M.Y, X, Y, 0) * degrées
-        ' Only arcs whose sweep rounds to 90 and whose start rounds to 0, 180 or 270 are tested.
+        ' Only arcs whose sweep rounds to 90 and whose start rounds to 0, 90, 180 or 270 are tested.
         ' Every other arc returns False.
         If Math.Round(_AngelDep) = 0 And Math.Round(_AngelEcart) = 90 Then
             If 270 < nb And nb < 360 Then Return True
@@ -286,8 +286,8 @@ Public Class CEntity
         If Math.Round(_AngelDep) = 270 And Math.Round(_AngelEcart) = 90 Then
             If 0 < nb And nb < 90 Then Return True
         End If
-        If Math.Round(_AngelDep) = 270 And Math.Round(_AngelEcart) = 90 Then
-            If 270 < nb And nb < 360 Then Return True
+        If Math.Round(_AngelDep) = 90 And Math.Round(_AngelEcart) = 90 Then
+            If 180 < nb And nb < 270 Then Return True
         End If
         Return False
     End Function
@@ -412,6 +412,8 @@ Public Class CEntity
             End If
         Catch ex As Exception
 
+        Finally
+            stylo.Dispose()
         End Try
     End Sub
     ''' <summary>
@@ -583,17 +585,18 @@ Public Class CEntitys
         If Vobj.RAYON = 0 Then Exit Sub
         Dim i As Integer
         Dim existe = False
+        Dim idExiste As String = Nothing
         For i = 0 To _Entitys.Count - 1
             With CType(_Entitys(i), CEntity)
-                If .TypeGeo = Vobj.TypeGeo And .X = Vobj.X And .Y = Vobj.Y And .RAYON = Vobj.RAYON Then existe = True 'Si lE cERCLE existe
+                If .TypeGeo = Vobj.TypeGeo And .X = Vobj.X And .Y = Vobj.Y And .RAYON = Vobj.RAYON Then existe = True : idExiste = .ID 'Si lE cERCLE existe
             End With
         Next i
         If Not existe Then
             _Entitys.Add(Vobj)
         Else
-            ' Removal is by the ID string, built from raw values, while the equality test above
-            ' used rounded values.
-            Remove(Vobj.ID)
+            ' Removal is by the ID string of the stored circle that matched the equality test
+            ' above.
+            Remove(idExiste)
         End If
     End Sub
 
