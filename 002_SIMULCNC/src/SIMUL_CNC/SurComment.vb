@@ -190,7 +190,9 @@ Public Class SurComment
         MyBase.OnPaint(e)
 
         'Draw the "gutter" line...
-        e.Graphics.DrawLine(New Pen(Color.Blue, 1), New Point(CInt(Width - 0.5), 0), New Point(CInt(Width - 0.5), Height - 1))
+        Using gutterPen As New Pen(Color.Blue, 1)
+            e.Graphics.DrawLine(gutterPen, New Point(CInt(Width - 0.5), 0), New Point(CInt(Width - 0.5), Height - 1))
+        End Using
 
         If Not mParent Is Nothing Then
             ' Add the height of the Parent.Menu to the positionoffset
@@ -245,6 +247,9 @@ Public Class SurComment
 
             Next
             myStringbrush.Dispose()
+            Breakpointbrush.Dispose()
+            Breakpointpen.Dispose()
+            sf.Dispose()
 
         End If
     End Sub
@@ -290,6 +295,7 @@ Public Class SurComment
 
             ' Doubled turret forms become " M6 T<n> ", so the search further down reads the single
             ' tool number.
+            ligne = Replace(ligne, "T1010", " M6 T10 ")
             ligne = Replace(ligne, "T101", " M6 T1 ")
             ligne = Replace(ligne, "T202", " M6 T2 ")
             ligne = Replace(ligne, "T303", " M6 T3 ")
@@ -314,7 +320,6 @@ Public Class SurComment
             ligne = Replace(ligne, "T011011", " M6 T11 ")
             ligne = Replace(ligne, "T012012", " M6 T12 ")
 
-            ligne = Replace(ligne, "T1010", " M6 T10 ")
             ligne = Replace(ligne, "T1111", " M6 T11 ")
             ligne = Replace(ligne, "T1212", " M6 T12 ")
             ligne = Replace(ligne, "T1313", " M6 T13 ")
