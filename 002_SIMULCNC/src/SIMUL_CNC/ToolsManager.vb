@@ -144,7 +144,14 @@ Public Class ToolsManager
 
     End Sub
     Private Sub chargeListe()
+        Dim anciens(PanelApercu.Controls.Count - 1) As Control
+        PanelApercu.Controls.CopyTo(anciens, 0)
         PanelApercu.Controls.Clear()
+        For Each ctl As Control In anciens
+            Dim m As ToolMini = TryCast(ctl, ToolMini)
+            If m IsNot Nothing AndAlso m.ImageMini.Image IsNot Nothing Then m.ImageMini.Image.Dispose()
+            ctl.Dispose()
+        Next
         effaceTableaux()
 
         Dim compteur As Integer = 1
@@ -190,7 +197,7 @@ Public Class ToolsManager
                                     If rcl.IMAGE_TOOL.IndexOf("t_gorge") <> -1 Then typeTool(cp) = 2 'gorgeage ext
                                     If rcl.IMAGE_TOOL.IndexOf("t_filetage_int") <> -1 Or rcl.IMAGE_TOOL.IndexOf("t_alesage.jpg") <> -1 Or rcl.IMAGE_TOOL.IndexOf("t_alesage.jpg") <> -1 Then typeTool(cp) = 3 ' alesage
                                     If rcl.IMAGE_TOOL.IndexOf("t_gorge_int") <> -1 Then typeTool(cp) = 4 'gorgeage int 
-                                    If rcl.IMAGE_TOOL.IndexOf("t_filetage") <> -1 Then typeTool(cp) = 6 'filetage 
+                                    If rcl.IMAGE_TOOL.IndexOf("t_filetage") <> -1 And rcl.IMAGE_TOOL.IndexOf("t_filetage_int") = -1 Then typeTool(cp) = 6 'filetage 
                                     ' Drills and centre drills take their diameter as size. Every
                                     ' other turning tool keeps size 2.
                                     If rcl.IMAGE_TOOL.IndexOf("foret") <> -1 Or rcl.IMAGE_TOOL.IndexOf("pointage") <> -1 Then
@@ -289,6 +296,9 @@ Public Class ToolsManager
                 TimerLaunchCTM.Enabled = True
             End If
         Catch ex As Exception
+            Cursor = Cursors.Default
+            BtnToolEdit.Enabled = True
+            MsgBox(ex.Message)
         End Try
 
     End Sub
