@@ -82,12 +82,13 @@ Module WriteTxt
             result = True
         Else
             Try
-                FileOpen(1, sFile, OpenMode.Input)
+                FileOpen(1, sFile, OpenMode.Output)
                 PrintLine(1, texte)
                 FileClose(1)
                 ok = True
             Catch ex As Exception
                 Messages &= "3: " & ex.Message & vbNewLine
+                FileClose(1)
             End Try
             Try
                 ' File.Create replaces an existing file, so this attempt overwrites like the first
@@ -152,7 +153,7 @@ Module WriteTxt
             str = Replace(str, "\", "")
             If (File.Exists(Contenu) And (str.IndexOf(".xml") <> -1 Or str.IndexOf(".jpg") <> -1 Or str.IndexOf(".html") <> -1 Or str.IndexOf(".css") <> -1 Or str.IndexOf(".png") <> -1 Or str.IndexOf(".gif") <> -1)) Then
                 CopieFileExecute(Contenu, FolderDest & "\" & str)
-            Else
+            ElseIf Directory.Exists(Contenu) Then
                 ' Subfolders are created if absent and then filled recursively.
                 If Directory.Exists(FolderDest & "\" & str) Then
                 Else
