@@ -13,7 +13,7 @@ Module chercheparams
         Dim tmp As String = ""
         Dim CntLignes As Integer
 
-        For k As Integer = 1 To tous.Length - 1
+        For k As Integer = 1 To tous.Length
 
             If Mid(tous, k, 1) = vbCr Or Mid(tous, k, 1) = vbLf Then
 
@@ -29,6 +29,11 @@ Module chercheparams
                 tmp = tmp & Mid(tous, k, 1)
             End If
         Next k
+
+        If Trim(tmp) <> "" Then
+            LignesCntCodeG(CntLignes) = tmp
+            ChercheParams(LignesCntCodeG(CntLignes))
+        End If
 
         ' Runs only after every line has been scanned.
         FormG.runAnim()
@@ -66,7 +71,7 @@ Module chercheparams
             FormG.G55G59(4, 2) = TrouveValLine(lin, "Z")
         End If
         For k As Integer = 1 To 39
-            If lin.IndexOf("PT" & k) <> -1 Then
+            If System.Text.RegularExpressions.Regex.IsMatch(lin, "PT" & k & "(?!\d)") Then
                 FormG.Tourdon(k, 0) = TrouveValLine(lin, "D")
                 FormG.Tdon(k) = TrouveValLine(lin, "D")
                 FormG.Tourdon(k, 1) = TrouveValLine(lin, "T")
