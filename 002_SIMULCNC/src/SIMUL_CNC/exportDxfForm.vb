@@ -73,8 +73,8 @@ Public Class ExportDxfForm
             trouveLimite()
             ' A negative minimum becomes a positive offset. For example, a circle at X 5 with
             ' radius 8 gives -3, so 3 is added to every X.
-            If minX < 0 Then minX = -minX
-            If minY < 0 Then minY = -minY
+            If minX < 0 Then minX = -minX Else minX = 0
+            If minY < 0 Then minY = -minY Else minY = 0
         Else
             minX = 0
             minY = 0
@@ -94,10 +94,10 @@ Public Class ExportDxfForm
                             If fd.tableaudessin(10, ld) <> 4 Then
                                 ' Each block opens with the entity name and ends with a "  0" code
                                 ' for what follows, so the template has to put a 0 code right
-                                ' before the marker. Rapid lines get code 9 instead of 8.
+                                ' before the marker. Rapid lines also go on layer 0 with code 8.
                                 ToWrite = ToWrite & "LINE" & sl & "  8" & sl & "  0" & sl
                             Else
-                                ToWrite = ToWrite & "LINE" & sl & "  9" & sl & "  0" & sl
+                                ToWrite = ToWrite & "LINE" & sl & "  8" & sl & "  0" & sl
                             End If
 
                             ' ToString follows the current culture, so a French system gives 12,5,
