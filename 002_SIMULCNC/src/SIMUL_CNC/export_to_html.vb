@@ -18,8 +18,8 @@ Public Class export_to_html
         ' recup des dossiers
         FolderDest = directorie.Text
         If Directory.Exists(directorie.Text) Then
-            ' The button is not re-enabled here, and CreateImages closes the form when it
-            ' finishes.
+            ' The button is re-enabled here only if copying the template fails, and CreateImages
+            ' closes the form when it finishes.
             BtnExportHtml.Enabled = False
             FolderDest = FolderDest + "\SIMULCNCHTML"
             ' dossier principal
@@ -52,8 +52,14 @@ Public Class export_to_html
             If Not Directory.Exists(FolderDest + "\img") Then
                 Directory.CreateDirectory(FolderDest + "\img")
             End If
-            CopieRepertoireHTML(Application.StartupPath + "\base_html", FolderDest)
-            CopieRepertoireHTML(Application.StartupPath + "\base_html\data", FolderDest + "\data")
+            Try
+                CopieRepertoireHTML(Application.StartupPath + "\base_html", FolderDest)
+                CopieRepertoireHTML(Application.StartupPath + "\base_html\data", FolderDest + "\data")
+            Catch ex As Exception
+                MsgBox(ex.Message)
+                BtnExportHtml.Enabled = True
+                Exit Sub
+            End Try
             CreateImages()
         Else
             MsgBox("Error folder")
@@ -106,6 +112,7 @@ Public Class export_to_html
                 End If
             Next
         Catch ex As Exception
+            Throw
         End Try
     End Sub
     ''' <summary>
@@ -122,6 +129,7 @@ Public Class export_to_html
                 FileCopy(FileBase, FileDest)
             End If
         Catch ex As Exception
+            Throw
         End Try
     End Sub
     ' création des images pour le html
@@ -160,13 +168,13 @@ Public Class export_to_html
             xorg = 0
             yorg = 0
             ' Fits the drawing into a 490 x 453 box while keeping its aspect ratio. For 800 x 400
-            ' the ratio is 2, giving 490 x 226; for 300 x 600 the ratio is 0.5, giving 245 x 453.
-            If frmP.fd.Dessin_image.Width > frmP.fd.Dessin_image.Height Then
+            ' the ratio is 2, giving 490 x 245; for 300 x 600 the ratio is 0.5, giving 226 x 453.
+            If ratio > 490 / 453 Then
                 xorg = 490
-                yorg = CInt(453 / ratio)
+                yorg = CInt(490 / ratio)
             Else
                 yorg = 453
-                xorg = CInt(490 * ratio)
+                xorg = CInt(453 * ratio)
             End If
             ctx = Graphics.FromImage(image)
             ctx.Clear(frmP.fd.Dessin_image.BackColor)
@@ -178,6 +186,10 @@ Public Class export_to_html
             ' Frames are named 1.jpg, 2.jpg and so on, and the page receives compt - 1 as their
             ' count.
             imagef.Save(FileDest & "\" & compt & ".jpg")
+            graph.Dispose()
+            imagef.Dispose()
+            ctx.Dispose()
+            image.Dispose()
             compt = compt + 1
             index += 10
             frmP.fd.evolutraject += 10
@@ -189,6 +201,11 @@ Public Class export_to_html
         End While
         ' modification du fichier html final
         contenu = LireCode(FolderDest + "\index.html")
+        If contenu = "" Then
+            MsgBox("Error index.html")
+            Me.Close()
+            Exit Sub
+        End If
         Dim ch_retour As String
         ch_retour = vbCrLf
         ' Only CRLF pairs become line breaks, and every occurrence of each placeholder is
