@@ -10,6 +10,10 @@ Public Class Frmsplash
 		' Recent files are listed only when demo mode is off.
 		If WriteTxt.MODE_DEMO = False Then FormG.AfficheRecentFile()
 
+		Dim logo As Image = PictureLogo.Image
+		PictureLogo.Image = Nothing
+		If logo IsNot Nothing Then logo.Dispose()
+
 	End Sub
 
     Private Sub Frmsplash_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Me.Load
