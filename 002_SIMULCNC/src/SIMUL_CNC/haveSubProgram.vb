@@ -2,6 +2,7 @@ Option Strict Off
 Option Explicit On
 Imports VB = Microsoft.VisualBasic
 Imports System.IO
+Imports System.Text.RegularExpressions
 Namespace SIMUL_CNC
 ''' <summary>
 ''' Scans a part program for M98 calls whose subprogram is not inside the same file, and records up
@@ -65,8 +66,8 @@ Public Class haveSubProgram
     End Sub
     ''' <summary>
     ''' Builds the label from the P word, e.g. "M98 P0012" gives 12 and the label "O12". Leading
-    ''' zeros are lost. The call counts as local if a line holds the label without M98 and that line
-    ''' or a later one holds M99 without M98. Otherwise the folder is searched. P0 is never searched
+    ''' zeros are lost, so the label as written after P is also accepted. The call counts as local
+    ''' if a line holds the label without M98 and that line or a later one holds M99 without M98. Otherwise the folder is searched. P0 is never searched
     ''' for.
     ''' </summary>
     Friend Sub TraiteM98(ByVal StrLigne As String, ByVal fileTxt As String)
@@ -74,6 +75,8 @@ Public Class haveSubProgram
         Dim [iN] As Integer = CInt(L_TrouvevalLigne("P", StrLigne))
         Dim _RechLabel As String = CStr([iN])
         _RechLabel = "O" + _RechLabel
+        Dim _RechLabelP As String = "O" + Regex.Match(StrLigne, "^[^P]*P([0-9]+)").Groups(1).Value
+        If _RechLabelP = "O" Then _RechLabelP = _RechLabel
         Dim sortieLabel As String = "M99"
         Dim prgOk As Boolean = False
         Dim objReader2 As TextReader
@@ -94,7 +97,7 @@ Public Class haveSubProgram
                         LigneActual2 = StrLigne2.ToUpper
 
                         ' Substring match, so "O12" also matches a line containing "O123".
-                        If (LigneActual2.IndexOf(_RechLabel) <> -1) And (LigneActual2.IndexOf("M98") = -1) Then
+                        If ((LigneActual2.IndexOf(_RechLabel) <> -1) Or (LigneActual2.IndexOf(_RechLabelP) <> -1)) And (LigneActual2.IndexOf("M98") = -1) Then
                             ifind = 1
                         End If
 
@@ -104,7 +107,7 @@ Public Class haveSubProgram
 
                         If (LigneActual2.IndexOf(sortieLabel) <> -1) And ((LigneActual2.IndexOf("M98") = -1)) And ifind = 1 Then
                             prgOk = True
-                            Exit Sub
+                            Exit Do
                         End If
                     End If
                 End If
