@@ -107,10 +107,9 @@ Public Class imprimeform
         ' Saves first so fichierimprime(1) and (4) match the controls before the template is
         ' chosen.
         donnéesimprimeregisted()
-        des.Supprimercartouche()
 
-        ' Any error while building the path or reading the template is skipped, and the preview is
-        ' still refreshed.
+        ' A missing template is reported and the title block is kept. Any other error while reading
+        ' is shown after reading, and the preview is still refreshed.
         On Error Resume Next
         Dim nomfich As String = cheminapply
         ' formatA4.ang is used only for orientation 0 with format 0. Every other combination loads
@@ -121,8 +120,14 @@ Public Class imprimeform
             nomfich = nomfich.Insert(nomfich.Length, "\formatA4p.ang")
         End If
 
+        If Not System.IO.File.Exists(nomfich) Then
+            MsgBox(nomfich, MsgBoxStyle.Exclamation)
+            Exit Sub
+        End If
+        des.Supprimercartouche()
         des.lecture_mise_en_plan1(nomfich)
         des.lecture_mise_en_plan2(nomfich)
+        If Err.Number <> 0 Then MsgBox(Err.Description, MsgBoxStyle.Exclamation)
 
         des.Dessin_image.Refresh()
 
@@ -233,12 +238,13 @@ Public Class imprimeform
     End Sub
 
     Private Sub impok_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles impok.Click
-        ' An error in saving, closing or imprimedoc is skipped silently.
+        ' An error in saving, closing or imprimedoc does not stop the sequence and is shown at the end.
         On Error Resume Next
         donnéesimprimeregisted()
         ' The dialog is closed before imprimedoc runs.
         Me.Close()
         des.imprimedoc()
+        If Err.Number <> 0 Then MsgBox(Err.Description, MsgBoxStyle.Exclamation)
     End Sub
 
     Private Sub Button1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button1.Click
