@@ -730,6 +730,10 @@ Public Class tourdata
         e.Graphics.DrawLine(crayon, x + espx1 - 10, 100, x + espx1 - 10, 100 + (18 * espy))
         e.Graphics.DrawLine(crayon, x + espx3, 100, x + espx3, 100 + (18 * espy))
         e.Graphics.DrawLine(crayon, x + espx2 - 10, 100, x + espx2 - 10, 100 + (18 * espy))
+        titre.Dispose()
+        Text.Dispose()
+        crayon.Dispose()
+        brosse.Dispose()
 
 
     End Sub
