@@ -127,7 +127,7 @@ Module transforme_langage
         str = Replace(str, "M01", "M1")
         str = Replace(str, "M02", "M2")
         str = Replace(str, "M03", "M3")
-        str = Replace(str, "M04", "M3")
+        str = Replace(str, "M04", "M4")
         str = Replace(str, "M05", "M5")
         str = Replace(str, "M06", "M6")
         str = Replace(str, "M07", "M7")
@@ -420,7 +420,7 @@ Module transforme_langage
         Dim g As String
 
         j = s.Length
-        While i < j
+        While i <= j
             g = Mid(s, i, 1)
             If g = "=" Then enask = True
 
@@ -472,7 +472,7 @@ Module transforme_langage
         Dim g As String
 
         j = s.Length
-        While i < j
+        While i <= j
             g = Mid(s, i, 1)
 
             If g = "]" Then
