@@ -67,6 +67,7 @@ Module WriteTxt
             Val = True
         Catch ex As Exception
             MessagesErr += "3: " + ex.Message + vbNewLine
+            FileClose(1)
         End Try
 
         Try
