@@ -382,8 +382,8 @@ Partial Public Class Formdessin
             TextBoxOriginal.Text = RetrouverLigne(fr.progaffich.Text, tableaunoteprogramme(EntiteEdit))
             TextBoxMod.Text = TextBoxOriginal.Text
 
-            accrox = -1000
-            accroy = -1000
+            accrox = -10000
+            accroy = -10000
 
 
             Exit Sub
