@@ -229,7 +229,7 @@ suiteangle3:
         Dim champ As String
         Dim angletxt As Single
 
-        If (cotn(0) = 2) And (cotn(1) = 0) And (tableaudessin(1, cotfonc(0, 1)) = 1) Then
+        If (cotn(0) = 2) AndAlso (cotn(1) = 0) AndAlso (tableaudessin(1, cotfonc(0, 1)) = 1) Then
             codetxt0 = distancepyta(tableaudessin(3, cotfonc(0, 1)), tableaudessin(4, cotfonc(0, 1)), tableaudessin(5, cotfonc(0, 1)), tableaudessin(6, cotfonc(0, 1)))
             If codetxt0 < 0 Then
                 codetxt0 = codetxt0 * -1
@@ -257,7 +257,7 @@ suiteangle3:
             dessinepb(Dessin_image, cadligne0.p1.X * zoom, cadligne0.p1.Y * zoom, cadligne0.p2.X * zoom, cadligne0.p2.Y * zoom, 0, 0, 1, 8, origine.Left, origine.Top, "")
             texteprovi(angletxt, lamptxt, "arial black", coteta, sx, sy)
         Else
-            If (cotn(0) = 2) And (cotn(1) = 3) And (tableaudessin(1, cotfonc(0, 1)) = 1) Then
+            If (cotn(0) = 2) AndAlso (cotn(1) = 3) AndAlso (tableaudessin(1, cotfonc(0, 1)) = 1) Then
                 codetxt0 = distancepyta(tableaudessin(3, cotfonc(0, 1)), tableaudessin(4, cotfonc(0, 1)), tableaudessin(5, cotfonc(0, 1)), tableaudessin(6, cotfonc(0, 1)))
                 If codetxt0 < 0 Then
                     codetxt0 = codetxt0 * -1
@@ -277,7 +277,7 @@ suiteangle3:
                 dessinepb(Dessin_image, cadligne0.p1.X * zoom, cadligne0.p1.Y * zoom, cadligne0.p2.X * zoom, cadligne0.p2.Y * zoom, 0, 0, 1, 8, origine.Left, origine.Top, "")
                 texteprovi(angletxt, lamptxt, "arial black", coteta, sx, sy)
             Else
-                If (cotn(0) = 2) And (cotn(1) = 0) And (tableaudessin(1, cotfonc(0, 1)) = 2) Then
+                If (cotn(0) = 2) AndAlso (cotn(1) = 0) AndAlso (tableaudessin(1, cotfonc(0, 1)) = 2) Then
                     ' Row 5 is doubled for the Ø label, so 12.5 shows as Ø25.
                     codetxt0 = tableaudessin(5, cotfonc(0, 1)) * 2
                     codetxt0 = CSng(Math.Round(CDbl(codetxt0), 2))
@@ -297,7 +297,7 @@ suiteangle3:
 
                     texteprovi(0, lamptxt, "arial black", coteta, sx, sy)
                 End If
-                If (cotn(0) = 2) And (cotn(1) = 3) And (tableaudessin(1, cotfonc(0, 1)) = 2) Then
+                If (cotn(0) = 2) AndAlso (cotn(1) = 3) AndAlso (tableaudessin(1, cotfonc(0, 1)) = 2) Then
                     codetxt0 = tableaudessin(5, cotfonc(0, 1)) * 2
                     codetxt0 = CSng(Math.Round(CDbl(codetxt0), 2))
                     lamptxt = "Ø"
@@ -314,7 +314,7 @@ suiteangle3:
 
                     texteprovi(0, lamptxt, "arial black", coteta, sx, sy)
                 Else
-                    If (cotn(0) = 2) And (cotn(1) = 0) And (tableaudessin(1, cotfonc(0, 1)) = 3) Then
+                    If (cotn(0) = 2) AndAlso (cotn(1) = 0) AndAlso (tableaudessin(1, cotfonc(0, 1)) = 3) Then
                         codetxt0 = CSng(tableaudessin(5, cotfonc(0, 1)))
                         ' Rounded to two places and stored back in a Single.
                         codetxt0 = Math.Round(CDbl(codetxt0), 2)
@@ -340,7 +340,7 @@ suiteangle3:
                         End If
                         texteprovi(0, lamptxt, "arial black", coteta, sx, sy)
                     End If
-                    If (cotn(0) = 2) And (cotn(1) = 3) And (tableaudessin(1, cotfonc(0, 1)) = 3) Then
+                    If (cotn(0) = 2) AndAlso (cotn(1) = 3) AndAlso (tableaudessin(1, cotfonc(0, 1)) = 3) Then
                         codetxt0 = CSng(tableaudessin(5, cotfonc(0, 1)))
                         codetxt0 = Math.Round(CDbl(codetxt0), 2)
                         If (tableaudessin(6, cotfonc(0, 1)) = 0.01F) And (tableaudessin(7, cotfonc(0, 1)) = 270.01F) Then
