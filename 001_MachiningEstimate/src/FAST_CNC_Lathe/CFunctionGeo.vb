@@ -48,23 +48,14 @@ Public Class CFunctionGeo
     End Function
 
     Public Function TROUVEAB(ByRef DX1 As Single, ByRef DY1 As Single, ByRef DX2 As Single, ByRef DY2 As Single, ByRef AB As Byte)
-        Dim A As Double
-        ' Zero coordinates become 0.001 so the divisions below never divide by zero. These are
-        ' ByRef, so the caller's values change too.
-        If DX1 = 0 Then DX1 = 0.1 / 100
-        If DY1 = 0 Then DY1 = 0.1 / 100
-        If DX2 = 0 Then DX2 = 0.1 / 100
-        If DY2 = 0 Then DY2 = 0.1 / 100
-
         If AB = 2 Then
 
             ' AB=2 returns the intercept b. For (1,3) and (2,5), b=(3*2-5*1)/(2-1)=1.
             Return (DY1 * DX2 + DY2 * DX1 * -1) / (DX2 - DX1)
 
         Else
-            A = (DY1 * DX2 + DY2 * DX1 * -1) / (DX2 - DX1)
-            ' Otherwise it returns the slope, here (3-1)/1=2.
-            Return (DY1 - A) / DX1
+            ' Otherwise it returns the slope, here (5-3)/1=2.
+            Return (DY2 - DY1) / (DX2 - DX1)
 
         End If
 
