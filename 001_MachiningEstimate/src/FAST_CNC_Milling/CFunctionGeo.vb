@@ -111,20 +111,12 @@ Public Class CFunctionGeo
 
         '/////////////////////////////////////////////////////////////////////////////////////
         '///////////      AB = Type de resultat , A = 1, B=2, x=3 y=4 I j=5 UNIQ...
-        Dim a As Double
-        ' Zero coordinates are replaced by 0.001 before any division, so a point on an axis gives
-        ' a slightly shifted slope and intercept.
-        If DX1 = 0 Then DX1 = 0.001
-        If DY1 = 0 Then DY1 = 0.001
-        If DX2 = 0 Then DX2 = 0.001
-        If DY2 = 0 Then DY2 = 0.001
         If AB = 2 Then
 
             TROUVEAB = (DY1 * DX2 + DY2 * DX1 * -1) / (DX2 - DX1)
             Exit Function
         End If
-        a = (DY1 * DX2 + DY2 * DX1 * -1) / (DX2 - DX1)
-        TROUVEAB = (DY1 - a) / DX1
+        TROUVEAB = (DY2 - DY1) / (DX2 - DX1)
 
     End Function
 
