@@ -55,22 +55,15 @@ Public Class CFunctionGeo
 
     ''' <summary>
     ''' Returns the intercept b of the line through the two points when AB is 2, and the slope a
-    ''' otherwise. Example: (1,2),(3,6) gives b = (2*3 - 6*1)/2 = 0 and a = 2. Zero coordinates
-    ''' become 0.001, and because they are ByRef this also changes the caller's variables.
+    ''' otherwise. Example: (1,2),(3,6) gives b = (2*3 - 6*1)/2 = 0 and a = 2.
     ''' </summary>
     Public Function TROUVEAB(ByRef DX1 As Single, ByRef DY1 As Single, ByRef DX2 As Single, ByRef DY2 As Single, ByRef AB As Byte)
         'resolution de equation pour trouver a ou b dans y = a * x + b
         ' y - b = a * x => a = (y - b) / x
         'c = y - b => a = c / x
 
-        If DX1 = 0 Then DX1 = 0.001
-        If DY1 = 0 Then DY1 = 0.001
-        If DX2 = 0 Then DX2 = 0.001
-        If DY2 = 0 Then DY2 = 0.001
-
         If AB = 2 Then Return ((DY1 * DX2 + DY2 * DX1 * -1) / (DX2 - DX1))  ' b = (y1*x2 - y2*x1)/(x2 – x1)
-        Dim b As Double = ((DY1 * DX2 + DY2 * DX1 * -1) / (DX2 - DX1))
-        Return (((DY1 - b) / DX1))  ' a = (y1 - b) / x1
+        Return ((DY2 - DY1) / (DX2 - DX1))  ' a = (y2 - y1) / (x2 - x1)
 
     End Function
 
