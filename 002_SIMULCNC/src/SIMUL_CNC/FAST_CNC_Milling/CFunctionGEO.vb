@@ -57,21 +57,14 @@ Public Class CFunctionGeo
 
     ''' <summary>
     ''' AB = 2 returns the intercept, otherwise the slope. Example: (1,3),(2,5) gives b = (3·2 −
-    ''' 5·1)/1 = 1 and a = (3 − 1)/1 = 2. Zero coordinates become 0.001, so dividing by DX1 never
-    ''' hits zero.
+    ''' 5·1)/1 = 1 and a = (5 − 3)/1 = 2.
     ''' </summary>
     Function TROUVEAB(ByVal DX1 As Single, ByVal DY1 As Single, ByVal DX2 As Single, ByVal DY2 As Single, ByVal AB As Byte)
-
-        If DX1 = 0 Then DX1 = 0.001
-        If DY1 = 0 Then DY1 = 0.001
-        If DX2 = 0 Then DX2 = 0.001
-        If DY2 = 0 Then DY2 = 0.001
 
         If (AB = 2) Then
             TROUVEAB = (DY1 * DX2 + DY2 * DX1 * -1) / (DX2 - DX1)
         Else
-            Dim B As Double = (DY1 * DX2 + DY2 * DX1 * -1) / (DX2 - DX1)
-            TROUVEAB = (DY1 - B) / DX1
+            TROUVEAB = (DY2 - DY1) / (DX2 - DX1)
         End If
 
     End Function
