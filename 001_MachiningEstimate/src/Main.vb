@@ -291,6 +291,7 @@ Public Class Main
         If rechercheChaine.IndexOf("T") <> -1 Then
             ' Turret words are rewritten into an M6 form so the M6 test below picks them up, e.g.
             ' "T0303" becomes " M6 T3 " and yields tool 3.
+            rechercheChaine = Replace(rechercheChaine, "T1010", " M6 T10 ")
             rechercheChaine = Replace(rechercheChaine, "T101", " M6 T1 ")
             rechercheChaine = Replace(rechercheChaine, "T202", " M6 T2 ")
             rechercheChaine = Replace(rechercheChaine, "T303", " M6 T3 ")
@@ -315,7 +316,6 @@ Public Class Main
             rechercheChaine = Replace(rechercheChaine, "T011011", " M6 T11 ")
             rechercheChaine = Replace(rechercheChaine, "T012012", " M6 T12 ")
 
-            rechercheChaine = Replace(rechercheChaine, "T1010", " M6 T10 ")
             rechercheChaine = Replace(rechercheChaine, "T1111", " M6 T11 ")
             rechercheChaine = Replace(rechercheChaine, "T1212", " M6 T12 ")
             rechercheChaine = Replace(rechercheChaine, "T1313", " M6 T13 ")
