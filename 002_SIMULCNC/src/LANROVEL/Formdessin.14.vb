@@ -60,7 +60,7 @@ Partial Public Class Formdessin
             j = 1
         End If
 
-        If cotn(1) = 1 And cotn(0) = 2 And tableaudessin(1, cotfonc(0, 1)) = 1 Then
+        If cotn(1) = 1 AndAlso cotn(0) = 2 AndAlso tableaudessin(1, cotfonc(0, 1)) = 1 Then
             'récup ligne
             ligne1.p1.X = tableaudessin(3, cotfonc(0, 1))
             ligne1.p1.Y = tableaudessin(4, cotfonc(0, 1))
@@ -260,7 +260,7 @@ goto15:
             yp2 = tableaudessin(4, cotfonc(1, 1))
             j = 1
         End If
-        If cotn(1) = 1 And cotn(0) = 2 And tableaudessin(1, cotfonc(0, 1)) = 2 Or cotn(1) = 1 And cotn(0) = 2 And tableaudessin(1, cotfonc(0, 1)) = 3 Then
+        If cotn(1) = 1 AndAlso cotn(0) = 2 AndAlso tableaudessin(1, cotfonc(0, 1)) = 2 Or cotn(1) = 1 AndAlso cotn(0) = 2 AndAlso tableaudessin(1, cotfonc(0, 1)) = 3 Then
             'récup point
             xp1 = cotfonc(1, 1)
             yp1 = cotfonc(1, 2)
