@@ -529,7 +529,7 @@ Partial Public Class Formdessin
             valeurinter.X = fichierintersec(1, i)
             valeurinter.Y = fichierintersec(2, i)
             'si l'entité en question est touchee a la bonne intersection :
-            If fichierintersec(4, i) = cc And controleligneajust(ligne, valeurinter) = 1 Or fichierintersec(5, i) = cc And controleligneajust(ligne, valeurinter) = 1 Then
+            If fichierintersec(3, i) <> 255 And (fichierintersec(4, i) = cc And controleligneajust(ligne, valeurinter) = 1 Or fichierintersec(5, i) = cc And controleligneajust(ligne, valeurinter) = 1) Then
                 'ET SI SI ET SI LE POINT D'INTERSEC NEST PAS LE POINT DE BASE
                 If Math.Round(fichierintersec(1, i), 2) <> Math.Round(tableaudessin(3, cc), 2) Or Math.Round(fichierintersec(2, i), 2) <> Math.Round(tableaudessin(4, cc), 2) Then
                     'ET SI SI ET SI LE POINT D'INTERSEC NEST PAS LE POINT DE BASE
@@ -710,7 +710,7 @@ Partial Public Class Formdessin
 
         While fichierintersec(3, i) <> 0
             'antécédence
-            If fichierintersec(4, i) = cc Or fichierintersec(5, i) = cc Then
+            If fichierintersec(3, i) <> 255 And (fichierintersec(4, i) = cc Or fichierintersec(5, i) = cc) Then
                 ' Column 3 holds distancerayon of the crossing about cc's centre. Pieces are
                 ' sorted on it, compared with agl2L of the click, and taken times degrées as the
                 ' arc bounds.
