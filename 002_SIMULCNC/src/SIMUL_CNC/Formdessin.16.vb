@@ -46,7 +46,7 @@ Partial Public Class Formdessin
             pdesty = pc2.Y
             retour = 1
         End If
-        If cotn(1) = 1 And cotn(0) = 2 And tableaudessin(1, cotfonc(0, 1)) = 1 Then
+        If cotn(1) = 1 AndAlso cotn(0) = 2 AndAlso tableaudessin(1, cotfonc(0, 1)) = 1 Then
             lg1.p1.X = tableaudessin(3, cotfonc(0, 1))
             lg1.p1.Y = tableaudessin(4, cotfonc(0, 1))
             lg1.p2.X = tableaudessin(5, cotfonc(0, 1))
@@ -188,7 +188,7 @@ Partial Public Class Formdessin
         End If
         ' The mirror case with the entity in slot 0. Only one of the two blocks can match, and the
         ' point always becomes pox, poy.
-        If cotn(1) = 1 And cotn(0) = 2 And tableaudessin(1, cotfonc(0, 1)) = 2 Or cotn(1) = 1 And cotn(0) = 2 And tableaudessin(1, cotfonc(0, 1)) = 3 Then
+        If cotn(1) = 1 AndAlso cotn(0) = 2 AndAlso tableaudessin(1, cotfonc(0, 1)) = 2 Or cotn(1) = 1 AndAlso cotn(0) = 2 AndAlso tableaudessin(1, cotfonc(0, 1)) = 3 Then
             pox = cotfonc(1, 1)
             poy = cotfonc(1, 2)
             pdestx = tableaudessin(3, cotfonc(0, 1))
