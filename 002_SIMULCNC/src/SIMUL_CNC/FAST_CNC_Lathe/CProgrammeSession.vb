@@ -56,7 +56,7 @@ Namespace SIMUL_CNC.FAST_CNC_Lathe
                     ' Keeps the trimmed line with its spaces for display.
                     LignCncSource = LignCnc.Trim
                     LignCnc = LignCnc.Replace(" ", "")
-                    LignCnc = LignCnc.Replace(" ", "")
+                    LignCnc = LignCnc.Replace(vbTab, "")
                     LignCnc = LignCnc.Trim()
                     If LignCnc.Trim <> "" And Mid(LignCnc, 1, 1) <> "$" And Mid(LignCnc, 1, 1) <> "/" Then
                         Dim Cmd As String
