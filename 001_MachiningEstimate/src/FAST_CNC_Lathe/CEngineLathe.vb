@@ -1255,11 +1255,11 @@ Partial Public Class CEngineLathe
             Else
                 ThisPoint.Y = OldPoint.Y
             End If
-            ' U and W are each applied as an increment on the axial coordinate, replacing the Z
-            ' result. The last of Z, U and W on the line wins.
-            If Not StrLigne.IndexOf("U") = -1 Then
-                ThisPoint.X = FunctionTools.TrouvevalLigne("U", StrLigne)
-                ThisPoint.X = OldPoint.X + ThisPoint.X
+            ' U is an increment on the diameter, except on G71 to G73 lines, where it is a cycle
+            ' setting. W is an increment on the axial coordinate, replacing the Z result.
+            If Not StrLigne.IndexOf("U") = -1 And StrLigne.IndexOf("G71") = -1 And StrLigne.IndexOf("G72") = -1 And StrLigne.IndexOf("G73") = -1 Then
+                ThisPoint.Y = FunctionTools.TrouvevalLigne("U", StrLigne) / 2
+                ThisPoint.Y = OldPoint.Y + ThisPoint.Y
             End If
             If Not StrLigne.IndexOf("W") = -1 Then
                 ThisPoint.X = FunctionTools.TrouvevalLigne("W", StrLigne)
