@@ -180,7 +180,7 @@ Namespace FAST_CNC_Milling
             temp = Replace(temp, "M01", "M1")
             temp = Replace(temp, "M02", "M2")
             temp = Replace(temp, "M03", "M3")
-            temp = Replace(temp, "M04", "M3")
+            temp = Replace(temp, "M04", "M4")
             temp = Replace(temp, "M05", "M5")
             temp = Replace(temp, "M06", "M6")
             temp = Replace(temp, "M07", "M7")
