@@ -714,6 +714,7 @@ Public Class CEngineMillingHeidenhain
         Dim retour As Boolean = False
         If St.IndexOf(fct & " ") <> -1 Then
             If Not St.IndexOf("X") = -1 Or Not St.IndexOf("Y") = -1 Or Not St.IndexOf("Z") = -1 Then
+                retour = True
                 If Not St.IndexOf("X") = -1 Then
                     OriginePoint.X = FunctionTools.TrouvevalLigne("X", St)
                 Else
@@ -1353,9 +1354,9 @@ Public Class CEngineMillingHeidenhain
         Dim stepDec As Single = 0
         If Not z1 = z2 Then
             If G0 Then
-                stepDec = ((z1 - z2) / Fix((Lg / 4)))
+                stepDec = (z2 - z1) / Math.Max(1, Math.Ceiling(Lg / 4))
             Else
-                stepDec = ((z1 - z2) / Fix((Lg / 2)))
+                stepDec = (z2 - z1) / Math.Max(1, Math.Ceiling(Lg / 2))
             End If
         Else
             stepDec = 0
@@ -1626,6 +1627,7 @@ Public Class CEngineMillingHeidenhain
 
         ServiceDrawing.PaintOrigine(g, origine)
         g.EndContainer(Qbox)
+        g.Dispose()
 
         Return Img
     End Function
