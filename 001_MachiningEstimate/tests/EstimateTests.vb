@@ -97,6 +97,13 @@ Public Class EstimateTests
         Finally
             m.Close()
         End Try
+        ' A comment left open at the end of a line is dropped whole, its last letter too.
+        m = Load("comment.nc", "T1 M6" & vbLf & "G0 X0 Y0 Z0" & vbLf & "G1 X60 F60" & vbLf & "G1 Y60 (GO BACK TO X" & vbLf & "M30" & vbLf)
+        Try
+            Assert.Equal(120.0!, m.Phases.Item(0).time)
+        Finally
+            m.Close()
+        End Try
     End Sub
 
     <Fact>
@@ -113,6 +120,14 @@ Public Class EstimateTests
             Assert.Equal("2", p2.ToolName)
             Assert.Equal(3.6!, p2.time, 3)
             Assert.Equal("END", m.Phases.Item(2).nameFonction)
+        Finally
+            m.Close()
+        End Try
+        ' A G71 before any spindle speed: the cycle's time counts as 0, not as NaN.
+        m = Load("nospeed.nc", "O0001" & vbLf & "T0101" & vbLf & "G0 X52 Z2" & vbLf & "G71 U2 R1" & vbLf & "G71 P10 Q20 U0.5 W0.1 F0.25" & vbLf &
+                 "N10 G0 X20" & vbLf & "G1 Z-20 F0.1" & vbLf & "N20 X52" & vbLf & "G97 S1000 M3" & vbLf & "G0 X100 Z100" & vbLf & "M30" & vbLf)
+        Try
+            Assert.InRange(m.Phases.Item(0).time, 0.0!, 600.0!)
         Finally
             m.Close()
         End Try
@@ -176,6 +191,7 @@ Public Class EstimateTests
     Public Sub TimesRoundUpToTheHalfMinute()
         Assert.Equal("02:30", ModulePhase.timeSecondtoString(130))
         Assert.Equal("01:00", ModulePhase.timeSecondtoString(45))
+        Assert.Equal("02M 00S", ModulePhase.timeSecondtoStringMin(119.6))
     End Sub
 
     <Fact>

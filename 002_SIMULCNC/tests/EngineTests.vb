@@ -20,6 +20,10 @@ Public Class EngineTests
         Dim last As PointF = e.Traject(e.TrajectInt - 1)
         Assert.Equal(30.0, Math.Sqrt((last.X - 50) ^ 2 + last.Y ^ 2), 1)
         Assert.InRange(last.X, 79.0!, 80.0!)
+        ' A move shorter than one sampling step still reaches its Z, and a ramp goes toward it.
+        Dim ramp As New FAST_CNC_Milling.CEngineMilling(Prog("G0 X0 Y0 Z5", "G1 X3 Y0 Z0 F100", "G0 X3 Y3 Z-2", "M30"), 800, 600, 10)
+        Dim zs As IEnumerable(Of Single) = Enumerable.Range(0, ramp.TrajectInt).Select(Function(i) ramp.TrajectZ(i)).SkipWhile(Function(z) z = 50)
+        Assert.All(zs, Sub(z) Assert.InRange(z, -2.0!, 5.0!))
     End Sub
 
     <Fact>
@@ -31,6 +35,10 @@ Public Class EngineTests
             s &= x.X & "," & x.Y & ">" & x.X1 & "," & x.Y1 & " "
         Next
         Assert.Equal("10,50>2,20 2,20>-20,20 -20,20>-20,30 -20,30>50,50 ", s)
+        ' U is an increment on the diameter, so the radius moves by half of it.
+        e = New FAST_CNC_Lathe.CEngineLathe(Prog("G21 G40", "T0101", "G97 S1000 M3", "G0 X40 Z2", "G1 U-4 W-10 F0.2", "M30"), 800, 600, 10, False)
+        Dim u As FAST_CNC_Lathe.CEntityT = e.Entitys(e.Entitys.Count - 1)
+        Assert.Equal(New Single() {2, 20, -8, 18}, New Single() {u.X, u.Y, u.X1, u.Y1})
     End Sub
 
     <Fact>

@@ -71,6 +71,11 @@ Public Class SettingsDialogTests
             Answering(Sub() Raise(ed.BtnTest, "OnClick"))
             f.fd.Timertraject.Enabled = False
             Assert.Equal(10L, trajectprogress)
+            ' A test line with two G words runs the script the same way.
+            ed.TextTraite.Text = "G90 G77 X10 Y0"
+            Answering(Sub() Raise(ed.BtnTest, "OnClick"))
+            f.fd.Timertraject.Enabled = False
+            Assert.Equal(10L, trajectprogress)
 
             Assert.Equal(New String() {"Voulez-vous vraiment supprimer ce script ? "}, Said(Sub() Raise(ed.DeleteScript, "OnClick"), DialogResult.Yes).ToArray())
             Assert.False(IO.File.Exists(file))

@@ -187,6 +187,13 @@ Public Class UiTests
         Assert.Equal("Nb Chg Tool=1", rows(6))
         Raise(f.infomenu, "OnClick")
         Assert.False(f.infofeuil.Visible)
+        ' A G77 block repeat with S3 counts the block three times.
+        f.progaffich.Text = "G0 X0 Y0 Z5" & vbLf & "N10 G0 X10" & vbLf & "N20 G0 X0" & vbLf & "G77 N10 N20 S3" & vbLf & "M30" & vbLf
+        Raise(f.infomenu, "OnClick")
+        grid = f.infofeuil.Controls.OfType(Of info_program)().Single().InformationsGrid
+        Assert.Equal("Length G0=85", CStr(grid.Rows(4).Cells(0).Value & "=" & grid.Rows(4).Cells(1).Value))
+        Raise(f.infomenu, "OnClick")
+        Call New ProgramList(f).loadDemo("FanucExtraExample")
 
         Dim estimate As String = Path.Combine(UserFolder, "estimate.txt")
         File.Delete(estimate)
