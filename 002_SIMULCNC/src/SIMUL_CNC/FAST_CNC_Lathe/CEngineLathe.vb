@@ -3451,9 +3451,9 @@ Namespace SIMUL_CNC.FAST_CNC_Lathe
                 Actual.Y = Actual.Y + (Pass / 2)
                 ActualY = ActualY + (Pass / 2)
             End If
-            Dim Ztffffempo As Single = minX
+            Dim Z_Min As Single = minX
             While ((ActualY > PointDepart) And InttEx) Or ((ActualY < PointDepart) And Not InttEx)
-                Dim Z_Deb As Single = TrouveZ(ProfilEntitys, Actual.X, ActualY, Ztffffempo)
+                Dim Z_Deb As Single = TrouveZ(ProfilEntitys, Actual.X, ActualY, Z_Min)
                 Dim Z_Fin As Single = MaxX
 
                 If Z_Deb < minX Then Z_Deb = minX

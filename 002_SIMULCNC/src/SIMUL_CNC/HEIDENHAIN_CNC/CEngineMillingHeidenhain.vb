@@ -1600,13 +1600,13 @@ Public Class CEngineMillingHeidenhain
         ' With nothing measured, the spans are -40000 and the margins come out above 20000, which
         ' pushes the distance up.
         Dim DecX As Integer = MaxEcranX - MinEcranX
-        Dim fdfdf_x As Single = (E_Width - DecX) / 2
+        Dim defX As Single = (E_Width - DecX) / 2
         Dim DecY As Integer = MaxEcranY - MinEcranY
-        Dim fdfdf_y As Single = (E_Height - DecY) / 2
-        Dec_X = CInt(fdfdf_x)
-        Dec_Y = CInt(fdfdf_y)
+        Dim defY As Single = (E_Height - DecY) / 2
+        Dec_X = CInt(defX)
+        Dec_Y = CInt(defY)
         Dim u1 As Single
-        If fdfdf_x < fdfdf_y Then u1 = fdfdf_x Else u1 = fdfdf_y
+        If defX < defY Then u1 = defX Else u1 = defY
         Return u1
     End Function
     ''' <summary>
