@@ -85,10 +85,10 @@ Partial Public Class FormPrincipale
         On Error Resume Next
         Dim angle1, angle2 As Single
         Dim prog As Single
-        Dim tpstbtveben As Single      'temps entre bt
+        Dim vitesse_mr_seconde As Single      'temps entre bt
         prog = progr.F
         Dim f As Single
-        tpstbtveben = 60 / prog
+        vitesse_mr_seconde = 60 / prog
         Dim dx, dy, dd As Single
         If Me.progr.PERCAGE = 64 Then Exit Sub
         Dim xmachine, ymachine, imachine, jmachine, rmachine As Single
@@ -288,10 +288,10 @@ Partial Public Class FormPrincipale
         Dim newcoordonné As Module1.CadLine
         Dim n1, d1, deltax, deltay, distancerestante As Single
         Dim prog As Single
-        Dim tpstbtveben As Single      'temps entre bt
+        Dim vitesse_mr_seconde As Single      'temps entre bt
 
         prog = progr.F
-        tpstbtveben = 60 / prog
+        vitesse_mr_seconde = 60 / prog
         Dim tourdata(1) As Short
         Dim diatest As Single
         If Me.progr.T > 0 And Me.progr.T < 13 Then
@@ -323,7 +323,7 @@ Partial Public Class FormPrincipale
         'ici indicateur pour statistique fenetre
         distancet += distancerestante
         ' Time grows by distance × 60 / F: a length of 100 at F 600 adds 10.
-        timet += distancerestante * tpstbtveben
+        timet += distancerestante * vitesse_mr_seconde
         Dim rdon As Short = 0
 
         n1 = distancerayon(x2, y2, x1, y1, rdon)
@@ -375,10 +375,10 @@ Partial Public Class FormPrincipale
         Dim narc As Single
         Dim angleplandepart, pas, angleduplan, angle, ycercle As Single
         Dim rayoncercle, reste As Single
-        Dim tpstbtveben As Single      'temps entre bt
+        Dim vitesse_mr_seconde As Single      'temps entre bt
 
         prog = progr.F
-        tpstbtveben = 60 / prog
+        vitesse_mr_seconde = 60 / prog
         Dim tourdata(1) As Short
         Dim diat As Single
         If Me.progr.T > 0 And Me.progr.T < 13 Then
@@ -409,7 +409,7 @@ Partial Public Class FormPrincipale
         reste = rayoncercle * reste
 
         distancet += reste
-        timet += reste * tpstbtveben
+        timet += reste * vitesse_mr_seconde
         Do Until narc <= 0
 
             ycercle = Sin(angleduplan + angle) * r + y1
@@ -429,9 +429,9 @@ Partial Public Class FormPrincipale
         Dim prog As Single
         Dim angleduplan As Single
         Dim angleparcourir As Single
-        Dim tpstbtveben As Single      'temps entre bts
+        Dim vitesse_mr_seconde As Single      'temps entre bts
         prog = progr.F
-        tpstbtveben = 60 / prog
+        vitesse_mr_seconde = 60 / prog
         Dim tourdata(1) As Short
         Dim diat As Single
         If Me.progr.T > 0 And Me.progr.T < 13 Then
@@ -458,7 +458,7 @@ Partial Public Class FormPrincipale
         reste = rayoncercle * reste
 
         distancet += reste
-        timet += reste * tpstbtveben
+        timet += reste * vitesse_mr_seconde
         If narc < 0 Then angleplandepart = -5 * radians
         If narc < 0 Then narc = narc * -1
         Do Until narc <= 0
