@@ -125,12 +125,12 @@ Public Class CDrawing3D
                     End If
                     Using ptrPen As New System.Drawing.Pen(z.ColorTrait)
 
-                    ' Rapid moves are drawn dashed so they stand apart from cutting moves.
-                    If z.G2G3 = "G0" Then
-                        ptrPen.DashStyle = System.Drawing.Drawing2D.DashStyle.Dash
-                    End If
+                        ' Rapid moves are drawn dashed so they stand apart from cutting moves.
+                        If z.G2G3 = "G0" Then
+                            ptrPen.DashStyle = System.Drawing.Drawing2D.DashStyle.Dash
+                        End If
 
-                    g.DrawLine(ptrPen, p1, p2)
+                        g.DrawLine(ptrPen, p1, p2)
                     End Using
 
                     ' These are only set after a successful DrawLine, so they hold the last

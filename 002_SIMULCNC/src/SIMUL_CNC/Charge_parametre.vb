@@ -39,28 +39,28 @@ Module charge_parametre
         Try
             For Each f In Directory.GetFileSystemEntries(s_path)
                 Try
-                Dim fi As String = Mid$(f, Len(s_path) + 1)
-                fi = Strings.Replace(fi, "\", "",,,CompareMethod.Binary)
-                'format du fichier doit etre xml et existant
-                If File.Exists(f) And fi.IndexOf(".xml") <> -1 Then
-                    Dim nom_config As String = fi
-                    ' DicoCNC and the script arrays are replaced for every file read, so
-                    ' afterwards they hold the last file's values.
-                    DicoCNC = charge_data_cnc(f)
-                    nom_config = DicoCNC.Item("name").ToString
-                    Dim b_ok As Boolean = False
-                    Try
-                        ' A missing or non-boolean ValideConfig counts as not valid.
-                        b_ok = CBool(DicoCNC.Item("ValideConfig").ToString)
-                    Catch ex As Exception
-                    End Try
-                    If b_ok = True AndAlso s_config = DicoCNC.Item("typecnc").ToString Then
-                        ' ajouter config de config
-                        frp.ListBox3.Items.Add(f)
-                        'ajouter nom
-                        frp.configbox.Items.Add(nom_config)
+                    Dim fi As String = Mid$(f, Len(s_path) + 1)
+                    fi = Strings.Replace(fi, "\", "",,,CompareMethod.Binary)
+                    'format du fichier doit etre xml et existant
+                    If File.Exists(f) And fi.IndexOf(".xml") <> -1 Then
+                        Dim nom_config As String = fi
+                        ' DicoCNC and the script arrays are replaced for every file read, so
+                        ' afterwards they hold the last file's values.
+                        DicoCNC = charge_data_cnc(f)
+                        nom_config = DicoCNC.Item("name").ToString
+                        Dim b_ok As Boolean = False
+                        Try
+                            ' A missing or non-boolean ValideConfig counts as not valid.
+                            b_ok = CBool(DicoCNC.Item("ValideConfig").ToString)
+                        Catch ex As Exception
+                        End Try
+                        If b_ok = True AndAlso s_config = DicoCNC.Item("typecnc").ToString Then
+                            ' ajouter config de config
+                            frp.ListBox3.Items.Add(f)
+                            'ajouter nom
+                            frp.configbox.Items.Add(nom_config)
+                        End If
                     End If
-                End If
                 Catch ex As Exception
                 End Try
             Next

@@ -126,17 +126,17 @@ Partial Public Class FormPrincipale
         Dim t_prog As String = Str
         Try
             Using fs As Stream = File.OpenRead(xfile)
-            ' The file is read as ASCII, so bytes above 127 do not come through as read.
-            Using sr As StreamReader = New StreamReader(fs, System.Text.Encoding.ASCII)
-            sr.BaseStream.Seek(0, SeekOrigin.Begin)
-            Dim j As Integer = 0
-            While sr.Peek > -1
-                Dim lines As String = sr.Peek
-                buf = sr.ReadLine
-                t_prog = t_prog + buf + Str
-                j = j + 1
-            End While
-            End Using
+                ' The file is read as ASCII, so bytes above 127 do not come through as read.
+                Using sr As StreamReader = New StreamReader(fs, System.Text.Encoding.ASCII)
+                    sr.BaseStream.Seek(0, SeekOrigin.Begin)
+                    Dim j As Integer = 0
+                    While sr.Peek > -1
+                        Dim lines As String = sr.Peek
+                        buf = sr.ReadLine
+                        t_prog = t_prog + buf + Str
+                        j = j + 1
+                    End While
+                End Using
             End Using
         Catch ex As Exception
 
