@@ -642,18 +642,6 @@ Partial Public Class Formdessin
         Dim zoomTemp As Single 'va contenir la valeur du zoom minimal
         ' Must run before the z_ bounds are read below.
         calculExtremitees()
-        Dim largeurEtendue As Single
-        Dim hauteurEtendue As Single
-        largeurEtendue = z_xmaxi
-        If largeurEtendue < 0 Then largeurEtendue = largeurEtendue * -1
-        Dim temp1 As Single
-        temp1 = z_xmini
-        If temp1 < 0 Then temp1 = temp1 * -1
-        hauteurEtendue = z_ymaxi
-        If hauteurEtendue < 0 Then hauteurEtendue = hauteurEtendue * -1
-        Dim temp2 As Single
-        temp2 = z_ymini
-        If temp2 < 0 Then temp2 = temp2 * -1
         Dim largeur As Single
         Dim hauteur As Single
         ' The width is xmax - xmin; for example, -20 and 80 give 100.
