@@ -105,8 +105,6 @@ Module FonctionGeometrique
         If AB = 2 Then
             TROUVEAB = (DY1 * DX2 + DY2 * DX1 * -1.0F) / (DX2 - DX1)
         Else
-            Dim B As Single
-            B = (DY1 * DX2 + DY2 * DX1 * -1.0F) / (DX2 - DX1)
             TROUVEAB = (DY2 - DY1) / (DX2 - DX1)
         End If
     End Function
