@@ -372,6 +372,7 @@ foin:   Return trouveval(Resultat)
         Dim retVar As String = ""
 
         retVar = SourceText
+        ' Uppercased first, so the case-sensitive replacements below act only on uppercase text.
         retVar = UCase(retVar)
         retVar = retVar.Replace(vbLf, "")
         retVar = retVar.Replace(vbCr, "")
@@ -541,9 +542,6 @@ foin:   Return trouveval(Resultat)
         retVar = retVar + " "
         retVar = Replace(retVar, "   ", "  ")
         retVar = Replace(retVar, "  ", " ")
-        ' The line is uppercased at the start, so the case-sensitive replacements above act only
-        ' on text already in uppercase.
-        retVar = UCase(retVar)
         Return retVar
     End Function
     Function transformeToM6(ByVal Str As String) As String
