@@ -50,5 +50,16 @@ Public Class EngineTests
         Dim arc As HEIDENHAIN_CNC.CEntityF = e.Entitys(4)
         Assert.Equal(New Single() {3, 50, 0, 30}, New Single() {arc.TypeGeo, arc.X, arc.Y, arc.RAYON})
         Assert.Equal("G2", arc.G2G3)
+        ' A C arc round CC after a CR arc samples no radius arc from the CR's R.
+        e = New HEIDENHAIN_CNC.CEngineMillingHeidenhain(Prog("0 BEGIN PGM T1 MM", "1 TOOL CALL 1 Z S2000", "2 L X+0 Y+0 Z-1 R0 F100", "3 L X+50", "4 CR X+50 Y+30 R+15 DR-", "5 CC X+50 Y+0", "6 C X+80 Y+0 DR-", "7 END PGM T1 MM"), 800, 600, 10)
+        Assert.All(Enumerable.Range(0, e.TrajectInt), Sub(i) Assert.False(Single.IsNaN(e.Traject(i).X)))
+        ' A tool call ends the drilling cycle, and the next tool's contour is drawn as lines.
+        e = New HEIDENHAIN_CNC.CEngineMillingHeidenhain(Prog("0 BEGIN PGM T1 MM", "1 TOOL CALL 1 Z S2000", "2 CYCL DEF 200 DRILLING Q200=2 Q201=-10", "3 L X+10 Y+10 R0 FMAX M99", "4 TOOL CALL 2 Z S2000", "5 L X+0 Y+0 Z-1 R0 F100", "6 L X+50", "7 END PGM T1 MM"), 800, 600, 10)
+        cut = e.Entitys(e.Entitys.Count - 1)
+        Assert.Equal(New Single() {1, 0, 0, 50, 0}, New Single() {cut.TypeGeo, cut.X, cut.Y, cut.X1, cut.Y1})
+        ' A call at the start of a line, with no block number, draws the called block.
+        e = New HEIDENHAIN_CNC.CEngineMillingHeidenhain(Prog("0 BEGIN PGM T1 MM", "1 TOOL CALL 1 Z S2000", "2 L X+0 Y+0 Z-1 R0 F100", "M98 P10", "3 END PGM T1 MM", "O10", "4 L X+50", "5 M99"), 800, 600, 10)
+        Dim called As HEIDENHAIN_CNC.CEntityFs = e.Entitys
+        Assert.True(Enumerable.Range(0, called.Count).Any(Function(i) called(i).X = 0 And called(i).X1 = 50))
     End Sub
 End Class

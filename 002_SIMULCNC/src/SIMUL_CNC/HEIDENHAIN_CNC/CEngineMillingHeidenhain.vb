@@ -245,11 +245,13 @@ Public Class CEngineMillingHeidenhain
         '******* TOOL
         If StrLigne.IndexOf("TOOL CALL ") <> -1 Then
             ToolActive = FunctionTools.TrouvevalLigne("TOOL CALL ", StrLigne)
+            ActualCycleG = ""
         End If
 
         If StrLigne.IndexOf("CYCL DEF 200") <> -1 Then ActualCycleG = "200"
-        ' Once set, ActualCycleG stays "200". While it does, the Else branch below is never
-        ' reached, so no L, C or CR geometry is built and the M2 test there does not run.
+        ' Once set, ActualCycleG stays "200" until the next TOOL CALL, as a tool change ends a
+        ' drilling cycle in the G-code engine. Until then the Else branch below is not reached, so
+        ' no L, C or CR geometry is built and the M2 test there does not run.
         If ActualCycleG = "200" Then
             ' Lines that carry any of the listed Q values only load paramQ. A later line with an X
             ' or a Y, and none of those Q values, drills at the current XY from Z = Q200 to Z =
@@ -325,8 +327,9 @@ Public Class CEngineMillingHeidenhain
                 If ActualInterpolation = "CR" Or ActualInterpolation = "C" Then
                     ' When R is 0 and a C line has no X, this default ARC entity is the one added.
                     Dim NewEntity As New CEntityF(EntityType.ARC)
-                    ' R is modal: it keeps the last " R" value read on a CR or C line.
-                    If R <> 0 Then NewEntity = TrouveArcEntity(R, SensInterpolation, True, IndexPts)
+                    ' R is modal: it keeps the last " R" value read on a CR or C line. A C line with
+                    ' an X is an arc round CC, so no radius arc is sampled for it.
+                    If R <> 0 And Not (ActualInterpolation = "C" And StrLigne.IndexOf("X") <> -1) Then NewEntity = TrouveArcEntity(R, SensInterpolation, True, IndexPts)
                     If ActualInterpolation = "C" And StrLigne.IndexOf("X") <> -1 Then
                         NewEntity = TrouveArcEntityCC(SensInterpolation, True, IndexPts)
                     End If
@@ -916,8 +919,9 @@ Public Class CEngineMillingHeidenhain
 
     End Sub
     Friend Sub TraiteM98(ByVal StrLigne As String, Optional ByVal isDraw As Boolean = False)
-        ' Mid counts from 1 and IndexOf counts from 0, so the cut keeps one character before M98.
-        StrLigne = Mid(StrLigne, StrLigne.IndexOf("M98"))
+        ' Mid counts from 1 and IndexOf counts from 0, so + 1 starts the cut at M98, also on a line
+        ' that begins with it.
+        StrLigne = Mid(StrLigne, StrLigne.IndexOf("M98") + 1)
         Dim ActualSN As Integer = FunctionTools.TrouvevalLigne("P", StrLigne)
         Dim isRnagePerc As Short
         Dim FindRngStart As String = ":0" & ActualSN
@@ -945,7 +949,7 @@ Public Class CEngineMillingHeidenhain
         Dim nbrepet As Integer = FunctionTools.TrouvevalLigne("L", old_str_ligne)
         Dim ToolWidth As Single = FackTools.TailleToolType(ToolActive)
         If ToolWidth = 0 Then ToolWidth = 2
-        ' Mid has the same one-character offset as in TraiteM98.
+        ' Mid counts from 1 and IndexOf counts from 0, so the cut keeps one character before G70.
         StrLigne = Mid(StrLigne, StrLigne.IndexOf("G70"))
         Dim startX As Single = FunctionTools.TrouvevalLigne("I", StrLigne)
         Dim startangle As Single = FunctionTools.TrouvevalLigne("J", StrLigne)
