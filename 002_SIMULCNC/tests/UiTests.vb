@@ -325,10 +325,27 @@ Public Class UiTests
         Assert.Equal(text.Remove(text.IndexOf("T1 M6"), 5), f.progaffich.Text)
         f.CollerToolStripMenuItem.PerformClick()
         Assert.Equal(text, f.progaffich.Text)
+        ' With nothing selected, Copy and Cut keep the clipboard and the text.
+        f.progaffich.Select(0, 0)
+        f.CopierToolStripMenuItem.PerformClick()
+        f.CouperToolStripMenuItem.PerformClick()
+        Assert.Equal("T1 M6", Clipboard.GetText())
+        Assert.Equal(text, f.progaffich.Text)
         Dim windows As New List(Of Type)
         Answering(Sub() f.ImprimerLeProgrammeToolStripMenuItem.PerformClick(), Sub(w) windows.Add(w.GetType()))
         Assert.Contains(GetType(PrintPreviewDialog), windows)
         Assert.Same(f.PrintProg, f.PrintPreviewProg.Document)
+        ' The last line is printed also when no line feed ends it.
+        f.progaffich.Text = "G0 X0 Y0" & vbLf & "M30"
+        Using g As Graphics = Graphics.FromImage(New Bitmap(10, 10))
+            Raise(f.PrintProg, "OnPrintPage", New Printing.PrintPageEventArgs(g, Rectangle.Empty, Rectangle.Empty, New Printing.PageSettings()))
+        End Using
+        Assert.Equal("M30", f.lignes_prog(1))
+        ' Copy all with no program keeps the clipboard.
+        f.progaffich.Text = ""
+        f.CopierToutToolStripMenuItem.PerformClick()
+        Assert.Equal("T1 M6", Clipboard.GetText())
+        Call New ProgramList(f).loadDemo("FanucExtraExample")
         f.ContextProg.Close()
     End Sub
 

@@ -339,13 +339,16 @@ Partial Public Class FormPrincipale
     End Sub
 
     Private Sub CouperToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles CouperToolStripMenuItem.Click
+        ' With nothing selected the clipboard is kept, because Clipboard.SetText throws on an
+        ' empty string.
+        If progaffich.SelectionLength = 0 Then Exit Sub
         My.Computer.Clipboard.Clear()
-        ' Needs a non-empty selection, because Clipboard.SetText throws on an empty string.
         My.Computer.Clipboard.SetText(progaffich.SelectedText)
         progaffich.SelectedText = ""
     End Sub
 
     Private Sub CopierToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles CopierToolStripMenuItem.Click
+        If progaffich.SelectionLength = 0 Then Exit Sub
         My.Computer.Clipboard.Clear()
         My.Computer.Clipboard.SetText(progaffich.SelectedText)
 
@@ -356,6 +359,7 @@ Partial Public Class FormPrincipale
     End Sub
 
     Private Sub CopierToutToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles CopierToutToolStripMenuItem.Click
+        If progaffich.TextLength = 0 Then Exit Sub
         My.Computer.Clipboard.Clear()
         ' Converts each LF to CRLF so line breaks survive when the program is pasted into other
         ' Windows programs.
@@ -421,9 +425,9 @@ Partial Public Class FormPrincipale
         Dim pg As Short = txt.IndexOf(Chr(10))
         p1 = 1
         Dim nbl As Integer
-        ' The loop ends only through the Catch. Once no LF remains, p2n is -1, the length goes
-        ' negative and Mid throws. Positions are Short, so text longer than 32767 characters also
-        ' stops the loop here with an overflow.
+        ' The loop ends only through the Catch, when IndexOf starts past the end. Once no LF
+        ' remains, the last line runs to the end of the text. Positions are Short, so text longer
+        ' than 32767 characters also stops the loop here with an overflow.
         While p1 <> -1
             Try
                 ' p1 is a 1-based Mid position while IndexOf counts from 0, so p2n + 1 lands on
@@ -431,6 +435,7 @@ Partial Public Class FormPrincipale
                 ' line and removed by Replace. For "N10 G0 X0" LF "N20 X5" LF, the first pass
                 ' stores "N10 G0 X0", the second takes LF + "N20 X5" and stores "N20 X5".
                 Dim p2n As Short = txt.IndexOf(Chr(10), p1 + 2)
+                If p2n = -1 Then p2n = txt.Length
                 Dim l As Integer = ((p2n - p1) + 1)
                 lignes_prog(nbl) = Mid(txt, p1, l).Replace(Chr(10), "")
                 p1 = p2n + 1
