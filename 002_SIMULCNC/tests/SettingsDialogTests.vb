@@ -80,6 +80,11 @@ Public Class SettingsDialogTests
             Assert.Equal(New String() {"Voulez-vous vraiment supprimer ce script ? "}, Said(Sub() Raise(ed.DeleteScript, "OnClick"), DialogResult.Yes).ToArray())
             Assert.False(IO.File.Exists(file))
             Assert.DoesNotContain("essai", Items(ed.ComboScript))
+            ' A listed script whose file is gone is taken off the list.
+            Answering(Sub() Raise(ed.AddScript, "OnClick"), Typing("essai"))
+            IO.File.Delete(file)
+            Said(Sub() Raise(ed.DeleteScript, "OnClick"), DialogResult.Yes)
+            Assert.DoesNotContain("essai", Items(ed.ComboScript))
         Finally
             ed.Close()
             IO.File.Delete(file)

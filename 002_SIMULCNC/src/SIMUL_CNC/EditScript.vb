@@ -206,7 +206,7 @@ Public Class EditScript
     Private Sub DeleteScript_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles DeleteScript.Click
         If MsgBox("Voulez-vous vraiment supprimer ce script ? ", MsgBoxStyle.YesNo, "") = MsgBoxResult.Yes Then
             Dim name As String = ComboScript.Text
-            Kill(WriteTxt.UserFolder & "\Scripts\" & name & ".xml")
+            File.Delete(WriteTxt.UserFolder & "\Scripts\" & name & ".xml")
             Lister_script()
         End If
     End Sub
