@@ -50,9 +50,12 @@ Public Class EngineTests
         Dim arc As HEIDENHAIN_CNC.CEntityF = e.Entitys(4)
         Assert.Equal(New Single() {3, 50, 0, 30}, New Single() {arc.TypeGeo, arc.X, arc.Y, arc.RAYON})
         Assert.Equal("G2", arc.G2G3)
-        ' A C arc round CC after a CR arc samples no radius arc from the CR's R.
-        e = New HEIDENHAIN_CNC.CEngineMillingHeidenhain(Prog("0 BEGIN PGM T1 MM", "1 TOOL CALL 1 Z S2000", "2 L X+0 Y+0 Z-1 R0 F100", "3 L X+50", "4 CR X+50 Y+30 R+15 DR-", "5 CC X+50 Y+0", "6 C X+80 Y+0 DR-", "7 END PGM T1 MM"), 800, 600, 10)
+        ' A C arc round CC after a CR arc samples no radius arc from the CR's R, and a line with no
+        ' X or Y after an arc draws no arc again. RND R rounds the corner.
+        e = New HEIDENHAIN_CNC.CEngineMillingHeidenhain(Prog("0 BEGIN PGM T1 MM", "1 TOOL CALL 1 Z S2000", "2 L X+0 Y+0 Z-1 R0 F100", "3 L X+50", "4 CR X+50 Y+30 R+15 DR-", "5 CC X+50 Y+0", "6 C X+80 Y+0 DR-", "7 M5", "8 L X+100", "9 RND R5", "10 L Y+20", "11 END PGM T1 MM"), 800, 600, 10)
         Assert.All(Enumerable.Range(0, e.TrajectInt), Sub(i) Assert.False(Single.IsNaN(e.Traject(i).X)))
+        Dim arcs As HEIDENHAIN_CNC.CEntityFs = e.Entitys
+        Assert.Equal({"50,15,15", "50,0,30", "95,5,5"}, Enumerable.Range(0, arcs.Count).Where(Function(i) arcs(i).TypeGeo = 3).Select(Function(i) arcs(i).X & "," & arcs(i).Y & "," & arcs(i).RAYON))
         ' A tool call ends the drilling cycle, and the next tool's contour is drawn as lines.
         e = New HEIDENHAIN_CNC.CEngineMillingHeidenhain(Prog("0 BEGIN PGM T1 MM", "1 TOOL CALL 1 Z S2000", "2 CYCL DEF 200 DRILLING Q200=2 Q201=-10", "3 L X+10 Y+10 R0 FMAX M99", "4 TOOL CALL 2 Z S2000", "5 L X+0 Y+0 Z-1 R0 F100", "6 L X+50", "7 END PGM T1 MM"), 800, 600, 10)
         cut = e.Entitys(e.Entitys.Count - 1)

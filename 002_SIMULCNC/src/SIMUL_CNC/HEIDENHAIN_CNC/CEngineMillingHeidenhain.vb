@@ -324,7 +324,8 @@ Public Class CEngineMillingHeidenhain
                 End If
                 '*******************************************************************************************************
 
-                If ActualInterpolation = "CR" Or ActualInterpolation = "C" Then
+                ' A line with no X or Y, such as M5 after an arc, draws no arc again.
+                If (ActualInterpolation = "CR" Or ActualInterpolation = "C") And isCoordo(StrLigne) Then
                     ' When R is 0 and a C line has no X, this default ARC entity is the one added.
                     Dim NewEntity As New CEntityF(EntityType.ARC)
                     ' R is modal: it keeps the last " R" value read on a CR or C line. A C line with
@@ -436,7 +437,7 @@ Public Class CEngineMillingHeidenhain
             ActualInterpolation = ""
         End If
         If StrLigne.IndexOf("RND ") <> -1 Then
-            ActualRND = FunctionTools.TrouvevalLigne("RND ", StrLigne)
+            ActualRND = FunctionTools.TrouvevalLigne("RND ", StrLigne.Replace("RND R", "RND "))
             ActualInterpolation = ""
         End If
         ' The CC center is stored as read, without DecalagePoint or OriginePoint.
