@@ -335,12 +335,15 @@ Public Class UiTests
         Answering(Sub() f.ImprimerLeProgrammeToolStripMenuItem.PerformClick(), Sub(w) windows.Add(w.GetType()))
         Assert.Contains(GetType(PrintPreviewDialog), windows)
         Assert.Same(f.PrintProg, f.PrintPreviewProg.Document)
-        ' The last line is printed also when no line feed ends it.
-        f.progaffich.Text = "G0 X0 Y0" & vbLf & "M30"
+        ' Every line is printed, of one character, empty, or last with no line feed, and none of
+        ' a longer text printed before.
         Using g As Graphics = Graphics.FromImage(New Bitmap(10, 10))
-            Raise(f.PrintProg, "OnPrintPage", New Printing.PrintPageEventArgs(g, Rectangle.Empty, Rectangle.Empty, New Printing.PageSettings()))
+            For Each program As String In {"G0 X0 Y0" & vbLf & "G1 X10" & vbLf & "G1 Y10" & vbLf & "G1 X0" & vbLf & "M30", "%" & vbLf & vbLf & "M30" & vbLf & "%"}
+                f.progaffich.Text = program
+                Raise(f.PrintProg, "OnPrintPage", New Printing.PrintPageEventArgs(g, Rectangle.Empty, Rectangle.Empty, New Printing.PageSettings()))
+            Next
         End Using
-        Assert.Equal("M30", f.lignes_prog(1))
+        Assert.Equal(New String() {"%", "", "M30", "%", Nothing}, f.lignes_prog.Take(5).ToArray())
         ' Copy all with no program keeps the clipboard.
         f.progaffich.Text = ""
         f.CopierToutToolStripMenuItem.PerformClick()

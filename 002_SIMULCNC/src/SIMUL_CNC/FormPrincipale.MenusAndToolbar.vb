@@ -420,6 +420,8 @@ Partial Public Class FormPrincipale
 
     Private Sub ChargeLignes()
         Dim txt As String = progaffich.Text
+        ' Lines of a longer earlier text are cleared, so they are not printed again.
+        Array.Clear(lignes_prog, 0, lignes_prog.Length)
         Dim p1 As Short = 0
         Dim p2 As Long = txt.Length
         Dim pg As Short = txt.IndexOf(Chr(10))
@@ -433,8 +435,9 @@ Partial Public Class FormPrincipale
                 ' p1 is a 1-based Mid position while IndexOf counts from 0, so p2n + 1 lands on
                 ' the LF that ends the previous line. That LF is copied at the start of the next
                 ' line and removed by Replace. For "N10 G0 X0" LF "N20 X5" LF, the first pass
-                ' stores "N10 G0 X0", the second takes LF + "N20 X5" and stores "N20 X5".
-                Dim p2n As Short = txt.IndexOf(Chr(10), p1 + 2)
+                ' stores "N10 G0 X0", the second takes LF + "N20 X5" and stores "N20 X5". The search
+                ' starts just after that LF, so a line of one character or an empty line is kept.
+                Dim p2n As Short = txt.IndexOf(Chr(10), If(nbl = 0, 0, p1))
                 If p2n = -1 Then p2n = txt.Length
                 Dim l As Integer = ((p2n - p1) + 1)
                 lignes_prog(nbl) = Mid(txt, p1, l).Replace(Chr(10), "")
