@@ -191,6 +191,9 @@ Public Class SimulationTests
         Assert.True(FindLine(-20, 22.5, -20, 15) >= 0 AndAlso FindLine(-30, 22.5, -30, 15) >= 0 AndAlso FindLine(-20, 22.5, -30, 22.5) >= 0)
         Assert.Contains("G1 X30 F0.05", shown)
         Assert.True(Main.fd.evolutraject > Main.fd.evolutrajectstop)
+        ' On FANUC G-CODE an I left out counts as 0: G2 X0 Y20 J10 from X0 Y0 turns round (0,10).
+        Translate(0, "FANUC G-CODE", "G90 G0 X0 Y0 Z5" & Nl & "G1 Z-1 F100" & Nl & "G2 X0 Y20 J10" & Nl & "M30" & Nl)
+        Assert.True(FindArc(0, 10, 10) >= 0)
         CloseLists()
     End Sub
 

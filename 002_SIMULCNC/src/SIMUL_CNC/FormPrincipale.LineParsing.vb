@@ -445,6 +445,9 @@ Partial Public Class FormPrincipale
         End If
         If charge_parametre.DicoCNC.Contains("ijk") Then
             If (typecnc2.SelectedIndex = 0 Or typecnc2.SelectedIndex = 2) AndAlso (vi = 1 And charge_parametre.DicoCNC.Item("ijk").ToString() = "absolu") Then
+                ' An I or J left out counts as 0, not as the -0.001 that marks it unset.
+                If lignep1.I = -0.001F Then lignep1.I = 0
+                If lignep1.j = -0.001F Then lignep1.j = 0
                 lignep1.I = lignep2.X + lignep1.I                'ok experience du 131010
                 lignep1.j = lignep2.Y + lignep1.j
             End If
