@@ -76,6 +76,9 @@ Public Class SettingsDialogTests
             Answering(Sub() Raise(ed.BtnTest, "OnClick"))
             f.fd.Timertraject.Enabled = False
             Assert.Equal(10L, trajectprogress)
+            ' A new script named as an existing one selects it and keeps its script.
+            Answering(Sub() Raise(ed.AddScript, "OnClick"), Typing("essai"))
+            Assert.Equal("TargetLine($OLD_X,$OLD_Y,$X,$Y);", ed.MyScript.Text.TrimEnd())
 
             Assert.Equal(New String() {"Voulez-vous vraiment supprimer ce script ? "}, Said(Sub() Raise(ed.DeleteScript, "OnClick"), DialogResult.Yes).ToArray())
             Assert.False(IO.File.Exists(file))
@@ -120,6 +123,12 @@ Public Class SettingsDialogTests
             Assert.True(ed.Rtype2.Checked)
             ed.ComboScript.SelectedItem = "fanuc_gcode"
             Assert.Equal("M30", ed.TextFinProg.Text)
+            ' An element the file lacks shows empty, and a new configuration named as an existing
+            ' one selects it, unchanged.
+            ed.ComboScript.SelectedItem = "heidenhain_code"
+            Assert.Equal("", ed.TextOrigines.Text)
+            Answering(Sub() Raise(ed.AddScript, "OnClick"), Typing("fanuc_gcode"))
+            Assert.Equal("FANUC G-CODE", ed.TextName.Text)
         Finally
             ed.Close()
             IO.File.Delete(file)

@@ -131,8 +131,8 @@ Public Class EditConfigScript
         End Try
     End Sub
     Private Sub ChargeScript()
-        ' TextOrigines, Exception, the W/R boxes and CheckAutoGCode are not reset here. They keep
-        ' the previous configuration's values when the file lacks those elements.
+        ' Every field is cleared first, so an element the file lacks shows empty, not the previous
+        ' configuration's value.
         Me.TextName.Text = ""
         Me.TextFinProg.Text = ""
         Me.TextAppelSousProg.Text = ""
@@ -144,6 +144,12 @@ Public Class EditConfigScript
         Me.TextPriselongueur.Text = ""
         Me.TextCyclePocheRect.Text = ""
         Me.TextFinSousProg.Text = ""
+        Me.TextOrigines.Text = ""
+        Me.Exception.Text = ""
+        Me.CheckAutoGCode.Checked = False
+        For Each box As TextBox In New TextBox() {W1, W2, W3, W4, W5, W6, W7, W8, R1, R2, R3, R4, R5, R6, R7, R8}
+            box.Text = ""
+        Next
 
         ' This must run before the elements are read. It clears both lists and fills Listout with
         ' every script file, and the "scripts" element then moves the associated names into
@@ -544,6 +550,8 @@ Public Class EditConfigScript
         ' The length is converted to Boolean, so only a non-empty name saves. Cancel returns an
         ' empty string.
         If (input.Length) Then
+            ' An existing configuration is selected, not overwritten.
+            If System.IO.File.Exists(WriteTxt.UserFolder & "\Configurations\" & input & ".xml") Then Me.ComboScript.SelectedItem = input : Exit Sub
             ' The new configuration starts from whatever the fields currently hold.
             SaveScript(input)
             Lister_script()

@@ -188,6 +188,8 @@ Public Class EditScript
         If name.Length = 0 Then
             Exit Sub
         End If
+        ' An existing script is selected, not overwritten.
+        If File.Exists(WriteTxt.UserFolder & "\Scripts\" & name & ".xml") Then ComboScript.SelectedItem = name : Exit Sub
         ' Only the sample and script boxes are cleared, so the current Condition and OldPosition
         ' text is saved into the new script.
         TextTraite.Text = ""
