@@ -328,11 +328,12 @@ Public Class CEngineMillingHeidenhain
                 If (ActualInterpolation = "CR" Or ActualInterpolation = "C") And isCoordo(StrLigne) Then
                     ' When R is 0 and a C line has no X, this default ARC entity is the one added.
                     Dim NewEntity As New CEntityF(EntityType.ARC)
-                    ' R is modal: it keeps the last " R" value read on a CR or C line. A C line with
-                    ' an X is an arc round CC, so no radius arc is sampled for it.
-                    If R <> 0 And Not (ActualInterpolation = "C" And StrLigne.IndexOf("X") <> -1) Then NewEntity = TrouveArcEntity(R, SensInterpolation, True, IndexPts)
+                    ' A C line with an X is an arc round CC, so no radius arc is sampled for it. R is
+                    ' modal: it keeps the last " R" value read on a CR or C line.
                     If ActualInterpolation = "C" And StrLigne.IndexOf("X") <> -1 Then
                         NewEntity = TrouveArcEntityCC(SensInterpolation, True, IndexPts)
+                    ElseIf R <> 0 Then
+                        NewEntity = TrouveArcEntity(R, SensInterpolation, True, IndexPts)
                     End If
                     If NewEntity IsNot Nothing Then
                         NewEntity.Z = ThisPoint.Z
